@@ -443,8 +443,10 @@ namespace Gardatra.Conto.ContractRegistry
 			if (RelationContractBrowser.CurrentRow == null) return;
 
 			// Opens the related contract in a new instance of this same dialog, with its own data
-			// set.
+			// set, the file id of its loaded row and this dialog's archive database.
 			ContractDialog frm = new ContractDialog((int)RelationContractBrowser.CurrentRow.Cells[relationIdColumn.Index].Value);
+			frm.ContractFileId = (int)frm.contractDialogDataSet.Contract.Rows[0]["ContractFileId"];
+			frm.ArchiveDb = ArchiveDb;
 			frm.SafeShowDialog();
 		}
 

@@ -439,7 +439,7 @@ namespace Gardatra.Conto.ContractRegistry
             contractDialogDataSet.ContractUsers.RightTypeIdColumn.DefaultValue = 2;
 
             // This runs after the status-based check above, so InvoicingBtn ends up enabled
-            // exactly when the dialog is not read-only.
+            // exactly when the dialog is not read-only and the contract is already saved.
             stornoBtn.Enabled =
                 InvoicingBtn.Enabled =
                 browserToolStrip.Enabled =
@@ -447,7 +447,7 @@ namespace Gardatra.Conto.ContractRegistry
                 blogToolStrip.Enabled =
                 Browser.Enabled =
                 EventBrowser.Enabled =
-                PrintBtn.Enabled = !ReadOnly;
+                PrintBtn.Enabled = !ReadOnly && !IsNewRec;
 
             li.Loaded();
             // Invoicing is hidden when the licence does not include it, whatever its enabled
