@@ -22,10 +22,7 @@ using Gardatra.Conto.MailSender;
 
 using Lorlalia.Util;
 
-using ZetaHtmlEditControl;
 
-using CrystalDecisions.Shared;
-using CrystalDecisions.ReportSource;
 using CrystalDecisions.CrystalReports.Engine;
 
 

@@ -1,6 +1,5 @@
 using System;
 using System.Windows.Forms;
-using Gardatra.Common;
 using Gardatra.Conto.Login;
 using System.Collections.Generic;
 using Gardatra.Base;

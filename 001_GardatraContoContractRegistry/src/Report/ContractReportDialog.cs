@@ -4,7 +4,6 @@ using System.Windows.Forms;
 using Gardatra.Conto.Report;
 using Gardatra.Custom;
 using CrystalDecisions.CrystalReports.Engine;
-using CrystalDecisions.Shared;
 using System.Data.SqlClient;
 using Gardatra.Base;
 using System.Data;

@@ -1,0 +1,87 @@
+// Stand-ins for the code lists of Gardatra.Conto.Data in the absent host libraries: TableType, CategoryType,
+// PeriodTypes, FulfilmentTypes and ExchangeTypes (the ids are the values stored in the tables).
+using System.Collections.Generic;
+
+namespace Gardatra.Conto.Data
+{
+    /// <summary>The host's table-type codes of change logs and avatars; callers cast their own codes to it.</summary>
+    public enum TableType
+    {
+    }
+
+    /// <summary>Category kinds (Category.TypeId).</summary>
+    public enum CategoryType
+    {
+        Product = 1
+    }
+
+    /// <summary>An id and its display name, for combo boxes.</summary>
+    public class CodeName
+    {
+        public int Id { get; set; }
+        public string Name { get; set; }
+
+        public CodeName(int id, string name)
+        {
+            Id = id;
+            Name = name;
+        }
+    }
+
+    /// <summary>Invoicing periods; the ids are those of ConstantVariable.PeriodType.</summary>
+    public static class PeriodTypes
+    {
+        public static List<CodeName> PeriodNames
+        {
+            get
+            {
+                return new List<CodeName>
+                {
+                    new CodeName(1, "Heti"),
+                    new CodeName(2, "Tíznaponta"),
+                    new CodeName(3, "Havi"),
+                    new CodeName(4, "Negyedéves"),
+                    new CodeName(5, "Félévi"),
+                    new CodeName(6, "Éves")
+                };
+            }
+        }
+    }
+
+    /// <summary>What the fulfilment date of an invoice is: 1 the invoice date, 2 the due date.</summary>
+    public static class FulfilmentTypes
+    {
+        public static List<CodeName> FulfilmentNames
+        {
+            get
+            {
+                return new List<CodeName>
+                {
+                    new CodeName(1, "Számla kelte"),
+                    new CodeName(2, "Fizetési határidő")
+                };
+            }
+        }
+    }
+
+    /// <summary>Exchange rate kinds.</summary>
+    public static class ExchangeTypes
+    {
+        public static string ValueMember { get { return "Id"; } }
+        public static string DisplayMember { get { return "Name"; } }
+
+        public static List<CodeName> Names
+        {
+            get
+            {
+                return new List<CodeName>
+                {
+                    new CodeName(1, "MNB árfolyam"),
+                    new CodeName(2, "Vételi árfolyam"),
+                    new CodeName(3, "Eladási árfolyam"),
+                    new CodeName(4, "Középárfolyam")
+                };
+            }
+        }
+    }
+}

@@ -1,0 +1,87 @@
+// Stand-in for Gardatra.Util.VoucherNumber of the absent host libraries: lays out a voucher number from its
+// parts (sign, year, counter) in one of the number formats.
+using System;
+using System.Collections.Generic;
+using System.Windows.Forms;
+
+namespace Gardatra.Util
+{
+    public class VoucherNumber
+    {
+        /// <summary>The order of the parts; the stored setting is the int value.</summary>
+        public enum Formats
+        {
+            SignYearCounter = 1,
+            SignCounterYear = 2,
+            YearSignCounter = 3,
+            SignCounter = 4
+        }
+
+        public class FormatName
+        {
+            public Formats Id { get; set; }
+            public string Name { get; set; }
+        }
+
+        public static string ValueMember { get { return "Id"; } }
+        public static string DisplayMember { get { return "Name"; } }
+
+        /// <summary>The formats with their names, for a combo box.</summary>
+        public static BindingSource NamesBindingSource
+        {
+            get
+            {
+                List<FormatName> names = new List<FormatName>();
+                names.Add(new FormatName { Id = Formats.SignYearCounter, Name = "Előtag, év, sorszám" });
+                names.Add(new FormatName { Id = Formats.SignCounterYear, Name = "Előtag, sorszám, év" });
+                names.Add(new FormatName { Id = Formats.YearSignCounter, Name = "Év, előtag, sorszám" });
+                names.Add(new FormatName { Id = Formats.SignCounter, Name = "Előtag, sorszám" });
+                return new BindingSource(names, null);
+            }
+        }
+
+        public Formats Format { get; set; }
+        public int Counter { get; set; }
+        public int Digits { get; set; }
+        public string SeparatorFirst { get; set; }
+        public string SeparatorLast { get; set; }
+        public int Year { get; set; }
+        public string Sign { get; set; }
+
+        /// <summary>
+        /// The formatted number: the counter padded with zeros to Digits, the parts joined by the first and the
+        /// last separator in the order of Format. An unknown format, Digits below 1, a negative counter, a
+        /// counter longer than Digits, or a missing year in a format that shows it throws ArgumentException.
+        /// </summary>
+        public override string ToString()
+        {
+            if (!Enum.IsDefined(typeof(Formats), Format))
+                throw new ArgumentException("Ismeretlen sorszám formátum: " + (int)Format);
+            if (Digits < 1)
+                throw new ArgumentException("A sorszám jegyeinek száma legalább 1.");
+            if (Counter < 0)
+                throw new ArgumentException("A sorszám nem lehet negatív.");
+            string counter = Counter.ToString().PadLeft(Digits, '0');
+            if (counter.Length > Digits)
+                throw new ArgumentException("A sorszám nem fér el " + Digits + " jegyen.");
+            if (Format != Formats.SignCounter && Year <= 0)
+                throw new ArgumentException("Az évszám nincs megadva.");
+
+            string sign = Sign ?? string.Empty;
+            string first = SeparatorFirst ?? string.Empty;
+            string last = SeparatorLast ?? string.Empty;
+            string year = Year.ToString();
+            switch (Format)
+            {
+                case Formats.SignYearCounter:
+                    return sign + first + year + last + counter;
+                case Formats.SignCounterYear:
+                    return sign + first + counter + last + year;
+                case Formats.YearSignCounter:
+                    return year + first + sign + last + counter;
+                default:
+                    return sign + first + counter;
+            }
+        }
+    }
+}
