@@ -5,8 +5,8 @@ namespace Gardatra.Conto.ContractRegistry
     /// </summary>
     public static class Locals
     {
-        /// <summary>The module's data space for ContoUser.HasDetailRight; the module code of its "830.&lt;fileId&gt;" rights.</summary>
-        public const string DataSpaceName = "830";
+        /// <summary>The module's data space, the key of its detail right (ContoUser.HasDetailRight).</summary>
+        public const string DataSpaceName = "ContractRegistry";
 
         /// <summary>The module's table types, numbered after its module code (830) so they meet no host table type.</summary>
         public enum TableType
