@@ -743,7 +743,7 @@ Public NotInheritable Class Barcode
         Try
             ' Get first item list
             bInitial = Process_Width_Initial(RS, pWidthList)
-            If RS.Orientation = EnumRowOrientation.Orientation_Horizontal Then
+            If RS.Orientation = Segment.Orientation.Zero Then
                 If bInitial Then
                     ' Get statistic items
                     a = (RS.Y2_Mask - RS.Y1_Mask)
@@ -3058,7 +3058,7 @@ Done1:
                 Dim ItemCount As Integer = .Characters.Count
                 Do While Station < ItemCount
                     i = CType(.Characters(Station), RowStatisticBar.Character)
-                    i.CharacterItems.Sort(New CharacterItemSort(CharacterItemSort_Order.Width))
+                    i.CharacterItems.Sort(New CharacterItemSort(CharacterItemSort.SortOrder.WidthDesc))
                     Dim n As Integer = 0
                     Dim m As Integer = 0
                     Do While m < i.CharacterItems.Count
@@ -3069,7 +3069,7 @@ Done1:
                         End If
                         m += 1
                     Loop
-                    i.CharacterItems.Sort(New CharacterItemSort(CharacterItemSort_Order.Left))
+                    i.CharacterItems.Sort(New CharacterItemSort(CharacterItemSort.SortOrder.SequenceAsc))
 
                     Station += 1
                 Loop
@@ -4465,14 +4465,14 @@ Done1:
                     Exit Do
                 End If
                 ' Marks the first three items in Width sort order as wide.
-                CI.CharacterItems.Sort(New CharacterItemSort(CharacterItemSort_Order.Width)) ' sorted by width
+                CI.CharacterItems.Sort(New CharacterItemSort(CharacterItemSort.SortOrder.WidthDesc)) ' sorted by width
                 Dim n As Integer = 0
                 Do While n < 3
                     CIT = CType(CI.CharacterItems(n), RowStatisticBar.CharacterItem)
                     CIT.Wide = True
                     n += 1
                 Loop
-                CI.CharacterItems.Sort(New CharacterItemSort(CharacterItemSort_Order.Left)) ' sorted by position
+                CI.CharacterItems.Sort(New CharacterItemSort(CharacterItemSort.SortOrder.SequenceAsc)) ' sorted by position
                 m += 1
             Loop
 

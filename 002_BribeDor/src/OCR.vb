@@ -1569,7 +1569,7 @@ Public NotInheritable Class OCR
 
                         ' Elements are put in column order before recognition, and the word rules
                         ' below work on that order.
-                        oWord.ElementList.Sort(New Page.ElementSort(Page.ElementSort.ElementSortColumns.Column))
+                        oWord.ElementList.Sort(New Page.ElementSort(Page.ElementSort.SortOrder.ColumnNumber))
 
                         For Each oGlyph As Page.ElementX In oWord.ElementList
                             Me.ProcessElement(oGlyph, oWord)
@@ -2464,7 +2464,7 @@ Public NotInheritable Class OCR
         For Each oSection In Me.m_segment.PG.SectionList
             For Each oSectionRow In oSection.RowList
                 For Each oWord In oSectionRow.WordList
-                    oWord.ElementList.Sort(New Page.ElementSort(Page.ElementSort.ElementSortColumns.Column))
+                    oWord.ElementList.Sort(New Page.ElementSort(Page.ElementSort.SortOrder.ColumnNumber))
 
                     For Each pElement As Page.ElementX In oWord.ElementList
                         If pElement.Ignore Then

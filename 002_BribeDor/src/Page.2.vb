@@ -34,6 +34,7 @@ Partial Public Class Page
 
     Public Enum Element_Merge_Status
         Normal
+        Unmerged = Normal
         Merged
     End Enum
 

@@ -688,7 +688,6 @@ Partial Public Class c
 
     Public Shared ns As String
 
-    Public Shared nt As String
 
     Public Shared nu As String
 
@@ -944,7 +943,6 @@ Partial Public Class c
 
     Public Shared ss As String
 
-    Public Shared st As String
 
     Public Shared su As String
 

@@ -41,8 +41,8 @@ Public NotInheritable Class Characteristics
     Public Hole1 As New HoleItem
     Public Hole2 As New HoleItem
     Private mvarHoles As New ArrayList
-    Public Width As Integer
-    Public Height As Integer
+    Public Property Width As Integer
+    Public Property Height As Integer
     Private mvarGridSize As Integer
     Private mvarGrid As Byte()
     Public Stem As New StemItem
