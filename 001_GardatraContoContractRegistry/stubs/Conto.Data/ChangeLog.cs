@@ -1,5 +1,5 @@
 // Stand-in for Gardatra.Conto.Data.ChangeLog of the absent host libraries: builds change logs from the row
-// versions of a DataTable, stores them in the host table ChangeLog (Id, AvatarId, TableTypeId, UserId, LogDate,
+// versions of a DataTable, stores them in the host table ChangeLog (Id, AvatarId, TableType, UserId, LogDate,
 // LogText) and shows them in a plain window.
 using System;
 using System.Data;
@@ -58,7 +58,7 @@ namespace Gardatra.Conto.Data
         {
             Show(owner, "Változásnapló",
                 "SELECT l.LogDate, u.FullName, l.LogText FROM ChangeLog l LEFT JOIN ContoUser u ON u.Id = l.UserId "
-                + "WHERE l.TableTypeId = @TableType OR l.AvatarId IN (SELECT a.Id FROM Avatar a WHERE a.TableType = @TableType) "
+                + "WHERE l.TableType = @TableType OR l.AvatarId IN (SELECT a.Id FROM Avatar a WHERE a.TableType = @TableType) "
                 + "ORDER BY l.LogDate DESC, l.Id DESC", "@TableType", (int)tableType);
         }
 
@@ -120,8 +120,8 @@ namespace Gardatra.Conto.Data
         private static void Store(int? avatarId, int? tableType, int userId, string text, SqlConnection connection, SqlTransaction transaction)
         {
             HostSql.Execute(connection, transaction,
-                "INSERT INTO ChangeLog (AvatarId, TableTypeId, UserId, LogDate, LogText) VALUES (@AvatarId, @TableTypeId, @UserId, @LogDate, @LogText)",
-                "@AvatarId", avatarId, "@TableTypeId", tableType, "@UserId", userId, "@LogDate", DateTime.Now, "@LogText", text);
+                "INSERT INTO ChangeLog (AvatarId, TableType, UserId, LogDate, LogText) VALUES (@AvatarId, @TableType, @UserId, @LogDate, @LogText)",
+                "@AvatarId", avatarId, "@TableType", tableType, "@UserId", userId, "@LogDate", DateTime.Now, "@LogText", text);
         }
 
         private static void Show(IWin32Window owner, string caption, string sql, string name, object value)

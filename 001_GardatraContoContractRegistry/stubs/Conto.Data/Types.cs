@@ -1,5 +1,5 @@
-// Stand-ins for the code lists of Gardatra.Conto.Data in the absent host libraries: TableType, CategoryType,
-// PeriodTypes, FulfilmentTypes and ExchangeTypes (the ids are the values stored in the tables).
+// Stand-ins for the code lists of Gardatra.Conto.Data in the absent host libraries: TableType, CategoryType and
+// ExchangeTypes (the ids are the values stored in the tables).
 using System.Collections.Generic;
 
 namespace Gardatra.Conto.Data
@@ -25,42 +25,6 @@ namespace Gardatra.Conto.Data
         {
             Id = id;
             Name = name;
-        }
-    }
-
-    /// <summary>Invoicing periods; the ids are those of ConstantVariable.PeriodType.</summary>
-    public static class PeriodTypes
-    {
-        public static List<CodeName> PeriodNames
-        {
-            get
-            {
-                return new List<CodeName>
-                {
-                    new CodeName(1, "Heti"),
-                    new CodeName(2, "Tíznaponta"),
-                    new CodeName(3, "Havi"),
-                    new CodeName(4, "Negyedéves"),
-                    new CodeName(5, "Félévi"),
-                    new CodeName(6, "Éves")
-                };
-            }
-        }
-    }
-
-    /// <summary>What the fulfilment date of an invoice is: 1 the invoice date, 2 the due date.</summary>
-    public static class FulfilmentTypes
-    {
-        public static List<CodeName> FulfilmentNames
-        {
-            get
-            {
-                return new List<CodeName>
-                {
-                    new CodeName(1, "Számla kelte"),
-                    new CodeName(2, "Fizetési határidő")
-                };
-            }
         }
     }
 

@@ -86,32 +86,33 @@ namespace Gardatra.Conto.Invoice.InvoiceBuilder
             get { return mPostalAddress; }
         }
 
-        /// <summary>Writes the invoice (with its totals) and its items; Id is the new invoice's Id.</summary>
+        /// <summary>
+        /// Writes the invoice and its items; Id is the new invoice's Id. The voucher number is the pad's next
+        /// number: its counter raised by one, after the pad's sign (e.g. SZA-000001).
+        /// </summary>
         public void Save()
         {
-            decimal amount = 0m, tax = 0m, total = 0m;
-            foreach (InvoiceItemRow item in mInvoiceItems)
-            {
-                amount += item.Amount ?? 0m;
-                tax += item.Tax ?? 0m;
-                total += item.Total ?? 0m;
-            }
+            HostSql.Execute(mConnection, mTransaction, "UPDATE InvoiceFile SET CurrentCounter = CurrentCounter + 1 WHERE Id = @Id", "@Id", mInvoiceFileId);
+            System.Data.DataTable file = HostSql.Query(mConnection, mTransaction, "SELECT VoucherSign, CurrentCounter FROM InvoiceFile WHERE Id = @Id", "@Id", mInvoiceFileId);
+            if (file.Rows.Count == 0)
+                throw new InvalidOperationException("A számlatömb nem található: " + mInvoiceFileId);
+            string voucherNum = file.Rows[0]["VoucherSign"] + "-" + Convert.ToInt32(file.Rows[0]["CurrentCounter"]).ToString("D6");
             Id = Convert.ToInt32(HostSql.Scalar(mConnection, mTransaction,
-                "INSERT INTO Invoice (InvoiceFileId, InvoiceDate, DueDate, FulfilmentDate, CompletionDate, ContinousFulfilment, Deposit, "
-                + "Electronic, CurrencyId, BankAccountId, PaymentId, CurrencyRate, TaxCurrencyRate, PartnerId, DepartmentId, Name, Zip, City, "
-                + "Street, PostPartnerId, PostDepartmentId, PostName, PostZip, PostCity, PostStreet, HeadNote, FootNote, Amount, Tax, Total) "
-                + "VALUES (@InvoiceFileId, @InvoiceDate, @DueDate, @FulfilmentDate, @CompletionDate, @ContinousFulfilment, @Deposit, "
-                + "@Electronic, @CurrencyId, @BankAccountId, @PaymentId, @CurrencyRate, @TaxCurrencyRate, @PartnerId, @DepartmentId, @Name, @Zip, "
-                + "@City, @Street, @PostPartnerId, @PostDepartmentId, @PostName, @PostZip, @PostCity, @PostStreet, @HeadNote, @FootNote, "
-                + "@Amount, @Tax, @Total); SELECT SCOPE_IDENTITY()",
-                "@InvoiceFileId", mInvoiceFileId, "@InvoiceDate", InvoiceDate, "@DueDate", DueDate, "@FulfilmentDate", FulfilmentDate,
-                "@CompletionDate", CompletionDate, "@ContinousFulfilment", ContinousFulfilment, "@Deposit", Deposit, "@Electronic", Electronic,
-                "@CurrencyId", CurrencyId, "@BankAccountId", BankAccountId, "@PaymentId", PaymentId, "@CurrencyRate", CurrencyRate,
-                "@TaxCurrencyRate", TaxCurrencyRate, "@PartnerId", mInvoiceAddress.PartnerId, "@DepartmentId", mInvoiceAddress.DepartmentId,
-                "@Name", mInvoiceAddress.Name, "@Zip", mInvoiceAddress.Zip, "@City", mInvoiceAddress.City, "@Street", mInvoiceAddress.Street,
-                "@PostPartnerId", mPostalAddress.PartnerId, "@PostDepartmentId", mPostalAddress.DepartmentId, "@PostName", mPostalAddress.Name,
-                "@PostZip", mPostalAddress.Zip, "@PostCity", mPostalAddress.City, "@PostStreet", mPostalAddress.Street,
-                "@HeadNote", HeadNoteDefault, "@FootNote", FootNoteDefault, "@Amount", amount, "@Tax", tax, "@Total", total));
+                "INSERT INTO Invoice (InvoiceFileId, VoucherNum, InvoiceDate, DueDate, FulfilmentDate, CompletionDate, ContinousFulfilment, "
+                + "Deposit, Electronic, CurrencyId, CurrencyRate, TaxCurrencyRate, BankAccountId, PaymentId, PartnerId, InvoiceName, InvoiceZip, "
+                + "InvoiceCity, InvoiceStreet, PostName, PostZip, PostCity, PostStreet, HeadNote, FootNote) "
+                + "VALUES (@InvoiceFileId, @VoucherNum, @InvoiceDate, @DueDate, @FulfilmentDate, @CompletionDate, @ContinousFulfilment, "
+                + "@Deposit, @Electronic, @CurrencyId, @CurrencyRate, @TaxCurrencyRate, @BankAccountId, @PaymentId, @PartnerId, @InvoiceName, "
+                + "@InvoiceZip, @InvoiceCity, @InvoiceStreet, @PostName, @PostZip, @PostCity, @PostStreet, @HeadNote, @FootNote); "
+                + "SELECT SCOPE_IDENTITY()",
+                "@InvoiceFileId", mInvoiceFileId, "@VoucherNum", voucherNum, "@InvoiceDate", InvoiceDate, "@DueDate", Date(DueDate),
+                "@FulfilmentDate", Date(FulfilmentDate), "@CompletionDate", Date(CompletionDate), "@ContinousFulfilment", ContinousFulfilment,
+                "@Deposit", Deposit, "@Electronic", Electronic, "@CurrencyId", CurrencyId, "@CurrencyRate", CurrencyRate,
+                "@TaxCurrencyRate", TaxCurrencyRate, "@BankAccountId", BankAccountId, "@PaymentId", PaymentId,
+                "@PartnerId", mInvoiceAddress.PartnerId == 0 ? (object)null : mInvoiceAddress.PartnerId, "@InvoiceName", mInvoiceAddress.Name,
+                "@InvoiceZip", mInvoiceAddress.Zip, "@InvoiceCity", mInvoiceAddress.City, "@InvoiceStreet", mInvoiceAddress.Street,
+                "@PostName", mPostalAddress.Name, "@PostZip", mPostalAddress.Zip, "@PostCity", mPostalAddress.City,
+                "@PostStreet", mPostalAddress.Street, "@HeadNote", HeadNoteDefault, "@FootNote", FootNoteDefault));
             foreach (InvoiceItemRow item in mInvoiceItems)
             {
                 HostSql.Execute(mConnection, mTransaction,
@@ -122,6 +123,12 @@ namespace Gardatra.Conto.Invoice.InvoiceBuilder
                     "@Description", item.DescriptionDefault, "@Note", item.NoteDefault, "@Quantity", item.Quantity, "@UnitPrice", item.UnitPrice,
                     "@Amount", item.Amount, "@Tax", item.Tax, "@Total", item.Total, "@TaxId", item.TaxId, "@TaxTypeId", item.TaxTypeId);
             }
+        }
+
+        /// <summary>A date that was never set is stored as NULL.</summary>
+        private static object Date(DateTime date)
+        {
+            return date == DateTime.MinValue ? (object)null : date;
         }
     }
 }

@@ -1,5 +1,5 @@
 // Stand-in for Gardatra.Conto.Login.ContoUser of the absent host libraries: the signed-in user and the user's
-// rights, read from the host tables ContoUser (Id, FullName) and ContoUserRight (UserId, RightKey, IsDetail).
+// rights, read from the host tables ContoUser (Id, FullName) and UserRight (UserId, RightKind, RightKey).
 using System;
 using Gardatra.Util;
 
@@ -20,26 +20,23 @@ namespace Gardatra.Conto.Login
             FullName = (string)fullName;
         }
 
-        /// <summary>
-        /// Whether the user holds the access right key (e.g. "830.5", contract file 5). A stored key is a LIKE
-        /// pattern, so "830.%" grants every file.
-        /// </summary>
+        /// <summary>Whether the user holds the access right key (RightKind 1), e.g. "830.5" for contract file 5.</summary>
         public static bool HasAccessRight(string key)
         {
-            return HasRight(key, false);
+            return HasRight(1, key);
         }
 
-        /// <summary>Whether the user may open the detail dialogs of the data space.</summary>
+        /// <summary>Whether the user may open the detail dialogs of the data space (RightKind 2).</summary>
         public static bool HasDetailRight(string dataSpaceName)
         {
-            return HasRight(dataSpaceName, true);
+            return HasRight(2, dataSpaceName);
         }
 
-        private static bool HasRight(string key, bool detail)
+        private static bool HasRight(int kind, string key)
         {
             object count = HostSql.Scalar(
-                "SELECT COUNT(*) FROM ContoUserRight WHERE UserId = @UserId AND IsDetail = @IsDetail AND @Key LIKE RightKey",
-                "@UserId", Id, "@IsDetail", detail, "@Key", key);
+                "SELECT COUNT(*) FROM UserRight WHERE UserId = @UserId AND RightKind = @RightKind AND RightKey = @RightKey",
+                "@UserId", Id, "@RightKind", kind, "@RightKey", key);
             return Convert.ToInt32(count) > 0;
         }
     }

@@ -1,5 +1,5 @@
 // Stand-in for Lorlalia.Util.ExtraDataControl of the absent host libraries: the custom ("extra") data of a
-// record. The fields of a category come from the host table ExtraDataField (Id, CategoryId, Name, OrderNum),
+// record. The fields of a category come from the host table ExtraDataField (Id, CategoryId, Name, OrderNo),
 // the record's values from ExtraData (AvatarId, FieldId, Value); each field is a labelled text box.
 using System;
 using System.Collections.Generic;
@@ -28,7 +28,7 @@ namespace Lorlalia.Util
             mLoaded.Clear();
             DataTable fields = HostSql.Query(connection, null,
                 "SELECT f.Id, f.Name, d.Value FROM ExtraDataField f LEFT JOIN ExtraData d ON d.FieldId = f.Id AND d.AvatarId = @AvatarId "
-                + "WHERE f.CategoryId = @CategoryId ORDER BY f.OrderNum, f.Id", "@AvatarId", avatarId, "@CategoryId", categoryId);
+                + "WHERE f.CategoryId = @CategoryId ORDER BY f.OrderNo, f.Id", "@AvatarId", avatarId, "@CategoryId", categoryId);
             int top = 6;
             foreach (DataRow field in fields.Rows)
             {

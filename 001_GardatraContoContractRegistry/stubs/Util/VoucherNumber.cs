@@ -8,13 +8,13 @@ namespace Gardatra.Util
 {
     public class VoucherNumber
     {
-        /// <summary>The order of the parts; the stored setting is the int value.</summary>
+        /// <summary>The order of the parts; the stored setting is the int value (the database's VoucherNumFormat uses the same).</summary>
         public enum Formats
         {
-            SignYearCounter = 1,
-            SignCounterYear = 2,
-            YearSignCounter = 3,
-            SignCounter = 4
+            SignCounterYear = 1,
+            YearSignCounter = 2,
+            SignYearCounter = 3,
+            CounterSignYear = 4
         }
 
         public class FormatName
@@ -32,10 +32,10 @@ namespace Gardatra.Util
             get
             {
                 List<FormatName> names = new List<FormatName>();
-                names.Add(new FormatName { Id = Formats.SignYearCounter, Name = "Előtag, év, sorszám" });
                 names.Add(new FormatName { Id = Formats.SignCounterYear, Name = "Előtag, sorszám, év" });
                 names.Add(new FormatName { Id = Formats.YearSignCounter, Name = "Év, előtag, sorszám" });
-                names.Add(new FormatName { Id = Formats.SignCounter, Name = "Előtag, sorszám" });
+                names.Add(new FormatName { Id = Formats.SignYearCounter, Name = "Előtag, év, sorszám" });
+                names.Add(new FormatName { Id = Formats.CounterSignYear, Name = "Sorszám, előtag, év" });
                 return new BindingSource(names, null);
             }
         }
@@ -50,8 +50,9 @@ namespace Gardatra.Util
 
         /// <summary>
         /// The formatted number: the counter padded with zeros to Digits, the parts joined by the first and the
-        /// last separator in the order of Format. An unknown format, Digits below 1, a negative counter, a
-        /// counter longer than Digits, or a missing year in a format that shows it throws ArgumentException.
+        /// last separator in the order of Format; a year of 0 is left out together with the separator before it.
+        /// An unknown format, Digits below 1, a negative counter or a counter longer than Digits throws
+        /// ArgumentException.
         /// </summary>
         public override string ToString()
         {
@@ -64,23 +65,21 @@ namespace Gardatra.Util
             string counter = Counter.ToString().PadLeft(Digits, '0');
             if (counter.Length > Digits)
                 throw new ArgumentException("A sorszám nem fér el " + Digits + " jegyen.");
-            if (Format != Formats.SignCounter && Year <= 0)
-                throw new ArgumentException("Az évszám nincs megadva.");
 
             string sign = Sign ?? string.Empty;
             string first = SeparatorFirst ?? string.Empty;
             string last = SeparatorLast ?? string.Empty;
-            string year = Year.ToString();
+            string year = Year == 0 ? string.Empty : Year.ToString();
             switch (Format)
             {
-                case Formats.SignYearCounter:
-                    return sign + first + year + last + counter;
-                case Formats.SignCounterYear:
-                    return sign + first + counter + last + year;
                 case Formats.YearSignCounter:
-                    return year + first + sign + last + counter;
+                    return year + (year.Length == 0 ? "" : first) + sign + last + counter;
+                case Formats.SignYearCounter:
+                    return sign + (year.Length == 0 ? "" : first + year) + last + counter;
+                case Formats.CounterSignYear:
+                    return counter + first + sign + (year.Length == 0 ? "" : last + year);
                 default:
-                    return sign + first + counter;
+                    return sign + first + counter + (year.Length == 0 ? "" : last + year);
             }
         }
     }
