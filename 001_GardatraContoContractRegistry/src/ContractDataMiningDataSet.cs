@@ -95,11 +95,11 @@ namespace Gardatra.Conto.ContractRegistry.ContractDataMiningDataSetTableAdapters
                     AND (@ContractFileId = 0 OR c.ContractFileId = @ContractFileId)
                     AND (ISNULL(@PartnerId, 0) = 0 OR c.PartnerId = @PartnerId)
                     AND (ISNULL(@Blog, '') IN ('', '%') OR EXISTS (SELECT 1 FROM [dbo].[ContractBlog] b WHERE b.ContactId = c.Id AND b.BlogText LIKE @Blog))
-                    AND (ISNULL(@Sms, '') IN ('', '%') OR EXISTS (SELECT 1 FROM [dbo].[ContractSms] s WHERE s.AvatarId = c.AvatarId AND s.Text LIKE @Sms))
+                    AND (ISNULL(@Sms, '') IN ('', '%') OR EXISTS (SELECT 1 FROM [dbo].[Sms] s WHERE s.AvatarId = c.AvatarId AND s.Text LIKE @Sms))
                     AND (ISNULL(@Todo, '') IN ('', '%') OR EXISTS (SELECT 1 FROM [dbo].[ContractTodo] t WHERE t.ContractId = c.Id AND t.Name LIKE @Todo))
                     AND (ISNULL(@Event, '') IN ('', '%') OR EXISTS (SELECT 1 FROM [dbo].[ContractEvent] e WHERE e.ContractId = c.Id AND e.Description LIKE @Event))
                     AND (ISNULL(@FileContent, '') IN ('', '%') OR EXISTS (SELECT 1 FROM [dbo].[Attachment] a
-                        INNER JOIN [dbo].[FileStore] f ON f.Id = a.ToFileStoreId WHERE a.FromAvatarId = c.AvatarId AND f.FileContent LIKE @FileContent))
+                        INNER JOIN [dbo].[FileStore] f ON f.Id = a.ToFileStoreId WHERE a.FromAvatarId = c.AvatarId AND f.ContentText LIKE @FileContent))
                     AND (ISNULL(@ContractName, '') IN ('', '%') OR c.Name LIKE @ContractName)
                     AND (ISNULL(@Note, '') IN ('', '%') OR ISNULL(c.Note, '') LIKE @Note)
                     AND (ISNULL(@Subject, '') IN ('', '%') OR ISNULL(c.Subject, '') LIKE @Subject)

@@ -189,7 +189,7 @@ namespace Gardatra.Conto.ContractRegistry
 namespace Gardatra.Conto.ContractRegistry.ContractFileFormDataSetTableAdapters
 {
     /// <summary>
-    /// One contract file. A new file gets its avatar first; the update leaves CurrentCounter alone, since
+    /// One contract file. The database gives a new file its avatar (AvatarId, read back); the update leaves CurrentCounter alone, since
     /// the contract inserts count it.
     /// </summary>
     public class ContractFileTableAdapter : TableAdapterBase
@@ -206,10 +206,9 @@ namespace Gardatra.Conto.ContractRegistry.ContractFileFormDataSetTableAdapters
         {
             get
             {
-                return @"INSERT INTO [dbo].[Avatar] (TableType) VALUES (" + (int)Locals.TableType.CONTRACT_FILE + @");
-                    INSERT INTO [dbo].[ContractFile] (AvatarId, Name, CurrentCounter, VoucherSign, IsGeneratedVoucher, IsArchive,
+                return @"INSERT INTO [dbo].[ContractFile] (Name, CurrentCounter, VoucherSign, IsGeneratedVoucher, IsArchive,
                         ExtraDataCategoryId, FinalizedFileId, ArchiveFileId)
-                    VALUES (SCOPE_IDENTITY(), @Name, @CurrentCounter, @VoucherSign, @IsGeneratedVoucher, @IsArchive,
+                    VALUES (@Name, @CurrentCounter, @VoucherSign, @IsGeneratedVoucher, @IsArchive,
                         @ExtraDataCategoryId, @FinalizedFileId, @ArchiveFileId);
                     " + SelectSql + " WHERE Id = SCOPE_IDENTITY()";
             }
