@@ -51,7 +51,8 @@ namespace Gardatra.Conto.ContractRegistry
 
             // Pending grid edits are pushed into the data table before the rows are read.
             Developer.EndEditBinding(contractIncoicingBrowserBindingSource);
-            this.tYear.Load((DateTime)InvoiceDateEdit.Value);
+            // An empty invoice date is defaulted below from the pad, so the pad is then found by today's tax year.
+            this.tYear.Load(InvoiceDateEdit.DataField.IsNull ? DateTime.Today : (DateTime)InvoiceDateEdit.Value);
             // The invoice file is chosen by the tax year of the invoice date together with the
             // contract group. Only the first matching row is used.
             contractFileInvoiceFileTableAdapter.Fill(invoiceGeneratingBrowserDataSet.ContractFileInvoiceFile, tYear.Id, (int)FileCombo.SelectedValue);
@@ -148,7 +149,8 @@ namespace Gardatra.Conto.ContractRegistry
             for (int i = (invoiceGeneratingBrowserDataSet.ContractIncoicingBrowser.Count - 1); i > -1; i--)
             {
                 iRow = (InvoiceGeneratingBrowserDataSet.ContractIncoicingBrowserRow)this.invoiceGeneratingBrowserDataSet.ContractIncoicingBrowser.Rows[i];
-                if(iRow.IsError == 0)
+                // Rows removed with "Sor eltávolítás" are deleted rows here and are skipped.
+                if(iRow.RowState != DataRowState.Deleted && iRow.IsError == 0)
                 {
                     invoiceGeneratingBrowserDataSet.ContractIncoicingBrowser.Rows[i].Delete();
                 }
