@@ -5,7 +5,7 @@ namespace Gardatra.Conto.ContractRegistry.Report
 {
     /// <summary>
     /// The contract report's data: the report definition and its header logo, the contract with the template texts,
-    /// the signature, the partner's address and the contract's extra data.
+    /// the signature, the partner's and the own firm's address and the contract's extra data.
     /// </summary>
     public class ContractReportDialogDataSet : DataSet
     {
@@ -153,6 +153,10 @@ namespace Gardatra.Conto.ContractRegistry.Report
                 Column("PartnerZip", typeof(string));
                 Column("PartnerCity", typeof(string));
                 Column("PartnerStreet", typeof(string));
+                Column("FirmName", typeof(string));
+                Column("FirmZip", typeof(string));
+                Column("FirmCity", typeof(string));
+                Column("FirmStreet", typeof(string));
             }
         }
 
@@ -244,7 +248,9 @@ namespace Gardatra.Conto.ContractRegistry.Report.ContractReportDialogDataSetTabl
         {
             return FillTable(table,
                 "SELECT c.Id AS ContractId, p.Name AS PartnerName, p.RealZip AS PartnerZip, p.RealCity AS PartnerCity, "
-                + "p.RealStreet AS PartnerStreet FROM dbo.Contract c JOIN dbo.Partner p ON p.Id = c.PartnerId WHERE c.Id = @ContractId",
+                + "p.RealStreet AS PartnerStreet, f.Name AS FirmName, f.Zip AS FirmZip, f.City AS FirmCity, f.Street AS FirmStreet "
+                + "FROM dbo.Contract c JOIN dbo.Partner p ON p.Id = c.PartnerId "
+                + "LEFT JOIN dbo.Firm f ON f.Id = (SELECT MIN(Id) FROM dbo.Firm) WHERE c.Id = @ContractId",
                 "@ContractId", contractId);
         }
     }
@@ -255,7 +261,8 @@ namespace Gardatra.Conto.ContractRegistry.Report.ContractReportDialogDataSetTabl
         public int Fill(ContractReportDialogDataSet.ContractExtraDataDataTable table, int avatarId, int allCategory, int categoryId)
         {
             return FillTable(table,
-                "SELECT Name, Value FROM dbo.ExtraData WHERE AvatarId = @AvatarId AND (@AllCategory = 1 OR CategoryId = @CategoryId) ORDER BY Id",
+                "SELECT f.Name, d.Value FROM dbo.ExtraData d JOIN dbo.ExtraDataField f ON f.Id = d.FieldId "
+                + "WHERE d.AvatarId = @AvatarId AND (@AllCategory = 1 OR f.CategoryId = @CategoryId) ORDER BY f.OrderNo, f.Id",
                 "@AvatarId", avatarId, "@AllCategory", allCategory, "@CategoryId", categoryId);
         }
     }
