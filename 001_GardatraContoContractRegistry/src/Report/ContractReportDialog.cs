@@ -72,7 +72,7 @@ namespace Gardatra.Conto.ContractRegistry.Report
         {
             foreach (FontFamily ff in FontFamily.Families)
             {
-                if (ff.Name != "Times New Roman" && ff.Name != "Arial" && ff.Name != "Tahoma" && ff.Name != "Arial Narrow" && ff.Name != "Courier New" && ff.Name != "Microsoft Sans Serif" && ff.Name != "MS Reference Sans Serif" && ff.Name != "Verdana")
+                if (ff.Name == "Times New Roman" || ff.Name == "Arial" || ff.Name == "Tahoma" || ff.Name == "Arial Narrow" || ff.Name == "Courier New" || ff.Name == "Microsoft Sans Serif" || ff.Name == "MS Reference Sans Serif" || ff.Name == "Verdana")
                 {
                     fontComboBox.Items.Add(ff.Name);
                 }
