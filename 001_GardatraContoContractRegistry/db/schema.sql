@@ -32,7 +32,7 @@
 --
 -- Seeded ids: users 1 "Kovács Anna", 2 "Nagy Béla"; contract files 1 "Általános szerződések" (sign SZ, generated),
 -- 2 "Archív szerződések" (archive); partner 1 with addresses; tax years 1 = current year, 2 = next year;
--- invoice files 1 (current year), 2 (next year); taxes 1..4; payments 1..2; currencies HUF, EUR.
+-- invoice files 1 (current year), 2 (next year); SystemProfile language 'HU', currency 'HUF'; taxes 1..4; payments 1..2; currencies HUF, EUR.
 
 SET NAMES utf8mb4;
 
@@ -85,6 +85,13 @@ CREATE TABLE ChangeLog (
 CREATE TABLE PluginParam (
     Id CHAR(36) NOT NULL PRIMARY KEY,
     Value LONGTEXT NOT NULL
+);
+
+-- System-wide host settings (Name, Value). SystemProfile.GetValueAsString stand-in: "Data.Language.Default"
+-- (InvoiceGeneratingBrowser, WorksheetProductBrowser, ContractReportDialog), "Data.Currency.Default".
+CREATE TABLE SystemProfile (
+    Name VARCHAR(100) NOT NULL PRIMARY KEY,
+    Value VARCHAR(200) NULL
 );
 
 -- Tax years. TaxYear stand-in (Load(date): StartDate <= date <= EndDate); ContractFileFormDataSet TaxYear.
@@ -712,6 +719,10 @@ DELIMITER ;
 INSERT INTO ContoUser (Id, LoginName, FullName) VALUES
     (1, 'anna', 'Kovács Anna'),
     (2, 'bela', 'Nagy Béla');
+
+INSERT INTO SystemProfile (Name, Value) VALUES
+    ('Data.Language.Default', 'HU'),
+    ('Data.Currency.Default', 'HUF');
 
 INSERT INTO Currency (Id, Name) VALUES ('EUR', 'Euró'), ('HUF', 'Forint');
 
