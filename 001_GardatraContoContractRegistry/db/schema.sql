@@ -812,19 +812,3 @@ INSERT INTO ContractFileInvoiceFile (ContractFileId, TaxYearId, InvoiceFileId) V
 INSERT INTO UserRight (UserId, RightKind, RightKey) VALUES
     (1, 1, '830.1'), (1, 1, '830.2'), (1, 2, 'ContractRegistry'),
     (2, 1, '830.1'), (2, 1, '830.2'), (2, 2, 'ContractRegistry');
-
--- ---------------------------------------------------------------------------------------------------------------
--- Host tables the stand-ins in stubs/ need beyond the ones above
--- ---------------------------------------------------------------------------------------------------------------
-
--- System-wide settings by name. SystemProfile.GetValueAsString (Data.Language.Default: InvoiceGeneratingBrowser
--- InvoiceFileNote, WorksheetProductBrowser, ContractReportDialog; Data.Currency.Default: WorksheetProductBrowser,
--- ContractReportDialog).
-CREATE TABLE SystemProfile (
-    Name VARCHAR(100) NOT NULL PRIMARY KEY,
-    Value TEXT NULL
-);
-
-INSERT INTO SystemProfile (Name, Value) VALUES
-    ('Data.Language.Default', 'HU'),
-    ('Data.Currency.Default', 'HUF');
