@@ -1,7 +1,6 @@
 using System;
 using System.Data;
 using System.Data.SqlClient;
-using Gardatra.Util;
 
 namespace Gardatra.Conto.ContractRegistry
 {
@@ -449,9 +448,8 @@ namespace Gardatra.Conto.ContractRegistry
 namespace Gardatra.Conto.ContractRegistry.ContractDialogDataSetTableAdapters
 {
     /// <summary>
-    /// One contract. A new one gets its avatar, the next number of its file as ordinal number and, in a file
-    /// with generated voucher numbers, its voucher number from that counter in the format of the settings;
-    /// the row is read back after each write (Id, AvatarId, timestamp).
+    /// One contract. The database gives a new one its avatar, the next number of its file as ordinal number and,
+    /// in a file with generated voucher numbers, its voucher number; the row is read back after each write.
     /// </summary>
     public class ContractTableAdapter : TableAdapterBase
     {
@@ -463,42 +461,13 @@ namespace Gardatra.Conto.ContractRegistry.ContractDialogDataSetTableAdapters
             return FillTable(dataTable, "SELECT " + ContractColumns + " FROM [dbo].[Contract] WHERE Id = @Id", "@Id", Id);
         }
 
-        public int Update(ContractDialogDataSet.ContractDataTable dataTable)
-        {
-            foreach (ContractDialogDataSet.ContractRow row in dataTable.Rows)
-                if (row.RowState == DataRowState.Added)
-                    Number(row);
-            return base.Update(dataTable);
-        }
-
-        private void Number(ContractDialogDataSet.ContractRow row)
-        {
-            Scalar("UPDATE [dbo].[ContractFile] SET CurrentCounter = CurrentCounter + 1 WHERE Id = @Id", "@Id", row.ContractFileId);
-            int counter = Convert.ToInt32(Scalar("SELECT CurrentCounter FROM [dbo].[ContractFile] WHERE Id = @Id", "@Id", row.ContractFileId));
-            row.OrdinalNumber = counter;
-            if (!Convert.ToBoolean(Scalar("SELECT IsGeneratedVoucher FROM [dbo].[ContractFile] WHERE Id = @Id", "@Id", row.ContractFileId)))
-                return;
-            SettingsValue sv = new SettingsValue();
-            sv.Load();
-            VoucherNumber number = new VoucherNumber();
-            number.Format = (VoucherNumber.Formats)sv.VoucherFormat;
-            number.Counter = counter;
-            number.Digits = sv.VoucherDigits;
-            number.SeparatorFirst = sv.VoucherSepFirst;
-            number.SeparatorLast = sv.VoucherSepLast;
-            number.Year = sv.YearNum;
-            number.Sign = (string)Scalar("SELECT VoucherSign FROM [dbo].[ContractFile] WHERE Id = @Id", "@Id", row.ContractFileId) ?? string.Empty;
-            row.VoucherNum = number.ToString();
-        }
-
         protected override string InsertSql
         {
             get
             {
-                return @"INSERT INTO [dbo].[Avatar] (TableType) VALUES (6);
-                    INSERT INTO [dbo].[Contract] (AvatarId, ContractFileId, OrdinalNumber, VoucherNum, VoucherDate, Name, Subject,
+                return @"INSERT INTO [dbo].[Contract] (AvatarId, ContractFileId, OrdinalNumber, VoucherNum, VoucherDate, Name, Subject,
                         PartnerId, DeadLine, ProcessStatus, ResponsibleUser, Note, ProjectId)
-                    VALUES (SCOPE_IDENTITY(), @ContractFileId, @OrdinalNumber, @VoucherNum, @VoucherDate, @Name, @Subject,
+                    VALUES (@AvatarId, @ContractFileId, @OrdinalNumber, @VoucherNum, @VoucherDate, @Name, @Subject,
                         @PartnerId, @DeadLine, @ProcessStatus, @ResponsibleUser, @Note, @ProjectId);
                     SELECT " + ContractColumns + " FROM [dbo].[Contract] WHERE Id = SCOPE_IDENTITY()";
             }
@@ -533,7 +502,7 @@ namespace Gardatra.Conto.ContractRegistry.ContractDialogDataSetTableAdapters
         public int Fill(ContractDialogDataSet.PartnerAddressDataTable dataTable, int ClientNoId, int PartnerId)
         {
             return FillTable(dataTable,
-                @"SELECT p.Id, p.Zip, p.City, p.Street,
+                @"SELECT p.Id, p.RealZip AS Zip, p.RealCity AS City, p.RealStreet AS Street,
                     (SELECT MIN(x.Value) FROM [dbo].[PartnerClientNo] x WHERE x.PartnerId = p.Id AND x.ClientNoId = @ClientNoId) AS ClientNo
                 FROM [dbo].[Partner] p WHERE p.Id = @PartnerId",
                 "@ClientNoId", ClientNoId, "@PartnerId", PartnerId);
@@ -687,7 +656,7 @@ namespace Gardatra.Conto.ContractRegistry.ContractDialogDataSetTableAdapters
         public int Fill(ContractDialogDataSet.ContractSmsDataTable dataTable, int AvatarId)
         {
             return FillTable(dataTable,
-                "SELECT Id, AvatarId, Address, Text, SendDate, Status FROM [dbo].[ContractSms] WHERE AvatarId = @AvatarId ORDER BY SendDate",
+                "SELECT Id, AvatarId, Address, Text, SendDate, Status FROM [dbo].[Sms] WHERE AvatarId = @AvatarId ORDER BY SendDate",
                 "@AvatarId", AvatarId);
         }
     }
@@ -709,7 +678,7 @@ namespace Gardatra.Conto.ContractRegistry.ContractDialogDataSetTableAdapters
         {
             return FillTable(dataTable,
                 @"SELECT Id, 0 AS PackageTypeId, 'SMS' AS PackageType, SendDate AS [Date], Address, ISNULL(Text, '') AS Text
-                FROM [dbo].[ContractSms] WHERE AvatarId = @AvatarId AND (@Status = -2 OR Status = @Status)
+                FROM [dbo].[Sms] WHERE AvatarId = @AvatarId AND (@Status = -2 OR Status = @Status)
                 UNION ALL
                 SELECT Id, 1 AS PackageTypeId, 'E-mail' AS PackageType, SendDate AS [Date], Address, ISNULL(Body, '') AS Text
                 FROM [dbo].[Email] WHERE AvatarId = @AvatarId AND (@Status = -2 OR Status = @Status)
