@@ -271,6 +271,7 @@ namespace Gardatra.Conto.ContractRegistry {
             this.Browser.TabIndex = 7;
             this.Browser.TopCount = 100;
             this.Browser.RecInsertCommand += new System.EventHandler(this.Browser_RecInsertCommand);
+            this.Browser.RecInsertMultiCommand += new System.EventHandler(this.Browser_RecInsertMultiCommand);
             this.Browser.RecOpenCommand += new System.EventHandler(this.Browser_RecOpenCommand);
             this.Browser.RecDeleteCommand += new System.EventHandler(this.Browser_RecDeleteCommand);
             this.Browser.RecRefreshCommand += new System.EventHandler(this.Browser_RecRefreshCommand);
@@ -526,6 +527,7 @@ namespace Gardatra.Conto.ContractRegistry {
             this.Name = "ContarctBrowser";
             this.Text = "Szerződések";
             this.Load += new System.EventHandler(this.ContarctBrowser_Load);
+            this.formManager.FormChangeLog += new System.EventHandler(this.formManager_FormChangeLog);
             this.FunctionPanel.ResumeLayout(false);
             this.DataPanel.ResumeLayout(false);
             this.ButtonsPanel.ResumeLayout(false);

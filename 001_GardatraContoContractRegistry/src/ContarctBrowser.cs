@@ -149,7 +149,7 @@ namespace Gardatra.Conto.ContractRegistry {
                             Browser.CurrentTopCount,
                             contractFileId,
                             partnerId,
-                            subjectControl,
+                            identifierControl,
                             subjectControl,
                             valueOfProcessStatusIsArchive);
 
@@ -200,7 +200,7 @@ namespace Gardatra.Conto.ContractRegistry {
 
                     // A null dialog timestamp is treated as the record being gone. The list is
                     // reloaded, the selection is cleared and the dialog is never shown.
-                    if (dlg.TimeStamp == null) {
+                    if (dlg.TimeStamp.IsNull) {
                         Browser.SuspendLayout();
                         Refill();
                         ContractId = 0;

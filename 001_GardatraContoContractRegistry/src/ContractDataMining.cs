@@ -142,6 +142,12 @@ namespace Gardatra.Conto.ContractRegistry
 			// status until the user picks one.
 			this.ProcessStatusCombo.SelectedIndex = -1;
 
+			// The key word filter lists the key words (the same list as the contract card's), none picked.
+			ContractDialogDataSet.KeyWordDataTable keyWords = new ContractDialogDataSet.KeyWordDataTable();
+			new ContractDialogDataSetTableAdapters.KeyWordTableAdapter().Fill(keyWords);
+			this.KeywordCombo.DataSource = keyWords;
+			this.KeywordCombo.SelectedIndex = -1;
+
 
 
 			this.contractFileTableAdapter.Fill(this.contractDataMiningDataSet.ContractFile);
@@ -800,7 +806,7 @@ namespace Gardatra.Conto.ContractRegistry
             // 
             this.KeywordCombo.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend;
             this.KeywordCombo.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems;
-            this.KeywordCombo.DisplayMember = "Id";
+            this.KeywordCombo.DisplayMember = "Name";
             this.KeywordCombo.FormattingEnabled = true;
             this.KeywordCombo.Location = new System.Drawing.Point(385, 92);
             this.KeywordCombo.Name = "KeywordCombo";

@@ -4,6 +4,8 @@ using Gardatra.Custom;
 
 namespace Gardatra.Conto.ContractRegistry {
     public partial class ShowContractRelationBrowser : Gardatra.Base.BrowserBase {
+        private SettingsValue sv = new SettingsValue();
+
         public ShowContractRelationBrowser() {
             InitializeComponent();
             SetConnection();
@@ -60,6 +62,8 @@ namespace Gardatra.Conto.ContractRegistry {
         private void ContractBrowser_RecOpenCommand(object sender, EventArgs e) {
             var dia = new ContractDialog((int)ContractBrowser.CurrentRow.Cells[contractIdColumn.Index].Value);
             dia.ContractFileId = (int)ContractBrowser.CurrentRow.Cells[contractFileIdColumn.Index].Value;
+            sv.Load();
+            dia.ArchiveDb = sv.ArchiveDb;
             dia.SafeShowDialog();
         }
         
@@ -70,9 +74,11 @@ namespace Gardatra.Conto.ContractRegistry {
 
         private void RelationContractBrowser_RecOpenCommand(object sender, EventArgs e) {
             // Opens the related contract by its RelationId, not the selected contract's id,
-            // together with that row's own file id.
+            // together with that row's own file id and the archive database of the settings.
             var dia = new ContractDialog((int)RealtionBrowser.CurrentRow.Cells[relationIdColumn.Index].Value);
             dia.ContractFileId = (int)RealtionBrowser.CurrentRow.Cells[relationContractFileIdColumn.Index].Value;
+            sv.Load();
+            dia.ArchiveDb = sv.ArchiveDb;
             dia.SafeShowDialog();
         }
     }
