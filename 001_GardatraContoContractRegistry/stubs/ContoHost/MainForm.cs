@@ -1,0 +1,44 @@
+// Host start standing in for the Gardatra Conto program: the main window. Its menu opens each form of the module
+// that the host opens; browsers open as MDI children, dialogs modal.
+using System;
+using System.Windows.Forms;
+
+namespace Gardatra.Conto.Host
+{
+    internal class MainForm : Form
+    {
+        private readonly ToolStripMenuItem mModuleMenu;
+
+        public MainForm()
+        {
+            Text = "Gardatra Conto - " + Gardatra.Conto.Login.ContoUser.FullName;
+            IsMdiContainer = true;
+            WindowState = FormWindowState.Maximized;
+            MenuStrip menu = new MenuStrip();
+            mModuleMenu = new ToolStripMenuItem("Szerződés nyilvántartás");
+            menu.Items.Add(mModuleMenu);
+            menu.Items.Add(new ToolStripMenuItem("Kilépés", null, delegate { Close(); }));
+            MainMenuStrip = menu;
+            Controls.Add(menu);
+        }
+
+        /// <summary>A menu entry that shows the form made by create: modeless inside the window, or modal.</summary>
+        private void AddEntry(string text, Func<Form> create, bool modal)
+        {
+            mModuleMenu.DropDownItems.Add(new ToolStripMenuItem(text, null, delegate
+            {
+                Form form = create();
+                if (modal)
+                {
+                    using (form)
+                        form.ShowDialog(this);
+                }
+                else
+                {
+                    form.MdiParent = this;
+                    form.Show();
+                }
+            }));
+        }
+    }
+}
