@@ -249,7 +249,7 @@ namespace Gardatra.Conto.ContractRegistry
             this.contractDialogDataSet.DataSetName = "ContractDialogDataSet";
             this.contractDialogDataSet.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema;
             // 
-            // binding sources: the contract, its saved children through the contract's relations, the lookups
+            // binding sources: the contract and the lookups (the contract's children are bound at the end)
             // 
             this.contractBindingSource.DataMember = "Contract";
             this.contractBindingSource.DataSource = this.contractDialogDataSet;
@@ -259,14 +259,6 @@ namespace Gardatra.Conto.ContractRegistry
             this.partnerAddressBindingSource.DataSource = this.contractDialogDataSet;
             this.keyWordBindingSource.DataMember = "KeyWord";
             this.keyWordBindingSource.DataSource = this.contractDialogDataSet;
-            this.contractKeyWordBindingSource.DataMember = "FK_Contract_ContractKeyWord";
-            this.contractKeyWordBindingSource.DataSource = this.contractBindingSource;
-            this.contractUsersBindingSource.DataMember = "FK_Contract_ContractUsers";
-            this.contractUsersBindingSource.DataSource = this.contractBindingSource;
-            this.contractLicensingBindingSource.DataMember = "FK_Contract_ContractLicensing";
-            this.contractLicensingBindingSource.DataSource = this.contractBindingSource;
-            this.contractContactBindingSource.DataMember = "FK_Contract_ContractContact";
-            this.contractContactBindingSource.DataSource = this.contractBindingSource;
             this.contoUserBindingSource.DataMember = "ContoUser";
             this.contoUserBindingSource.DataSource = this.contractDialogDataSet;
             this.contoUserBindingSource1.DataMember = "ContoUser";
@@ -608,6 +600,7 @@ namespace Gardatra.Conto.ContractRegistry
             this.UsersToolStrip.Dock = System.Windows.Forms.DockStyle.Fill;
             this.UsersToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden;
             this.UsersToolStrip.Name = "UsersToolStrip";
+            this.UsersGrid.AllowUserToAddRows = false;
             this.UsersGrid.AutoGenerateColumns = false;
             this.UsersGrid.Columns.AddRange(new System.Windows.Forms.DataGridViewColumn[] {
             this.userIdColumn2,
@@ -657,6 +650,7 @@ namespace Gardatra.Conto.ContractRegistry
             this.dataGridToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden;
             this.dataGridToolStrip.Name = "dataGridToolStrip";
             this.dataGridToolStrip.ItemClicked += new System.Windows.Forms.ToolStripItemClickedEventHandler(this.dataGridToolStrip_ItemClicked);
+            this.KeywordGrid.AllowUserToAddRows = false;
             this.KeywordGrid.AutoGenerateColumns = false;
             this.KeywordGrid.Columns.AddRange(new System.Windows.Forms.DataGridViewColumn[] {
             this.keyWordIdColumn,
@@ -694,6 +688,7 @@ namespace Gardatra.Conto.ContractRegistry
             this.licencingToolStrip.Dock = System.Windows.Forms.DockStyle.Fill;
             this.licencingToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden;
             this.licencingToolStrip.Name = "licencingToolStrip";
+            this.LicencingGrid.AllowUserToAddRows = false;
             this.LicencingGrid.AutoGenerateColumns = false;
             this.LicencingGrid.Columns.AddRange(new System.Windows.Forms.DataGridViewColumn[] {
             this.userIdColumn1,
@@ -998,6 +993,7 @@ namespace Gardatra.Conto.ContractRegistry
             this.ContactToolStrip.Dock = System.Windows.Forms.DockStyle.Fill;
             this.ContactToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden;
             this.ContactToolStrip.Name = "ContactToolStrip";
+            this.ContactGrid.AllowUserToAddRows = false;
             this.ContactGrid.AutoGenerateColumns = false;
             this.ContactGrid.Columns.AddRange(new System.Windows.Forms.DataGridViewColumn[] {
             this.contactIdDataGridViewTextBoxColumn,
@@ -1286,6 +1282,24 @@ namespace Gardatra.Conto.ContractRegistry
             this.DataPanel.ResumeLayout(false);
             this.FunctionPanel.ResumeLayout(false);
             this.ResumeLayout(false);
+            // 
+            // The child rows saved with the contract are bound through the contract's relations once the
+            // contract's binding source is initialized (Mono's BindingSource drops a relation member it cannot
+            // resolve yet), and rebound when the contract row arrives, which Mono's BindingSource does not follow.
+            // 
+            this.contractKeyWordBindingSource.DataMember = "FK_Contract_ContractKeyWord";
+            this.contractKeyWordBindingSource.DataSource = this.contractBindingSource;
+            this.contractUsersBindingSource.DataMember = "FK_Contract_ContractUsers";
+            this.contractUsersBindingSource.DataSource = this.contractBindingSource;
+            this.contractLicensingBindingSource.DataMember = "FK_Contract_ContractLicensing";
+            this.contractLicensingBindingSource.DataSource = this.contractBindingSource;
+            this.contractContactBindingSource.DataMember = "FK_Contract_ContractContact";
+            this.contractContactBindingSource.DataSource = this.contractBindingSource;
+            this.contractBindingSource.ListChanged += delegate (object sender, System.ComponentModel.ListChangedEventArgs e)
+            {
+                if (e.ListChangedType == System.ComponentModel.ListChangedType.ItemAdded)
+                    this.contractBindingSource.ResetBindings(false);
+            };
         }
     }
 }
