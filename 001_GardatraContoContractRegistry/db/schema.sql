@@ -10,7 +10,7 @@
 --
 -- Values the database assigns (read back by the adapters' "SELECT ... WHERE Id = SCOPE_IDENTITY()"):
 --   * Avatar: inserting a Contract, ContractFile or Product whose AvatarId is NULL (or 0) creates an Avatar row
---     (TableType 6 contract, 7 contract file, 8 product) and stores its Id in AvatarId (BEFORE INSERT triggers).
+--     (TableType 6 contract, 8301 contract file (Locals.TableType.CONTRACT_FILE), 8 product) and stores its Id in AvatarId (BEFORE INSERT triggers).
 --     Deleting the Avatar deletes the owner row and everything hanging on it (ON DELETE CASCADE).
 --   * Contract.OrdinalNumber: when inserted as NULL or 0, ContractFile.CurrentCounter of the contract's file is
 --     raised by one and becomes the OrdinalNumber.
@@ -690,7 +690,7 @@ END //
 CREATE TRIGGER ContractFile_BeforeInsert BEFORE INSERT ON ContractFile FOR EACH ROW
 BEGIN
     IF NEW.AvatarId IS NULL OR NEW.AvatarId = 0 THEN
-        INSERT INTO Avatar (TableType) VALUES (7);
+        INSERT INTO Avatar (TableType) VALUES (8301);
         SET NEW.AvatarId = LAST_INSERT_ID();
     END IF;
 END //
