@@ -20,6 +20,7 @@ namespace Gardatra.Conto.Host
             menu.Items.Add(new ToolStripMenuItem("Kilépés", null, delegate { Close(); }));
             MainMenuStrip = menu;
             Controls.Add(menu);
+            AddEntry("Számla generálás", delegate { return new Gardatra.Conto.ContractRegistry.InvoiceGeneratingBrowser(); }, false);
         }
 
         /// <summary>A menu entry that shows the form made by create: modeless inside the window, or modal.</summary>
