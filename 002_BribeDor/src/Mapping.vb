@@ -173,7 +173,7 @@ Imports System.Windows.Forms
 
     End Sub
 
-    Public Sub MoveUpMapItem(pList As ListView)
+    Public Sub MoveDownMapItem(pList As ListView) ' moves the item to index + 1
         Dim SelectedIndex As Integer = pList.SelectedIndices(0)
         If SelectedIndex >= pList.Items.Count - 1 Then Exit Sub
 
@@ -186,7 +186,7 @@ Imports System.Windows.Forms
         pList.Items.Insert(SelectedIndex + 1, Item)
     End Sub
 
-    Public Sub MoveDownMapItem(pList As ListView)
+    Public Sub MoveUpMapItem(pList As ListView) ' moves the item to index - 1
         Dim SelectedIndex As Integer = pList.SelectedIndices(0)
         If SelectedIndex = 0 Then Exit Sub
 

@@ -275,6 +275,8 @@ Public NotInheritable Class BMP
                 lImageComponent = Bitmap.FromStream(lMemoryStream)
 
                 Original = CType(lImageComponent, Bitmap)
+                ' libgdiplus (Mono) reloads the BMP with 0 DPI, which would make lVFactor NaN below.
+                If Original.HorizontalResolution <= 0 OrElse Original.VerticalResolution <= 0 Then Original.SetResolution(96, 96)
 
             Else
 
@@ -484,8 +486,9 @@ Public NotInheritable Class BMP
             lRectangle = New Rectangle(pX0, pY0, pWidth, pHeight)
 
             Dim lDestination As Bitmap = New Bitmap(lRectangle.Width, lRectangle.Height)
-            ' Using the source resolution keeps the region copy pixel-for-pixel.
-            lDestination.SetResolution(pBitmap.HorizontalResolution, pBitmap.VerticalResolution)
+            ' Using the source resolution keeps the region copy pixel-for-pixel. libgdiplus (Mono)
+            ' gives bitmaps made in memory 0 DPI, which SetResolution rejects; both then stay at 0.
+            If pBitmap.HorizontalResolution > 0 AndAlso pBitmap.VerticalResolution > 0 Then lDestination.SetResolution(pBitmap.HorizontalResolution, pBitmap.VerticalResolution)
 
             Dim g As Graphics = Graphics.FromImage(lDestination)
 

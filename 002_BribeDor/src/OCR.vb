@@ -81,7 +81,7 @@ Public NotInheritable Class OCR
     Private m_SetLowerCase As String = c.abo
     Private m_SetNumeric As String = c.abq
     Private m_SetSpecial As String = c.abs
-    Private m_NetworkExtension As String = "eng"
+    Private m_NetworkExtension As String = "ocrb" ' BPN loads only .ocrb files
     Private m_UpperCaseNetwork As String = ""
     Private m_LowerCaseNetwork As String = ""
     Private m_NumericNetwork As String = ""

@@ -8,15 +8,19 @@ Public Class Utilities
     Private Shared mRandom As New Random
 
     ''' <summary>
-    ''' A random value from pMinimum up to pMaximum. With pThousandths the bounds are read in
-    ''' thousandths, so (0, 500, True) gives a starting weight from 0 to 0.5.
+    ''' A random value from pMinimum up to pMaximum. With pSignedThousandths the bounds are read
+    ''' in thousandths and the sign is random, so (0, 500, True) gives a link weight from -0.5 to
+    ''' 0.5, small enough to leave the sigmoid unsaturated.
     ''' </summary>
-    Public Shared Function GetRandomDouble(ByVal pMinimum As Double, ByVal pMaximum As Double, ByVal pThousandths As Boolean) As Double
+    Public Shared Function GetRandomDouble(ByVal pMinimum As Double, ByVal pMaximum As Double, ByVal pSignedThousandths As Boolean) As Double
         Dim lValue As Double
         SyncLock mRandom
             lValue = pMinimum + (pMaximum - pMinimum) * mRandom.NextDouble
+            If pSignedThousandths Then
+                lValue = lValue / 1000
+                If mRandom.Next(2) = 0 Then lValue = -lValue
+            End If
         End SyncLock
-        If pThousandths Then lValue = lValue / 1000
         Return lValue
     End Function
 

@@ -6,29 +6,6 @@ Imports Xunit
 ''' </summary>
 Public Class SegmentTests
 
-    Friend Shared ReadOnly Property Z As Integer
-        Get
-            Return Now.Day * Now.Month
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Segment on the settings SetDefaults gives OCR (brightness 7 is passed on as 0.7).
-    ''' </summary>
-    Friend Shared Function NewSegment(ByVal pBitmap As Bitmap) As Segment
-        Dim lSegment As New Segment(Z)
-        lSegment.SegmentBitmap = pBitmap
-        lSegment.MaximumCharacters = 5000
-        lSegment.MaximumSize = 10000
-        lSegment.MinimumSize = 2
-        lSegment.MaximumWidth = 150
-        lSegment.MinimumWidth = 1
-        lSegment.MaximumHeight = 150
-        lSegment.MinimumHeight = 1
-        lSegment.MinimumSpace = 4
-        lSegment.Brightness = 0.7
-        Return lSegment
-    End Function
 
     <Fact>
     Public Sub RenderedTextSegmentsIntoCharactersRowAndWords()
