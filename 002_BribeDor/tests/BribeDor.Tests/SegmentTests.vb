@@ -6,7 +6,6 @@ Imports Xunit
 ''' </summary>
 Public Class SegmentTests
 
-
     <Fact>
     Public Sub RenderedTextSegmentsIntoCharactersRowAndWords()
         Dim lBitmap As Bitmap = New BMP(Z).TextToImage("HELLO 123", "DejaVu Sans", 24)
