@@ -410,6 +410,7 @@ namespace Gardatra.Conto.ContractRegistry
       this.ClientNoCombo.Size = new System.Drawing.Size(169, 21);
       this.ClientNoCombo.TabIndex = 110;
       this.ClientNoCombo.ValueMember = "Id";
+      this.ClientNoCombo.DataBindings.Add(new System.Windows.Forms.Binding("SelectedValue", this.contarctRegistrySettingsBindingSource, "ClientNoId", true));
       // 
       // clientNoBindingSource
       // 

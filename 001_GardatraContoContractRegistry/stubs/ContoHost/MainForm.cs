@@ -18,6 +18,7 @@ namespace Gardatra.Conto.Host
             mModuleMenu = new ToolStripMenuItem("Szerződés nyilvántartás");
             menu.Items.Add(mModuleMenu);
             menu.Items.Add(new ToolStripMenuItem("Kilépés", null, delegate { Close(); }));
+            AddEntry("Program paraméterek", () => new Gardatra.Conto.ContractRegistry.Settings(), true);
             MainMenuStrip = menu;
             Controls.Add(menu);
         }

@@ -17,9 +17,10 @@ namespace Gardatra.Util
             CounterSignYear = 4
         }
 
+        /// <summary>A combo item; Id is the int that the settings column stores, so a bound combo finds it.</summary>
         public class FormatName
         {
-            public Formats Id { get; set; }
+            public int Id { get; set; }
             public string Name { get; set; }
         }
 
@@ -32,10 +33,10 @@ namespace Gardatra.Util
             get
             {
                 List<FormatName> names = new List<FormatName>();
-                names.Add(new FormatName { Id = Formats.SignCounterYear, Name = "Előtag, sorszám, év" });
-                names.Add(new FormatName { Id = Formats.YearSignCounter, Name = "Év, előtag, sorszám" });
-                names.Add(new FormatName { Id = Formats.SignYearCounter, Name = "Előtag, év, sorszám" });
-                names.Add(new FormatName { Id = Formats.CounterSignYear, Name = "Sorszám, előtag, év" });
+                names.Add(new FormatName { Id = (int)Formats.SignCounterYear, Name = "Előtag, sorszám, év" });
+                names.Add(new FormatName { Id = (int)Formats.YearSignCounter, Name = "Év, előtag, sorszám" });
+                names.Add(new FormatName { Id = (int)Formats.SignYearCounter, Name = "Előtag, év, sorszám" });
+                names.Add(new FormatName { Id = (int)Formats.CounterSignYear, Name = "Sorszám, előtag, év" });
                 return new BindingSource(names, null);
             }
         }

@@ -1,0 +1,202 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Reflection;
+using System.Windows.Forms;
+using Gardatra.Base;
+using Gardatra.Custom;
+using MySqlConnector;
+using Xunit;
+
+namespace Gardatra.Conto.ContractRegistry.Tests
+{
+    /// <summary>The module settings (job J15): the Settings form saves on OK, SettingsValue reads back.</summary>
+    public class SettingsTests : IDisposable
+    {
+        private readonly List<string> mMessages = new List<string>();
+        private readonly DataTable mSavedSetting = Query("SELECT * FROM ContractSetting");
+        private readonly string mSavedParam = Convert.ToString(Value("SELECT Value FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'"));
+
+        public SettingsTests()
+        {
+            CMessageBox.Handler = delegate (CMessageBox.Message m) { mMessages.Add(m.ToString()); return DialogResult.Yes; };
+        }
+
+        public void Dispose()
+        {
+            CMessageBox.Handler = null;
+            DataRow s = mSavedSetting.Rows[0];
+            Execute("UPDATE ContractSetting SET VoucherFormat = @F, VoucherDigits = @D, VoucherSepFirst = @SF, VoucherSepLast = @SL, "
+                + "YearNum = @Y, ClientNoId = @C WHERE Id = @Id", "@F", s["VoucherFormat"], "@D", s["VoucherDigits"],
+                "@SF", s["VoucherSepFirst"], "@SL", s["VoucherSepLast"], "@Y", s["YearNum"], "@C", s["ClientNoId"], "@Id", s["Id"]);
+            Execute("DELETE FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'");
+            if (mSavedParam.Length > 0)
+                Execute("INSERT INTO PluginParam (Id, Value) VALUES ('b7249edb-332b-4b15-b823-81c11b4b6950', @V)", "@V", mSavedParam);
+        }
+
+        [Fact]
+        public void SettingsSavedOnOkComeBackThroughSettingsValue()
+        {
+            using (Settings form = Open())
+            {
+                Assert.False(Get<GroupBox>(form, "archiveGroupBox").Enabled);
+                Edit(Get<ComboBox>(form, "voucherFormatCombo"), c => c.SelectedValue = (int)Gardatra.Util.VoucherNumber.Formats.SignYearCounter);
+                Edit(Get<IntegerEdit>(form, "voucherDigitsEdit"), c => c.Value = 5);
+                Edit(Get<TextEdit>(form, "voucherFirstSepTextEdit"), c => c.Value = "-");
+                Edit(Get<TextEdit>(form, "voucherLastSepTextEdit"), c => c.Value = "/");
+                Edit(Get<IntegerEdit>(form, "YearNumIntegerEdit"), c => c.Value = 2024);
+                Edit(Get<ComboBox>(form, "ClientNoCombo"), c => c.SelectedValue = 2);
+                Edit(Get<CheckBox>(form, "isMustDefaultAttachementCheckBox"), c => c.Checked = true);
+                Assert.Equal("XXX-2024/00000", Get<TextEdit>(form, "voucherSablonTextEdit").Text);
+                PressOk(form);
+            }
+            SettingsValue sv = new SettingsValue();
+            sv.Load();
+            Assert.Empty(mMessages);
+            Assert.Equal(3, sv.VoucherFormat);
+            Assert.Equal(5, sv.VoucherDigits);
+            Assert.Equal("-", sv.VoucherSepFirst);
+            Assert.Equal("/", sv.VoucherSepLast);
+            Assert.Equal(2024, sv.YearNum);
+            Assert.Equal(2, sv.ClientNoId);
+            Assert.True(sv.IsMustDefaultAttachement);
+            using (Settings again = Open())
+                Assert.Equal(3, Get<ComboBox>(again, "voucherFormatCombo").SelectedValue);
+        }
+
+        [Fact]
+        public void CancelLeavesTheStoredSettings()
+        {
+            using (Settings form = Open())
+            {
+                Edit(Get<IntegerEdit>(form, "YearNumIntegerEdit"), c => c.Value = 1999);
+                Get<Button>(form, "CancelBtn").PerformClick();
+                Assert.Equal(mSavedSetting.Rows[0]["YearNum"], Field<SettingsDataSet>(form, "settingsDataSet").ContractSetting.Rows[0]["YearNum"]);
+            }
+            Assert.Equal(mSavedSetting.Rows[0]["YearNum"], Value("SELECT YearNum FROM ContractSetting ORDER BY Id LIMIT 1"));
+        }
+
+        [Fact]
+        public void PluginParamXmlKeepsSignatureAndArchiveDbForTheNextOpen()
+        {
+            byte[] image = { 1, 2, 3, 250 };
+            using (Settings form = Open())
+            {
+                SettingsParamDataSet.ContractSettingMoreRow more = Field<SettingsParamDataSet.ContractSettingMoreRow>(form, "mRow");
+                more.SignatureImage = image;
+                more.ArchiveDb = "cr_archive";
+                PressOk(form);
+            }
+            Assert.Contains("xs:schema", Convert.ToString(Value("SELECT Value FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'")));
+            SettingsValue sv = new SettingsValue();
+            sv.Load();
+            Assert.Equal(image, sv.SignatureImage);
+            Assert.Equal("cr_archive", sv.ArchiveDb);
+            using (Settings again = Open())
+                Assert.Equal("cr_archive", Get<TextBox>(again, "archiveDbTextBox").Text);
+        }
+
+        [Fact]
+        public void NewUserRightAndItsChannelAreStoredTogetherAndDeletedTogether()
+        {
+            int rightId;
+            using (Settings form = Open())
+            {
+                SettingsDataSet ds = Field<SettingsDataSet>(form, "settingsDataSet");
+                DataRow right = ds.ContractUserRight.NewRow();
+                right["UserId"] = 2;
+                right["RightTypeId"] = 1;
+                ds.ContractUserRight.Rows.Add(right);
+                DataRow channel = ds.ContractUserChannel.NewRow();
+                channel["ContractUserRightId"] = right["Id"];
+                channel["ChannelId"] = 1;
+                channel["Value"] = "+36 30 123 4567";
+                ds.ContractUserChannel.Rows.Add(channel);
+                PressOk(form);
+                rightId = (int)right["Id"];
+            }
+            Assert.True(rightId > 0);
+            Assert.Equal("+36 30 123 4567", Value("SELECT Value FROM ContractUserChannel WHERE ContractUserRightId = @Id AND ChannelId = 1", "@Id", rightId));
+            using (Settings form = Open())
+            {
+                SettingsDataSet ds = Field<SettingsDataSet>(form, "settingsDataSet");
+                foreach (DataRow channel in ds.ContractUserChannel.Select("ContractUserRightId = " + rightId))
+                    channel.Delete();
+                ds.ContractUserRight.Select("Id = " + rightId)[0].Delete();
+                PressOk(form);
+            }
+            Assert.Equal(0L, Value("SELECT COUNT(*) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
+            Assert.Equal(0L, Value("SELECT COUNT(*) FROM ContractUserChannel WHERE ContractUserRightId = @Id", "@Id", rightId));
+            Assert.Empty(mMessages);
+        }
+
+        private static Settings Open()
+        {
+            Settings form = new Settings();
+            form.Show();
+            Application.DoEvents();
+            return form;
+        }
+
+        private static void PressOk(Settings form)
+        {
+            Button ok = Get<Button>(form, "OkBtn");
+            ok.Focus();
+            ok.PerformClick();
+            Assert.Equal(DialogResult.OK, form.DialogResult);
+        }
+
+        /// <summary>Changes a control as the user would: it gets the focus; leaving it (validation) writes its binding.</summary>
+        private static void Edit<T>(T control, Action<T> change) where T : Control
+        {
+            control.Focus();
+            change(control);
+        }
+
+        private static T Get<T>(Form form, string name) where T : Control
+        {
+            return (T)form.Controls.Find(name, true)[0];
+        }
+
+        private static T Field<T>(object owner, string name)
+        {
+            return (T)owner.GetType().GetField(name, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(owner);
+        }
+
+        private static MySqlConnection Connect()
+        {
+            MySqlConnection cn = new MySqlConnection(Environment.GetEnvironmentVariable("CR_CONNECTION_STRING"));
+            cn.Open();
+            return cn;
+        }
+
+        private static MySqlCommand Command(MySqlConnection cn, string sql, object[] nameValues)
+        {
+            MySqlCommand cmd = new MySqlCommand(sql, cn);
+            for (int i = 0; i < nameValues.Length; i += 2)
+                cmd.Parameters.AddWithValue((string)nameValues[i], nameValues[i + 1]);
+            return cmd;
+        }
+
+        private static object Value(string sql, params object[] nameValues)
+        {
+            using (MySqlConnection cn = Connect())
+                return Command(cn, sql, nameValues).ExecuteScalar();
+        }
+
+        private static void Execute(string sql, params object[] nameValues)
+        {
+            using (MySqlConnection cn = Connect())
+                Command(cn, sql, nameValues).ExecuteNonQuery();
+        }
+
+        private static DataTable Query(string sql)
+        {
+            DataTable table = new DataTable();
+            using (MySqlConnection cn = Connect())
+            using (MySqlDataReader reader = Command(cn, sql, new object[0]).ExecuteReader())
+                table.Load(reader);
+            return table;
+        }
+    }
+}
