@@ -22,6 +22,12 @@ namespace Gardatra.Conto.Host
             MainMenuStrip = menu;
             Controls.Add(menu);
             AddEntry("Számla generálás", delegate { return new Gardatra.Conto.ContractRegistry.InvoiceGeneratingBrowser(); }, false);
+            AddEntry("Előkészített szerződések", delegate { return new Gardatra.Conto.ContractRegistry.ContarctBrowser(0); }, false);
+            AddEntry("Hatályos (élő) szerződések", delegate { return new Gardatra.Conto.ContractRegistry.ContarctBrowser(2); }, false);
+            AddEntry("Lezárt szerződések", delegate { return new Gardatra.Conto.ContractRegistry.ContarctBrowser(5); }, false);
+            AddEntry("Szerződés engedélyezés", delegate { return new Gardatra.Conto.ContractRegistry.ContractPassing(); }, false);
+            AddEntry("Adatbányászat szerződésekben", delegate { return new Gardatra.Conto.ContractRegistry.ContractDataMining(); }, false);
+            AddEntry("Szerződés kapcsolatok", delegate { return new Gardatra.Conto.ContractRegistry.ShowContractRelationBrowser(); }, false);
         }
 
         /// <summary>A menu entry that shows the form made by create: modeless inside the window, or modal.</summary>
