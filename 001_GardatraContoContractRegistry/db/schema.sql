@@ -94,7 +94,8 @@ CREATE TABLE SystemProfile (
     Value VARCHAR(200) NULL
 );
 
--- Tax years. TaxYear stand-in (Load(date): StartDate <= date <= EndDate); ContractFileFormDataSet TaxYear.
+-- Tax years (EndDate is the last day at midnight). TaxYear stand-in (Load(date): StartDate <= date <= EndDate);
+-- ContractFileFormDataSet TaxYear.
 CREATE TABLE TaxYear (
     Id INT AUTO_INCREMENT PRIMARY KEY,
     Name VARCHAR(50) NOT NULL,
@@ -738,8 +739,8 @@ INSERT INTO Payment (Id, Name, Prompt) VALUES
     (2, 'Készpénz', 0);
 
 INSERT INTO TaxYear (Id, Name, StartDate, EndDate) VALUES
-    (1, CAST(YEAR(CURDATE()) AS CHAR), MAKEDATE(YEAR(CURDATE()), 1), MAKEDATE(YEAR(CURDATE()) + 1, 1) - INTERVAL 1 SECOND),
-    (2, CAST(YEAR(CURDATE()) + 1 AS CHAR), MAKEDATE(YEAR(CURDATE()) + 1, 1), MAKEDATE(YEAR(CURDATE()) + 2, 1) - INTERVAL 1 SECOND);
+    (1, CAST(YEAR(CURDATE()) AS CHAR), MAKEDATE(YEAR(CURDATE()), 1), MAKEDATE(YEAR(CURDATE()) + 1, 1) - INTERVAL 1 DAY),
+    (2, CAST(YEAR(CURDATE()) + 1 AS CHAR), MAKEDATE(YEAR(CURDATE()) + 1, 1), MAKEDATE(YEAR(CURDATE()) + 2, 1) - INTERVAL 1 DAY);
 
 INSERT INTO InvoiceFile (Id, Name, TaxYearId, VoucherSign, CurrentCounter, DomesticTaxTypeId, RoundItem, RoundVat, RoundTotal) VALUES
     (1, CONCAT('Szerződéses számlák ', YEAR(CURDATE())), 1, 'SZA', 0, NULL, 0, 0, 1),

@@ -89,6 +89,7 @@ namespace Gardatra.Conto.ContractRegistry
             // formManager
             // 
             this.formManager.FormRefresh += new System.EventHandler(this.Browser_RecRefreshCommand);
+            this.formManager.FormChangeLog += new System.EventHandler(this.formManager_FormChangeLog);
             // 
             // FilterPanel
             // 
