@@ -148,6 +148,7 @@ namespace Gardatra.Conto.ContractRegistry.Report
 
                     // Selektiert den hinzugefuegten bzw. editierten Datensatz.
                     SetPrimaryKey();
+                    iResult = RecResults.Ok;
                 }
                 else
                 {
