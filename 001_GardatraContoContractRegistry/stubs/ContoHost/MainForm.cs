@@ -18,8 +18,10 @@ namespace Gardatra.Conto.Host
             mModuleMenu = new ToolStripMenuItem("Szerződés nyilvántartás");
             menu.Items.Add(mModuleMenu);
             menu.Items.Add(new ToolStripMenuItem("Kilépés", null, delegate { Close(); }));
+            AddEntry("Program paraméterek", () => new Gardatra.Conto.ContractRegistry.Settings(), true);
             MainMenuStrip = menu;
             Controls.Add(menu);
+            AddEntry("Számla generálás", delegate { return new Gardatra.Conto.ContractRegistry.InvoiceGeneratingBrowser(); }, false);
             AddEntry("Szerződés szövegek", () => new Gardatra.Conto.ContractRegistry.Report.ContractTextBrowser(), false);
         }
 
