@@ -9,8 +9,22 @@ using Xunit;
 namespace Gardatra.Conto.ContractRegistry.Tests
 {
     /// <summary>ContractInvoicingForm as the contract card opens it (J8): the set-up, its items and its due dates.</summary>
-    public class ContractInvoicingTests
+    public class ContractInvoicingTests : IDisposable
     {
+        private readonly List<int> mContracts = new List<int>();
+
+        public void Dispose()
+        {
+            CrTestKit.DeleteContracts(mContracts);
+        }
+
+        private int NewContract(string name)
+        {
+            int id = CrTestKit.NewContract(name);
+            mContracts.Add(id);
+            return id;
+        }
+
         private static List<DateTime> DueDates(int contractId)
         {
             return CrTestKit.Query("SELECT DueDate FROM ContractInvoicingEvent WHERE ContractId = @Id ORDER BY DueDate", "@Id", contractId)
@@ -21,7 +35,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             + "binds the parent list, so the item grid shows the header rows and OK adds an empty header row (see README)")]
         public void SavesSetUpWithPickedProductAndDueDatesToTaxYearEnd()
         {
-            int contractId = CrTestKit.NewContract("Havi karbantartás");
+            int contractId = NewContract("Havi karbantartás");
             var messages = CrTestKit.RunUi(delegate
             {
                 using (ContractInvoicingForm form = new ContractInvoicingForm(contractId, 1))
@@ -70,7 +84,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [InlineData(6, 2, 0, 12, 1)]
         public void StepsDueDatesByPeriodUpToLastInvoicing(int periodTypeId, int fulfilmentType, int stepDays, int stepMonths, int count)
         {
-            int contractId = CrTestKit.NewContract("Időszakos számlázás");
+            int contractId = NewContract("Időszakos számlázás");
             DateTime first = new DateTime(DateTime.Today.Year, 3, 1);
             DateTime last = new DateTime(DateTime.Today.Year, 9, 1);
             CrTestKit.Scalar("INSERT INTO ContractInvoicing (ContractId, InvoicePartnerId, InvoiceCurrencyId, FirstInvoicing, PeriodTypeId, "
@@ -98,7 +112,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void ResaveKeepsInvoicedDatesAndRebuildsTheRest()
         {
-            int contractId = CrTestKit.NewContract("Negyedéves bérlet");
+            int contractId = NewContract("Negyedéves bérlet");
             int year = DateTime.Today.Year;
             CrTestKit.Scalar("INSERT INTO ContractInvoicing (ContractId, InvoicePartnerId, InvoiceCurrencyId, FirstInvoicing, PeriodTypeId, "
                 + "RateTypeId, FulfilmentType, PaymentId) VALUES (@Id, 1, 'HUF', @First, 4, 4, 1, 1)", "@Id", contractId, "@First", new DateTime(year, 1, 15));

@@ -46,6 +46,16 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             }
         }
 
+        /// <summary>Deletes contracts made by a test (through their avatars, as the contract list does) and their invoices.</summary>
+        public static void DeleteContracts(IEnumerable<int> contractIds)
+        {
+            foreach (int id in contractIds)
+            {
+                Scalar("DELETE FROM Invoice WHERE Id IN (SELECT InvoiceId FROM ContractInvoicingEvent WHERE ContractId = @Id)", "@Id", id);
+                Scalar("DELETE FROM Avatar WHERE Id = (SELECT AvatarId FROM Contract WHERE Id = @Id)", "@Id", id);
+            }
+        }
+
         /// <summary>A draft contract in the seeded file 1 with the seeded partner 1 and user 1; returns its Id.</summary>
         public static int NewContract(string name)
         {
