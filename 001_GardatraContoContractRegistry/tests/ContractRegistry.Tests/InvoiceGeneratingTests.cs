@@ -39,6 +39,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         public void Dispose()
         {
             CMessageBox.Handler = null;
+            // The file's contracts go with their avatars, so tests that count contracts (Settings) see none left.
+            Scalar("DELETE FROM Avatar WHERE Id IN (SELECT AvatarId FROM Contract WHERE ContractFileId = @p0)", mFileId);
             mDb.Dispose();
         }
 
