@@ -529,6 +529,7 @@ namespace Gardatra.Conto.ContractRegistry
             // ButtonsPanel
             // 
             this.ButtonsPanel.Location = new System.Drawing.Point(179, 1);
+            this.formManager.FormChangeLog += new System.EventHandler(this.formManager_FormChangeLog);
             // 
             // FunctionSeparatorPanel
             // 

@@ -190,7 +190,7 @@ namespace Gardatra.Conto.ContractRegistry.ContractFileFormDataSetTableAdapters
 {
     /// <summary>
     /// One contract file. The database gives a new file its avatar (AvatarId, read back); the update leaves CurrentCounter alone, since
-    /// the contract inserts count it.
+    /// the contract inserts count it. An emptied prefix editor gives a null VoucherSign, stored as ''.
     /// </summary>
     public class ContractFileTableAdapter : TableAdapterBase
     {
@@ -208,7 +208,7 @@ namespace Gardatra.Conto.ContractRegistry.ContractFileFormDataSetTableAdapters
             {
                 return @"INSERT INTO [dbo].[ContractFile] (Name, CurrentCounter, VoucherSign, IsGeneratedVoucher, IsArchive,
                         ExtraDataCategoryId, FinalizedFileId, ArchiveFileId)
-                    VALUES (@Name, @CurrentCounter, @VoucherSign, @IsGeneratedVoucher, @IsArchive,
+                    VALUES (@Name, @CurrentCounter, ISNULL(@VoucherSign, ''), @IsGeneratedVoucher, @IsArchive,
                         @ExtraDataCategoryId, @FinalizedFileId, @ArchiveFileId);
                     " + SelectSql + " WHERE Id = SCOPE_IDENTITY()";
             }
@@ -218,7 +218,7 @@ namespace Gardatra.Conto.ContractRegistry.ContractFileFormDataSetTableAdapters
         {
             get
             {
-                return @"UPDATE [dbo].[ContractFile] SET Name = @Name, VoucherSign = @VoucherSign, IsGeneratedVoucher = @IsGeneratedVoucher,
+                return @"UPDATE [dbo].[ContractFile] SET Name = @Name, VoucherSign = ISNULL(@VoucherSign, ''), IsGeneratedVoucher = @IsGeneratedVoucher,
                         IsArchive = @IsArchive, ExtraDataCategoryId = @ExtraDataCategoryId, FinalizedFileId = @FinalizedFileId,
                         ArchiveFileId = @ArchiveFileId
                     WHERE Id = @Original_Id;

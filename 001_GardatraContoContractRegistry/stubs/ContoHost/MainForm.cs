@@ -20,6 +20,7 @@ namespace Gardatra.Conto.Host
             menu.Items.Add(new ToolStripMenuItem("Kilépés", null, delegate { Close(); }));
             MainMenuStrip = menu;
             Controls.Add(menu);
+            AddEntry("Szerződés állományok", delegate { return new Gardatra.Conto.ContractRegistry.ContractFileBrowser(); }, false);
         }
 
         /// <summary>A menu entry that shows the form made by create: modeless inside the window, or modal.</summary>
