@@ -73,30 +73,38 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void FileHoldingContractsIsNotDeletedAndKeepsItsNumbering()
         {
-            int fileId = Insert("INSERT INTO ContractFile (Name, VoucherSign, IsGeneratedVoucher, IsArchive) VALUES (@p, 'T', 1, 0)", "Teli állomány");
-            Insert("INSERT INTO Contract (ContractFileId, VoucherDate, Name, PartnerId, ResponsibleUser) VALUES (@p, NOW(), 'Szerződés', 1, 1)", fileId);
-            using (ContractFileBrowser browser = new ContractFileBrowser())
+            int fileId = Execute("INSERT INTO ContractFile (Name, VoucherSign, IsGeneratedVoucher, IsArchive) VALUES (@p, 'T', 1, 0)", "Teli állomány");
+            int contractId = Execute("INSERT INTO Contract (ContractFileId, VoucherDate, Name, PartnerId, ResponsibleUser) VALUES (@p, NOW(), 'Szerződés', 1, 1)", fileId);
+            try
             {
-                browser.Show();
-                CBrowserGrid grid = Field<CBrowserGrid>(browser, "Browser");
-                Select(grid, "Id", fileId);
-                grid.PerformDelete();
-                Assert.Equal("Ez az állomány már tartalmaz szerződéseket, nem törölhető.", mMessages[mMessages.Count - 1]);
-                Assert.NotNull(Row("SELECT Id FROM ContractFile WHERE Id = @p", fileId));
+                using (ContractFileBrowser browser = new ContractFileBrowser())
+                {
+                    browser.Show();
+                    CBrowserGrid grid = Field<CBrowserGrid>(browser, "Browser");
+                    Select(grid, "Id", fileId);
+                    grid.PerformDelete();
+                    Assert.Equal("Ez az állomány már tartalmaz szerződéseket, nem törölhető.", mMessages[mMessages.Count - 1]);
+                    Assert.NotNull(Row("SELECT Id FROM ContractFile WHERE Id = @p", fileId));
+                }
+                using (ContractFileForm form = new ContractFileForm(fileId))
+                {
+                    form.Show();
+                    Assert.False(Field<Control>(form, "VoucherSignEdit").Enabled);
+                    Assert.False(Field<Control>(form, "VoucherNumberingCheckBox").Enabled);
+                    Assert.False(Field<Control>(form, "ArchivedAssetsCheckBox").Enabled);
+                }
             }
-            using (ContractFileForm form = new ContractFileForm(fileId))
+            finally
             {
-                form.Show();
-                Assert.False(Field<Control>(form, "VoucherSignEdit").Enabled);
-                Assert.False(Field<Control>(form, "VoucherNumberingCheckBox").Enabled);
-                Assert.False(Field<Control>(form, "ArchivedAssetsCheckBox").Enabled);
+                // Other tests (the settings) count on a database without contracts.
+                Execute("DELETE FROM Avatar WHERE Id = (SELECT AvatarId FROM Contract WHERE Id = @p)", contractId);
             }
         }
 
         [Fact]
         public void InvoicePadIsAddedOncePerTaxYear()
         {
-            int fileId = Insert("INSERT INTO ContractFile (Name, VoucherSign, IsGeneratedVoucher, IsArchive) VALUES (@p, 'P', 1, 0)", "Számlázott állomány");
+            int fileId = Execute("INSERT INTO ContractFile (Name, VoucherSign, IsGeneratedVoucher, IsArchive) VALUES (@p, 'P', 1, 0)", "Számlázott állomány");
             int avatarId = (int)Row("SELECT AvatarId FROM ContractFile WHERE Id = @p", fileId)[0];
             using (ContractFileForm fileForm = new ContractFileForm(fileId))
             {
@@ -206,7 +214,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             }
         }
 
-        private static int Insert(string sql, object p)
+        /// <summary>Runs sql; returns the id it inserted.</summary>
+        private static int Execute(string sql, object p)
         {
             using (MySqlConnection connection = Open())
             using (MySqlCommand cmd = new MySqlCommand(sql + "; SELECT LAST_INSERT_ID()", connection))
