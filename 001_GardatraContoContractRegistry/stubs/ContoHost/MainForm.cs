@@ -23,6 +23,7 @@ namespace Gardatra.Conto.Host
             Controls.Add(menu);
             AddEntry("Szerződés állományok", delegate { return new Gardatra.Conto.ContractRegistry.ContractFileBrowser(); }, false);
             AddEntry("Számla generálás", delegate { return new Gardatra.Conto.ContractRegistry.InvoiceGeneratingBrowser(); }, false);
+            AddEntry("Szerződés szövegek", () => new Gardatra.Conto.ContractRegistry.Report.ContractTextBrowser(), false);
         }
 
         /// <summary>A menu entry that shows the form made by create: modeless inside the window, or modal.</summary>
