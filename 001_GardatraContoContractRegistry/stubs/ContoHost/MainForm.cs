@@ -21,6 +21,7 @@ namespace Gardatra.Conto.Host
             AddEntry("Program paraméterek", () => new Gardatra.Conto.ContractRegistry.Settings(), true);
             MainMenuStrip = menu;
             Controls.Add(menu);
+            AddEntry("Szerződés állományok", delegate { return new Gardatra.Conto.ContractRegistry.ContractFileBrowser(); }, false);
             AddEntry("Számla generálás", delegate { return new Gardatra.Conto.ContractRegistry.InvoiceGeneratingBrowser(); }, false);
             AddEntry("Szerződés szövegek", () => new Gardatra.Conto.ContractRegistry.Report.ContractTextBrowser(), false);
         }
