@@ -7,9 +7,6 @@ using System.Windows.Forms;
 using Gardatra.Base;
 using MySqlConnector;
 
-// Mono's WinForms (one X11 driver per process) crashes when forms run on several threads at once.
-[assembly: Xunit.CollectionBehavior(DisableTestParallelization = true)]
-
 namespace Gardatra.Conto.ContractRegistry.Tests
 {
     /// <summary>
