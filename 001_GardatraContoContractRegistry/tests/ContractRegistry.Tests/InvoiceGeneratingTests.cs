@@ -39,6 +39,9 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         public void Dispose()
         {
             CMessageBox.Handler = null;
+            // The test's contracts go with it: other tests (Settings) expect the voucher format still editable.
+            using (MySqlCommand cmd = Command("DELETE FROM Contract WHERE ContractFileId = @p0", new object[] { mFileId }))
+                cmd.ExecuteNonQuery();
             mDb.Dispose();
         }
 
