@@ -39,8 +39,9 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         public void Dispose()
         {
             CMessageBox.Handler = null;
-            // The file's contracts go with their avatars, so tests that count contracts (Settings) see none left.
-            Scalar("DELETE FROM Avatar WHERE Id IN (SELECT AvatarId FROM Contract WHERE ContractFileId = @p0)", mFileId);
+            // The test's contracts go with it: other tests (Settings) expect the voucher format still editable.
+            using (MySqlCommand cmd = Command("DELETE FROM Contract WHERE ContractFileId = @p0", new object[] { mFileId }))
+                cmd.ExecuteNonQuery();
             mDb.Dispose();
         }
 
