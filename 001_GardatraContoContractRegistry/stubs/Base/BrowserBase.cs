@@ -1,5 +1,5 @@
 // Stand-in for Gardatra.Base.BrowserBase of the absent host libraries: the base of the record lists.
-// Shown modeless it is a list; SafeShowDialog shows it as a picker: OK visible, OkBtn_Click ends it with OK and
+// Shown modeless it is a list; SafeShowDialog (or ShowDialog) shows it as a picker: OK visible, OkBtn_Click ends it with OK and
 // the form is not disposed, so the caller reads the picked record afterwards. Also the standard record messages.
 using System;
 using System.Windows.Forms;
@@ -29,6 +29,18 @@ namespace Gardatra.Base
             CancelBtn.Visible = true;
             CancelButton = CancelBtn;
             return ShowDialog();
+        }
+
+        /// <summary>A browser shown modally by ShowDialog is a picker too (OK and Cancel visible).</summary>
+        protected override void OnLoad(EventArgs e)
+        {
+            if (Modal)
+            {
+                OkBtn.Visible = true;
+                CancelBtn.Visible = true;
+                CancelButton = CancelBtn;
+            }
+            base.OnLoad(e);
         }
 
         protected void OkBtn_Click(object sender, EventArgs e)

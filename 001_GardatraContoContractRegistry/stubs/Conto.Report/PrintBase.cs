@@ -81,12 +81,12 @@ namespace Gardatra.Conto.Report
             }
             catch (NoNullAllowedException)
             {
-                MessageBox.Show(this, "A kötelező mezők nincsenek kitöltve.", "Figyelmeztetés", MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                Gardatra.Base.CMessageBox.Warning(this, "A kötelező mezők nincsenek kitöltve.");
                 return;
             }
             catch (ReportEmptyException ex)
             {
-                MessageBox.Show(this, ex.Message, "Figyelmeztetés", MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                Gardatra.Base.CMessageBox.Warning(this, ex.Message);
                 return;
             }
             finally

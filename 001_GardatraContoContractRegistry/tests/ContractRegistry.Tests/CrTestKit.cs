@@ -102,16 +102,22 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         /// <summary>Answers the next modal form of type T (when it shows) with answer, then lets it return.</summary>
         public static void WhenShown<T>(Action<T> answer) where T : Form
         {
+            WhenShown(f => f is T, f => answer((T)f));
+        }
+
+        /// <summary>Answers the next visible form that match accepts (when it shows) with answer.</summary>
+        public static void WhenShown(Func<Form, bool> match, Action<Form> answer)
+        {
             System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
             timer.Tick += delegate
             {
                 foreach (Form form in Application.OpenForms)
                 {
-                    if (form is T && form.Visible)
+                    if (form.Visible && match(form))
                     {
                         timer.Stop();
                         timer.Dispose();
-                        answer((T)form);
+                        answer(form);
                         return;
                     }
                 }

@@ -1,0 +1,136 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using CrystalDecisions.CrystalReports.Engine;
+using Gardatra.Base;
+using Gardatra.Conto.ContractRegistry.Report;
+using Gardatra.Conto.Report;
+using Gardatra.Custom;
+using Xunit;
+
+namespace Gardatra.Conto.ContractRegistry.Tests
+{
+    /// <summary>Report/ContractReportDialog as the contract card opens it (J14): a contract printed from a template.</summary>
+    public class ContractReportTests : IDisposable
+    {
+        private const string TemplateGuid = "76cfddf1-e477-4e39-9263-a03cf4754f61";
+        private readonly List<int> mContracts = new List<int>();
+
+        public ContractReportTests()
+        {
+            ContractTextDialogParamDataSet templates = new ContractTextDialogParamDataSet();
+            ContractTextDialogParamDataSet.ParamRow param = templates.Param.NewParamRow();
+            param.Id = 1;
+            param.Name = "Bérleti szerződés";
+            templates.Param.Rows.Add(param);
+            ContractTextDialogParamDataSet.ParamItemRow item = templates.ParamItem.NewParamItemRow();
+            item.ParamId = 1;
+            item.ContractTitle = "BÉRLETI SZERZŐDÉS";
+            item.ContractBody = "A bérbeadó bérbe adja...";
+            item.ContractSubscriber = "Aláírások";
+            item.IsExtraData = true;
+            item.City = "Szeged";
+            item.ExtraDataHeader = "Egyéb adatok";
+            item.FirmRole = "Bérbeadó";
+            item.PartnerRole = "Bérlő";
+            item.FontSize = 2;
+            templates.ParamItem.AddParamItemRow(item);
+            StringWriter xml = new StringWriter();
+            templates.WriteXml(xml, XmlWriteMode.WriteSchema);
+            CrTestKit.Scalar("DELETE FROM PluginParam WHERE Id = @Id; INSERT INTO PluginParam (Id, Value) VALUES (@Id, @Value)",
+                "@Id", TemplateGuid, "@Value", xml.ToString());
+        }
+
+        public void Dispose()
+        {
+            CrTestKit.Scalar("DELETE FROM PluginParam WHERE Id = @Id", "@Id", TemplateGuid);
+            CrTestKit.DeleteContracts(mContracts);
+        }
+
+        /// <summary>Opens the dialog for contractId, picks the template when asked, presses Preview; returns the report shown.</summary>
+        private static ReportDocument Preview(int contractId, bool pickTemplate, List<CMessageBox.Message> messages, out string shown)
+        {
+            ReportDocument report = null;
+            string text = null;
+            messages.AddRange(CrTestKit.RunUi(delegate
+            {
+                using (ContractReportDialog dialog = new ContractReportDialog { ContractId = contractId, AvatarId = 0, ExtraDataCategoryId = 1 })
+                {
+                    dialog.Show();
+                    if (pickTemplate)
+                    {
+                        CrTestKit.WhenShown<ContractTextBrowser>(delegate (ContractTextBrowser browser)
+                        {
+                            CBrowserGrid grid = CrTestKit.Field<CBrowserGrid>(browser, "Browser");
+                            grid.CurrentCell = grid.Rows[0].Cells.Cast<DataGridViewCell>().First(c => c.Visible);
+                            CrTestKit.Click(browser, "OkBtn");
+                        });
+                        CrTestKit.Call(dialog, "contractTypeTextEdit_EditLookup", dialog, EventArgs.Empty);
+                    }
+                    CrTestKit.WhenShown(f => f.Text.StartsWith("Előnézet"), delegate (Form window)
+                    {
+                        text = window.Controls[0].Text;
+                        window.Close();
+                    });
+                    CrTestKit.Field<Button>(dialog, "PreviewBtn").PerformClick();
+                    ReportLoader loader = CrTestKit.Field<ReportLoader>(dialog, "mReportLoader");
+                    report = loader == null ? null : loader.ReportDoc;
+                }
+            }));
+            shown = text;
+            return report;
+        }
+
+        [Fact]
+        public void PrintsContractWithTemplateTextsFormulasAndSignatureRow()
+        {
+            int contractId = CrTestKit.NewContract("Üzlethelyiség bérlet");
+            mContracts.Add(contractId);
+            List<CMessageBox.Message> messages = new List<CMessageBox.Message>();
+            string shown;
+            ReportDocument report = Preview(contractId, true, messages, out shown);
+
+            // Formula texts are Crystal string literals, quoted.
+            Assert.Empty(messages);
+            Assert.Equal("\"Szeged\"", report.Formulas["param_city"]);
+            Assert.Equal("\"Bérbeadó\"", report.Formulas["param_firmrole"]);
+            Assert.Equal("\"Bérlő\"", report.Formulas["param_partnerrole"]);
+            Assert.Equal("\"Egyéb adatok\"", report.Formulas["param_extraDataHeader"]);
+            Assert.Equal("\"1\"", report.Formulas["param_isExtradata"]);
+            Assert.Equal("\"10\"", report.Formulas["var_CNCTNFontSize"]);
+            DataRow contract = report.DataSource.Tables["Contract"].Rows[0];
+            Assert.Equal(new object[] { "BÉRLETI SZERZŐDÉS", "A bérbeadó bérbe adja...", "Aláírások" },
+                new[] { contract["ContractHeader"], contract["ContractBody"], contract["ContractSubscriber"] });
+            DataTable signatures = report.DataSource.Tables["SignatureTable"];
+            Assert.Equal(contractId, Assert.Single(signatures.Rows.Cast<DataRow>())["ContractId"]);
+            Assert.Contains("param_city = \"Szeged\"", shown);
+        }
+
+        [Fact]
+        public void WithoutTemplateNothingIsPrinted()
+        {
+            int contractId = CrTestKit.NewContract("Sablon nélkül");
+            mContracts.Add(contractId);
+            List<CMessageBox.Message> messages = new List<CMessageBox.Message>();
+            string shown;
+            Preview(contractId, false, messages, out shown);
+
+            Assert.Null(shown);
+            Assert.Equal("A kötelező mezők nincsenek kitöltve.", Assert.Single(messages).Text);
+        }
+
+        [Fact]
+        public void UnknownContractGivesAnEmptyReport()
+        {
+            List<CMessageBox.Message> messages = new List<CMessageBox.Message>();
+            string shown;
+            Preview(-1, true, messages, out shown);
+
+            Assert.Null(shown);
+            Assert.Equal(new ReportEmptyException().Message, Assert.Single(messages).Text);
+        }
+    }
+}
