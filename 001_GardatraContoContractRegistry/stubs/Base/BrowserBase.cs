@@ -1,6 +1,7 @@
 // Stand-in for Gardatra.Base.BrowserBase of the absent host libraries: the base of the record lists.
-// Shown modeless it is a list; SafeShowDialog (or ShowDialog) shows it as a picker: OK visible, OkBtn_Click ends it with OK and
-// the form is not disposed, so the caller reads the picked record afterwards. Also the standard record messages.
+// Shown modeless it is a list; SafeShowDialog (or ShowDialog) shows it as a picker: OK visible, OkBtn_Click ends it
+// with OK and the form is not disposed, so the caller reads the picked record afterwards. Also the standard record
+// messages.
 using System;
 using System.Windows.Forms;
 
