@@ -54,7 +54,14 @@ namespace Gardatra.Custom
                 return;
             BindingSource source = grid.DataSource as BindingSource;
             if (source != null)
+            {
+                // Mono's grid fails when a row reaches its list while its own new row is shown, so that row is
+                // hidden meanwhile.
+                bool allowAdd = grid.AllowUserToAddRows;
+                grid.AllowUserToAddRows = false;
                 source.AddNew();
+                grid.AllowUserToAddRows = allowAdd;
+            }
             else
                 grid.Rows.Add();
             grid.Focus();

@@ -31,8 +31,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 .Rows.Cast<DataRow>().Select(r => (DateTime)r[0]).ToList();
         }
 
-        [Fact(Skip = "Mono: a BindingSource chained to an empty parent BindingSource through a relation DataMember "
-            + "binds the parent list, so the item grid shows the header rows and OK adds an empty header row (see README)")]
+        [Fact]
         public void SavesSetUpWithPickedProductAndDueDatesToTaxYearEnd()
         {
             int contractId = NewContract("Havi karbantartás");
@@ -41,7 +40,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 using (ContractInvoicingForm form = new ContractInvoicingForm(contractId, 1))
                 {
                     form.Show();
-                    CrTestKit.Field<BindingSource>(form, "contractInvoicingItemBindingSource").AddNew();
+                    CrTestKit.Field<ToolStrip>(form, "dataGridToolStrip").Items.Cast<ToolStripItem>().First(i => i.Text == "Új sor").PerformClick();
                     CDataGrid grid = CrTestKit.Field<CDataGrid>(form, "Grid");
                     grid.CurrentCell = grid.Rows[0].Cells[CrTestKit.Field<DataGridViewColumn>(form, "descriptionColumn").Index];
                     CrTestKit.WhenShown<WorksheetProductBrowser>(delegate (WorksheetProductBrowser browser)

@@ -37,31 +37,40 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void SettingsSavedOnOkComeBackThroughSettingsValue()
         {
+            // The number format can be edited only while no contract is recorded (other tests' contracts lock it);
+            // while locked, the stored format must come back unchanged.
+            DataRow stored = mSavedSetting.Rows[0];
+            bool formatOpen;
             using (Settings form = Open())
             {
                 Assert.False(Get<GroupBox>(form, "archiveGroupBox").Enabled);
-                Edit(Get<ComboBox>(form, "voucherFormatCombo"), c => c.SelectedValue = (int)Gardatra.Util.VoucherNumber.Formats.SignYearCounter);
-                Edit(Get<IntegerEdit>(form, "voucherDigitsEdit"), c => c.Value = 5);
-                Edit(Get<TextEdit>(form, "voucherFirstSepTextEdit"), c => c.Value = "-");
-                Edit(Get<TextEdit>(form, "voucherLastSepTextEdit"), c => c.Value = "/");
+                formatOpen = Get<ComboBox>(form, "voucherFormatCombo").Enabled;
+                if (formatOpen)
+                {
+                    Edit(Get<ComboBox>(form, "voucherFormatCombo"), c => c.SelectedValue = (int)Gardatra.Util.VoucherNumber.Formats.SignYearCounter);
+                    Edit(Get<IntegerEdit>(form, "voucherDigitsEdit"), c => c.Value = 5);
+                    Edit(Get<TextEdit>(form, "voucherFirstSepTextEdit"), c => c.Value = "-");
+                    Edit(Get<TextEdit>(form, "voucherLastSepTextEdit"), c => c.Value = "/");
+                }
                 Edit(Get<IntegerEdit>(form, "YearNumIntegerEdit"), c => c.Value = 2024);
                 Edit(Get<ComboBox>(form, "ClientNoCombo"), c => c.SelectedValue = 2);
                 Edit(Get<CheckBox>(form, "isMustDefaultAttachementCheckBox"), c => c.Checked = true);
-                Assert.Equal("XXX-2024/00000", Get<TextEdit>(form, "voucherSablonTextEdit").Text);
+                if (formatOpen)
+                    Assert.Equal("XXX-2024/00000", Get<TextEdit>(form, "voucherSablonTextEdit").Text);
                 PressOk(form);
             }
             SettingsValue sv = new SettingsValue();
             sv.Load();
             Assert.Empty(mMessages);
-            Assert.Equal(3, sv.VoucherFormat);
-            Assert.Equal(5, sv.VoucherDigits);
-            Assert.Equal("-", sv.VoucherSepFirst);
-            Assert.Equal("/", sv.VoucherSepLast);
+            Assert.Equal(formatOpen ? 3 : Convert.ToInt32(stored["VoucherFormat"]), sv.VoucherFormat);
+            Assert.Equal(formatOpen ? 5 : Convert.ToInt32(stored["VoucherDigits"]), sv.VoucherDigits);
+            Assert.Equal(formatOpen ? "-" : Convert.ToString(stored["VoucherSepFirst"]), sv.VoucherSepFirst);
+            Assert.Equal(formatOpen ? "/" : Convert.ToString(stored["VoucherSepLast"]), sv.VoucherSepLast);
             Assert.Equal(2024, sv.YearNum);
             Assert.Equal(2, sv.ClientNoId);
             Assert.True(sv.IsMustDefaultAttachement);
             using (Settings again = Open())
-                Assert.Equal(3, Get<ComboBox>(again, "voucherFormatCombo").SelectedValue);
+                Assert.Equal(sv.VoucherFormat, Get<ComboBox>(again, "voucherFormatCombo").SelectedValue);
         }
 
         [Fact]
