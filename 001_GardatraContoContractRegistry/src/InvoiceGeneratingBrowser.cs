@@ -145,6 +145,9 @@ namespace Gardatra.Conto.ContractRegistry
             if (tableIsClosed)
                 activeConnection.Close();
 
+            // Mono run-time mend: Mono's grid, told of each removed row, moves its current row onto a row it is about to
+            // remove and raises RowEnter for it, whose cells are then empty; so the list is given to the grid once, after.
+            Browser.DataSource = null;
             // kitörölni a hiba nélküli
             for (int i = (invoiceGeneratingBrowserDataSet.ContractIncoicingBrowser.Count - 1); i > -1; i--)
             {
@@ -155,6 +158,7 @@ namespace Gardatra.Conto.ContractRegistry
                     invoiceGeneratingBrowserDataSet.ContractIncoicingBrowser.Rows[i].Delete();
                 }
             }
+            Browser.DataSource = contractIncoicingBrowserBindingSource;
         }
         private void InvoiceGenerate(int invoiceFileId, int contractId, SqlConnection workConnection, SqlTransaction workTransaction) {
             // Every adapter that writes or reads during generation is bound to the caller's

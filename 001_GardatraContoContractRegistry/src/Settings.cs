@@ -90,9 +90,16 @@ namespace Gardatra.Conto.ContractRegistry
 
       channelTableAdapter.Fill(settingsDataSet.Channel);
 
+      // Mono run-time mend: Mono drops the channel list's relation DataMember while the BindingSources initialise,
+      // so the channel grid would show the user-right rows; it is set again. Mono's grids bind their columns only when
+      // given their lists anew, which they are after the fill (a fill under the designer's binding adds an empty right).
+      contractUserChannelBindingSource.DataMember = "fContractUserChannelContractUserRight";
+      Grid.DataSource = cDataGrid1.DataSource = null;
       contoUserTableAdapter.Fill(settingsDataSet.ContoUser);
       contractUserRightTableAdapter.Fill(settingsDataSet.ContractUserRight);
       contractUserChannelTableAdapter.Fill(settingsDataSet.ContractUserChannel);
+      Grid.DataSource = contractUserRightBindingSource;
+      cDataGrid1.DataSource = contractUserChannelBindingSource;
 
       clientNoTableAdapter.Fill(settingsDataSet.ClientNo);
       contarctRowCountTableAdapter.Fill(settingsDataSet.ContractRowCount);

@@ -86,8 +86,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void FailedRowsStayListedWithTheirErrorAndRemovedRowsAreSkipped()
         {
-            int failing = AddContract(1);
             int done = AddContract(1);
+            int failing = AddContract(1);
             int removed = AddContract(1);
             using (InvoiceGeneratingBrowser form = Open(DateTime.Today))
             {
@@ -96,6 +96,9 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 Call(form, "RowDeleteBtn_Click", null, EventArgs.Empty);
                 // The event is invoiced elsewhere after the list was loaded, so its run finds no event to link.
                 Scalar("UPDATE ContractInvoicingEvent SET InvoiceId = 0 WHERE Id = @p0", failing);
+                // A successful row before the failed current one: the clean-up moves the current row (Mono ran
+                // RowEnter on a row being removed).
+                grid.CurrentCell = grid.Rows[RowOf(grid, failing)].Cells[0];
 
                 Run(form, DateTime.Today);
 
@@ -103,6 +106,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 Assert.Equal(failing, grid.Rows[0].Cells["idColumn"].Value);
                 Assert.Equal(1, grid.Rows[0].Cells["isErrorColumn"].Value);
                 Assert.False(string.IsNullOrEmpty(grid.Rows[0].Cells["errorMessageColumn"].Value as string));
+                Assert.True(((Panel)Field(form, "ErrorPanel")).Visible);
             }
             Assert.Equal(1, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM Invoice WHERE InvoiceFileId = @p0", mPadId)));
             Assert.NotNull(Scalar("SELECT InvoiceId FROM ContractInvoicingEvent WHERE Id = @p0", done));

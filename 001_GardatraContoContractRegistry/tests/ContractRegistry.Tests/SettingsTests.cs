@@ -111,16 +111,24 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             int rightId;
             using (Settings form = Open())
             {
+                // As a user: a new right row in the rights grid, then a channel row for it in the channel grid.
                 SettingsDataSet ds = Field<SettingsDataSet>(form, "settingsDataSet");
-                DataRow right = ds.ContractUserRight.NewRow();
-                right["UserId"] = 2;
-                right["RightTypeId"] = 1;
-                ds.ContractUserRight.Rows.Add(right);
-                DataRow channel = ds.ContractUserChannel.NewRow();
-                channel["ContractUserRightId"] = right["Id"];
-                channel["ChannelId"] = 1;
-                channel["Value"] = "+36 30 123 4567";
-                ds.ContractUserChannel.Rows.Add(channel);
+                CDataGrid rights = Get<CDataGrid>(form, "Grid");
+                NewRow(form, "dataGridToolStrip");
+                DataGridViewRow row = rights.Rows[rights.NewRowIndex - 1];
+                rights.CurrentCell = row.Cells["userIdColumn"];
+                row.Cells["userIdColumn"].Value = 2;
+                row.Cells["rightTypeIdColumn"].Value = 1;
+                DataRow right = ((DataRowView)row.DataBoundItem).Row;
+                // Leaving an entered row commits it to its list.
+                Field<BindingSource>(form, "contractUserRightBindingSource").EndEdit();
+                CDataGrid channels = Get<CDataGrid>(form, "cDataGrid1");
+                NewRow(form, "dataGridToolStrip1");
+                row = channels.Rows[channels.NewRowIndex - 1];
+                channels.CurrentCell = row.Cells["valueDataGridViewTextBoxColumn"];
+                row.Cells["channelIdDataGridViewTextBoxColumn"].Value = 1;
+                row.Cells["valueDataGridViewTextBoxColumn"].Value = "+36 30 123 4567";
+                Field<BindingSource>(form, "contractUserChannelBindingSource").EndEdit();
                 PressOk(form);
                 rightId = (int)right["Id"];
             }
@@ -145,6 +153,13 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             form.Show();
             Application.DoEvents();
             return form;
+        }
+
+        private static void NewRow(Settings form, string toolStrip)
+        {
+            foreach (ToolStripItem item in Get<ToolStrip>(form, toolStrip).Items)
+                if (item.Text == "Új sor")
+                    item.PerformClick();
         }
 
         private static void PressOk(Settings form)
