@@ -106,6 +106,8 @@ namespace Gardatra.Conto.ContractRegistry
                 // the user had copied there.
                 Clipboard.Clear();
                 rtfTmp.Rtf = BlogTextBox.RtfText;
+                // After Rtf is set Mono leaves the caret at the end, where SelectAll selects nothing.
+                rtfTmp.SelectionStart = 0;
                 rtfTmp.SelectAll();
                 rtfTmp.Cut();
                 tmp.Paste();
@@ -127,6 +129,7 @@ namespace Gardatra.Conto.ContractRegistry
 
             Clipboard.Clear();
             rtfTmp.Rtf = NewBlogTextBox.RtfText;
+            rtfTmp.SelectionStart = 0;
             rtfTmp.SelectAll();
             rtfTmp.Cut();
             tmp.Paste();

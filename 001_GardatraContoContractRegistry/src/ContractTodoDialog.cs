@@ -63,6 +63,8 @@ namespace Gardatra.Conto.ContractRegistry {
                 contractTodoDialogDataSet.ContractTodo.AddContractTodoRow(row);
             } else {
                 contractTodoTableAdapter.Fill(contractTodoDialogDataSet.ContractTodo, mTodoId);
+                // The loaded row is the one "Lezárással" closes in AcceptChanges (it was left null here).
+                row = (ContractTodoDialogDataSet.ContractTodoRow)contractTodoDialogDataSet.ContractTodo.Rows[0];
                 // The packaging option can only be chosen when the item is created.
                 IsPackagingCheckBox.Enabled = false;
             }

@@ -48,6 +48,10 @@ namespace Gardatra.Conto.ContractRegistry
         {
             KeyWordGrid.EndEdit();
             BindingContext[keyWordTable].EndCurrentEdit();
+            // The grid's blank new row is no keyword.
+            foreach (DataRow row in keyWordTable.Select(null, null, DataViewRowState.Added))
+                if (row["Name"] == DBNull.Value || ((string)row["Name"]).Trim().Length == 0)
+                    row.Delete();
             return keyWordTable.GetChanges() != null;
         }
 

@@ -1,0 +1,210 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.IO;
+using System.Windows.Forms;
+using Gardatra.Custom;
+using Xunit;
+using static Gardatra.Conto.ContractRegistry.Tests.ModuleFormKit;
+
+namespace Gardatra.Conto.ContractRegistry.Tests
+{
+    /// <summary>The contract card's dialogs (jobs J3, J4, J5, J13, events, keywords, messages), each opened as its caller opens it.</summary>
+    public class ContractDialogsTests
+    {
+        [Fact]
+        public void ChatEntryIsAddedToTheContractsBlog()
+        {
+            int contractId = NewContract("Chat");
+            DialogResult result = DialogResult.None;
+            List<string> messages = RunUi(delegate
+            {
+                WhenShown<ContractBlog>(delegate (ContractBlog form)
+                {
+                    Field<CRichTextEdit>(form, "NewBlogTextBox").RichTextBox.Text = "Az ajánlat megérkezett";
+                    Ok(form);
+                });
+                result = new ContractBlog(contractId).ShowDialog();
+                WhenShown<ContractBlog>(delegate (ContractBlog form)
+                {
+                    Field<CRichTextEdit>(form, "NewBlogTextBox").RichTextBox.Text = "Aláírásra vár";
+                    Ok(form);
+                });
+                new ContractBlog(contractId).ShowDialog();
+            });
+            Assert.Empty(messages);
+            Assert.Equal(DialogResult.OK, result);
+            string text = (string)Scalar("SELECT BlogText FROM ContractBlog WHERE ContactId = @Id", "@Id", contractId);
+            Assert.Contains("Kovács Anna (", text);
+            Assert.Contains("Az ajánlat megérkezett", text);
+            Assert.True(text.IndexOf("Az ajánlat megérkezett") < text.IndexOf("Aláírásra vár"));
+        }
+
+        [Fact]
+        public void ToDoIsSavedThenClosedAndACancelledEditLeavesIt()
+        {
+            int contractId = NewContract("Teendő");
+            int todoId = 0;
+            List<string> messages = RunUi(delegate
+            {
+                WhenShown<ContractTodoDialog>(delegate (ContractTodoDialog form)
+                {
+                    Enter(Field<TextEdit>(form, "NameTextBox"), "Value", "Ajánlat bekérése");
+                    Ok(form);
+                });
+                ContractTodoDialog dialog = new ContractTodoDialog(contractId, 0);
+                Assert.Equal(DialogResult.OK, dialog.SafeShowDialog());
+                todoId = dialog.TodoId;
+
+                WhenShown<ContractTodoDialog>(delegate (ContractTodoDialog form)
+                {
+                    Field<CheckBox>(form, "FinelizedCheckBox").Checked = true;
+                    Enter(Field<TextEdit>(form, "NameTextBox"), "Value", "Ajánlat bekérve");
+                    Ok(form);
+                });
+                Assert.Equal(DialogResult.OK, new ContractTodoDialog(contractId, todoId).SafeShowDialog());
+
+                WhenShown<ContractTodoDialog>(delegate (ContractTodoDialog form)
+                {
+                    Enter(Field<TextEdit>(form, "NameTextBox"), "Value", "Elvetett név");
+                    Click(form, "CancelBtn");
+                });
+                Assert.Equal(DialogResult.Cancel, new ContractTodoDialog(contractId, todoId).SafeShowDialog());
+            });
+            Assert.Empty(messages);
+            Assert.Equal("Ajánlat bekérve", Scalar("SELECT Name FROM ContractTodo WHERE Id = @Id", "@Id", todoId));
+            Assert.Equal(2, Convert.ToInt32(Scalar("SELECT TypeId FROM ContractTodo WHERE Id = @Id", "@Id", todoId)));
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText LIKE 'Teendő létrehozása: Ajánlat bekérése%'", "@Id", contractId));
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText LIKE 'Teendő módosítása (lezárással): Ajánlat bekérve%'", "@Id", contractId));
+        }
+
+        [Fact]
+        public void SignedFileIsAttachedWithTheStatusChangeAndViewedFromTheList()
+        {
+            int contractId = NewContract("Aláírt");
+            int avatarId = AvatarOf(contractId);
+            string path = Path.Combine(Path.GetTempPath(), "alairt-" + contractId + ".pdf");
+            File.WriteAllBytes(path, new byte[] { 37, 80, 68, 70, 45, 49 });
+            int rows = 0;
+            List<string> messages = RunUi(delegate
+            {
+                // The status change opens the attachment in edit mode ("Aláírt szerződés csatolása").
+                WhenShown<ProcessStatusForm>(delegate (ProcessStatusForm form)
+                {
+                    WhenShown<SignedContractAttach>(delegate (SignedContractAttach attach)
+                    {
+                        WhenFileAsked(path);
+                        Click(attach, "AddAttachementBtn");
+                        Ok(attach);
+                    });
+                    Click(form, "SignedAttachBtn");
+                    Click(form, "CancelBtn");
+                });
+                new ProcessStatusForm(contractId, 1, avatarId).ShowDialog();
+
+                // The contract list's "Aláírt szerződés csatolmány" lists it read-only and views it.
+                WhenShown<SignedContractAttach>(delegate (SignedContractAttach attach)
+                {
+                    rows = Field<SignedContractAttachDataSet>(attach, "signedContractAttachDataSet").FileStore.Rows.Count;
+                    Click(attach, "CancelBtn");
+                });
+                SignedContractAttach dlg = new SignedContractAttach();
+                dlg.ReadOnly = true;
+                dlg.ContractId = contractId;
+                dlg.SrcAvatarId = avatarId;
+                dlg.SafeShowDialog();
+            });
+            Assert.Empty(messages);
+            Assert.Equal(1, rows);
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM FileStore f JOIN Attachment a ON a.ToFileStoreId = f.Id "
+                + "WHERE a.FromAvatarId = @A AND a.IsDefault = 1 AND f.IsSigned = 1 AND f.Name = 'Aláírt szerződés [1]' AND LENGTH(f.FileContent) = 6", "@A", avatarId));
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText LIKE 'Végrehajtott funkció: aláírt szerződés csatolása%'", "@Id", contractId));
+        }
+
+        [Fact]
+        public void StatusChangeWritesTheStatusItsGeneratedEventAndTheLog()
+        {
+            int contractId = NewContract("Élesítés");
+            int avatarId = AvatarOf(contractId);
+            // A signed copy is attached already, so going live needs nothing more whatever the settings ask.
+            Scalar("INSERT INTO FileStore (GUID, SrcAvatarId, CreateDate, Name, FileContent, IsSigned) VALUES (UUID(), @A, NOW(), 'a', 'x', 1); "
+                + "INSERT INTO Attachment (FromAvatarId, ToFileStoreId, IsGenerated, IsDefault) VALUES (@A, LAST_INSERT_ID(), 1, 1)", "@A", avatarId);
+            DialogResult result = DialogResult.None;
+            List<string> messages = RunUi(delegate
+            {
+                WhenShown<ProcessStatusForm>(delegate (ProcessStatusForm form)
+                {
+                    Field<ComboBox>(form, "ProcessStatusCombo").SelectedValue = ProcessStatusTypes.Operation;
+                    Field<TextBox>(form, "NoteTextBox").Text = "aláírva";
+                    Ok(form);
+                });
+                result = new ProcessStatusForm(contractId, 1, avatarId).ShowDialog();
+            });
+            Assert.Empty(messages);
+            Assert.Equal(DialogResult.OK, result);
+            Assert.Equal(2, Convert.ToInt32(Scalar("SELECT ProcessStatus FROM Contract WHERE Id = @Id", "@Id", contractId)));
+            Assert.Equal("Állapot változás: Előkészített -> Hatályos (élő): aláírva",
+                Scalar("SELECT Description FROM ContractEvent WHERE ContractId = @Id AND IsGenerated = 1 AND ProcessStatusId = 2", "@Id", contractId));
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND UserId = 1 "
+                + "AND LogText LIKE 'Végrehajtott funkció: állapot változtatás: Előkészített -> Hatályos (élő)%'", "@Id", contractId));
+        }
+
+        [Fact]
+        public void EventAndKeywordAreSaved()
+        {
+            int contractId = NewContract("Esemény");
+            string keyword = "Kulcs " + contractId;
+            List<string> messages = RunUi(delegate
+            {
+                WhenShown<ContractEventForm>(delegate (ContractEventForm form)
+                {
+                    Field<TextBox>(form, "DescriptionTextBox").Text = "Helyszíni bejárás";
+                    Ok(form);
+                });
+                using (ContractEventForm frm = new ContractEventForm(0, contractId))
+                {
+                    frm.ProcessStatusId = ProcessStatusTypes.Draft;
+                    frm.PartnerId = 1;
+                    frm.AvatarId = AvatarOf(contractId);
+                    Assert.Equal(DialogResult.OK, frm.ShowDialog());
+                }
+
+                WhenShown<KeyWordForm>(delegate (KeyWordForm form)
+                {
+                    DataRow row = form.KeyWord.NewRow();
+                    row["Name"] = keyword;
+                    form.KeyWord.Rows.Add(row);
+                    Ok(form);
+                });
+                Assert.Equal(DialogResult.OK, new KeyWordForm().SafeShowDialog());
+            });
+            Assert.Empty(messages);
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractEvent WHERE ContractId = @Id AND Description = 'Helyszíni bejárás' AND IsGenerated = 0 AND ProcessStatusId = 0", "@Id", contractId));
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText = 'Esemény rögzítése: Helyszíni bejárás'", "@Id", contractId));
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM KeyWord WHERE Name = @N", "@N", keyword));
+        }
+
+        [Fact]
+        public void MessageToTheUsersIsStoredForSending()
+        {
+            int contractId = NewContract("Üzenet");
+            int avatarId = AvatarOf(contractId);
+            List<string> messages = RunUi(delegate
+            {
+                WhenShown<PackageActionForm>(delegate (PackageActionForm form)
+                {
+                    form.Subject = "Határidő";
+                    form.Message = "A szerződés jövő héten lejár.";
+                    Ok(form);
+                });
+                PackageActionForm frm = new PackageActionForm(contractId, false);
+                frm.AvatarId = avatarId;
+                Assert.Equal(DialogResult.OK, frm.SafeShowDialog());
+            });
+            Assert.Empty(messages);
+            Assert.Equal(2, Count("SELECT COUNT(*) FROM Email WHERE AvatarId = @A AND Subject = 'Határidő' AND Status = 0 "
+                + "AND Address IN ('anna@ceg.example', 'bela@ceg.example')", "@A", avatarId));
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText LIKE '%üzenet küldése a felhasználóknak: Határidő%bela@ceg.example%'", "@Id", contractId));
+        }
+    }
+}

@@ -1,0 +1,187 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Reflection;
+using System.Threading;
+using System.Windows.Forms;
+using Gardatra.Base;
+using MySqlConnector;
+
+namespace Gardatra.Conto.ContractRegistry.Tests
+{
+    /// <summary>
+    /// Plumbing of the contract card dialog tests: the database through MySqlConnector, a contract to work on,
+    /// forms run on an STA thread with their message boxes answered, and the forms' private fields.
+    /// </summary>
+    internal static class ModuleFormKit
+    {
+        public static object Scalar(string sql, params object[] nameValues)
+        {
+            using (MySqlConnection connection = new MySqlConnection(Environment.GetEnvironmentVariable("CR_CONNECTION_STRING")))
+            {
+                connection.Open();
+                MySqlCommand command = new MySqlCommand(sql, connection);
+                for (int i = 0; i < nameValues.Length; i += 2)
+                    command.Parameters.AddWithValue((string)nameValues[i], nameValues[i + 1] ?? DBNull.Value);
+                object value = command.ExecuteScalar();
+                return value == DBNull.Value ? null : value;
+            }
+        }
+
+        public static long Count(string sql, params object[] nameValues)
+        {
+            return Convert.ToInt64(Scalar(sql, nameValues));
+        }
+
+        /// <summary>A draft contract in file 1 of partner 1, with users 1 and 2 on it; returns its Id.</summary>
+        public static int NewContract(string name)
+        {
+            int id = Convert.ToInt32(Scalar("INSERT INTO Contract (ContractFileId, VoucherDate, Name, Subject, PartnerId, ResponsibleUser) "
+                + "VALUES (1, CURDATE(), @Name, 'Tárgy', 1, 1); SELECT LAST_INSERT_ID()", "@Name", name));
+            Scalar("INSERT INTO ContractUsers (ContractId, UserId, RightTypeId) VALUES (@Id, 1, 2), (@Id, 2, 1)", "@Id", id);
+            return id;
+        }
+
+        public static int AvatarOf(int contractId)
+        {
+            return Convert.ToInt32(Scalar("SELECT AvatarId FROM Contract WHERE Id = @Id", "@Id", contractId));
+        }
+
+        /// <summary>Runs work on an STA thread as user 1; messages are answered Yes/OK and returned.</summary>
+        public static List<string> RunUi(Action work)
+        {
+            List<string> messages = new List<string>();
+            Exception error = null;
+            Thread thread = new Thread(delegate ()
+            {
+                CMessageBox.Handler = delegate (CMessageBox.Message m)
+                {
+                    messages.Add(m.ToString());
+                    return m.Buttons == MessageBoxButtons.YesNo ? DialogResult.Yes : DialogResult.OK;
+                };
+                try
+                {
+                    Gardatra.Conto.Login.ContoUser.Login(1);
+                    work();
+                }
+                catch (Exception ex)
+                {
+                    error = ex;
+                }
+            });
+            thread.SetApartmentState(ApartmentState.STA);
+            thread.Start();
+            thread.Join();
+            if (error != null)
+                throw new Exception("UI work failed: " + error.Message + "; messages: " + string.Join(" | ", messages), error);
+            return messages;
+        }
+
+        /// <summary>When the next form of type T shows, runs answer on it (once).</summary>
+        public static void WhenShown<T>(Action<T> answer) where T : Form
+        {
+            System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
+            timer.Tick += delegate
+            {
+                foreach (Form form in Application.OpenForms)
+                {
+                    if (form is T && form.Visible)
+                    {
+                        timer.Stop();
+                        timer.Dispose();
+                        answer((T)form);
+                        return;
+                    }
+                }
+            };
+            timer.Start();
+        }
+
+        /// <summary>Answers the next open-file dialog with path, as the user typing it and pressing Open.</summary>
+        public static void WhenFileAsked(string path)
+        {
+            System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
+            timer.Tick += delegate
+            {
+                foreach (Form form in Application.OpenForms)
+                {
+                    if (!form.Visible || form.GetType().Name != "DialogForm")
+                        continue;
+                    FileDialog dialog = (FileDialog)form.GetType().GetField("owner", BindingFlags.Instance | BindingFlags.NonPublic)?.GetValue(form)
+                        ?? FindFileDialog(form);
+                    timer.Stop();
+                    timer.Dispose();
+                    Field<ComboBox>(dialog, "fileNameComboBox").Text = path;
+                    Field<Button>(dialog, "openSaveButton").PerformClick();
+                    return;
+                }
+            };
+            timer.Start();
+        }
+
+        private static FileDialog FindFileDialog(Form form)
+        {
+            foreach (FieldInfo field in form.GetType().GetFields(BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public))
+                if (typeof(FileDialog).IsAssignableFrom(field.FieldType))
+                    return (FileDialog)field.GetValue(form);
+            throw new MissingFieldException(form.GetType().Name, "FileDialog");
+        }
+
+        public static void Click(object form, string buttonField)
+        {
+            object button = Field<object>(form, buttonField);
+            if (button is ToolStripItem)
+                ((ToolStripItem)button).PerformClick();
+            else
+                ((Button)button).PerformClick();
+            Application.DoEvents();
+        }
+
+        /// <summary>Presses OK; a dialog that stays open (its save was refused) is cancelled so the test goes on.</summary>
+        public static void Ok(Form form)
+        {
+            Click(form, "OkBtn");
+            if (form.DialogResult != DialogResult.OK)
+                Click(form, "CancelBtn");
+        }
+
+        public static T Field<T>(object owner, string name)
+        {
+            for (Type type = owner.GetType(); type != null; type = type.BaseType)
+            {
+                FieldInfo field = type.GetField(name, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public);
+                if (field != null)
+                    return (T)field.GetValue(owner);
+            }
+            throw new MissingFieldException(owner.GetType().Name, name);
+        }
+
+        public static object Call(object owner, string name, params object[] args)
+        {
+            for (Type type = owner.GetType(); type != null; type = type.BaseType)
+            {
+                MethodInfo method = type.GetMethod(name, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public);
+                if (method != null)
+                {
+                    try
+                    {
+                        return method.Invoke(owner, args);
+                    }
+                    catch (TargetInvocationException ex)
+                    {
+                        throw ex.InnerException;
+                    }
+                }
+            }
+            throw new MissingMethodException(owner.GetType().Name, name);
+        }
+
+        /// <summary>Sets a bound editor's value and writes it into the bound row, as leaving the editor does.</summary>
+        public static void Enter(Control control, string property, object value)
+        {
+            control.GetType().GetProperty(property).SetValue(control, value, null);
+            foreach (Binding binding in control.DataBindings)
+                binding.WriteValue();
+        }
+    }
+}
