@@ -18,8 +18,12 @@ namespace Gardatra.Conto.Host
             mModuleMenu = new ToolStripMenuItem("Szerződés nyilvántartás");
             menu.Items.Add(mModuleMenu);
             menu.Items.Add(new ToolStripMenuItem("Kilépés", null, delegate { Close(); }));
+            AddEntry("Program paraméterek", () => new Gardatra.Conto.ContractRegistry.Settings(), true);
             MainMenuStrip = menu;
             Controls.Add(menu);
+            AddEntry("Szerződés állományok", delegate { return new Gardatra.Conto.ContractRegistry.ContractFileBrowser(); }, false);
+            AddEntry("Számla generálás", delegate { return new Gardatra.Conto.ContractRegistry.InvoiceGeneratingBrowser(); }, false);
+            AddEntry("Szerződés szövegek", () => new Gardatra.Conto.ContractRegistry.Report.ContractTextBrowser(), false);
         }
 
         /// <summary>A menu entry that shows the form made by create: modeless inside the window, or modal.</summary>
