@@ -189,6 +189,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         {
             int contractId = NewContract("Üzenet");
             int avatarId = AvatarOf(contractId);
+            int listed = 0;
             List<string> messages = RunUi(delegate
             {
                 WhenShown<PackageActionForm>(delegate (PackageActionForm form)
@@ -200,7 +201,18 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 PackageActionForm frm = new PackageActionForm(contractId, false);
                 frm.AvatarId = avatarId;
                 Assert.Equal(DialogResult.OK, frm.SafeShowDialog());
+
+                // The contract list's "Küldemények (sms, email)" lists them.
+                WhenShown<ShowPackegeBrowser>(delegate (ShowPackegeBrowser browser)
+                {
+                    listed = browser.Packages.Rows.Count;
+                    browser.Close();
+                });
+                ShowPackegeBrowser packages = new ShowPackegeBrowser(avatarId);
+                packages.VoucherNum = "SZ-001";
+                packages.ShowDialog();
             });
+            Assert.Equal(2, listed);
             Assert.Empty(messages);
             Assert.Equal(2, Count("SELECT COUNT(*) FROM Email WHERE AvatarId = @A AND Subject = 'Határidő' AND Status = 0 "
                 + "AND Address IN ('anna@ceg.example', 'bela@ceg.example')", "@A", avatarId));
