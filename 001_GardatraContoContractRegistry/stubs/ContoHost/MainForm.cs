@@ -21,6 +21,7 @@ namespace Gardatra.Conto.Host
             AddEntry("Program paraméterek", () => new Gardatra.Conto.ContractRegistry.Settings(), true);
             MainMenuStrip = menu;
             Controls.Add(menu);
+            AddEntry("Szerződés állományok", delegate { return new Gardatra.Conto.ContractRegistry.ContractFileBrowser(); }, false);
             AddEntry("Számla generálás", delegate { return new Gardatra.Conto.ContractRegistry.InvoiceGeneratingBrowser(); }, false);
             AddEntry("Előkészített szerződések", delegate { return new Gardatra.Conto.ContractRegistry.ContarctBrowser(0); }, false);
             AddEntry("Hatályos (élő) szerződések", delegate { return new Gardatra.Conto.ContractRegistry.ContarctBrowser(2); }, false);
@@ -28,6 +29,8 @@ namespace Gardatra.Conto.Host
             AddEntry("Szerződés engedélyezés", delegate { return new Gardatra.Conto.ContractRegistry.ContractPassing(); }, false);
             AddEntry("Adatbányászat szerződésekben", delegate { return new Gardatra.Conto.ContractRegistry.ContractDataMining(); }, false);
             AddEntry("Szerződés kapcsolatok", delegate { return new Gardatra.Conto.ContractRegistry.ShowContractRelationBrowser(); }, false);
+            AddEntry("Szerződés napló", delegate { return new Gardatra.Conto.ContractRegistry.ShowContractLog(0); }, false);
+            AddEntry("Szerződés szövegek", () => new Gardatra.Conto.ContractRegistry.Report.ContractTextBrowser(), false);
         }
 
         /// <summary>A menu entry that shows the form made by create: modeless inside the window, or modal.</summary>
