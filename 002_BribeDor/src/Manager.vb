@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Character set editor: lists the all-set character map in the caller's ListView with a check
 ''' box per character (checked = enabled) and writes the check states back into the map file.

@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Wraps the caller's PictureBox: shows the loaded image and lets the user lasso a rectangle
 ''' with the mouse; on release the selection is cropped from ImageOriginal, shown and copied to

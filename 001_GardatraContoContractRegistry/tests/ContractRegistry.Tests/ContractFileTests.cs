@@ -7,6 +7,7 @@ using Gardatra.Conto.Login;
 using Gardatra.Custom;
 using MySqlConnector;
 using Xunit;
+using static Gardatra.Conto.ContractRegistry.Tests.ModuleFormKit;
 
 namespace Gardatra.Conto.ContractRegistry.Tests
 {
@@ -133,25 +134,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Equal("Minden adóévhez van megadott számlatömb!", full.Message);
         }
 
-        /// <summary>Runs act on the first form of type T that shows up (a modal dialog opened by the next call).</summary>
-        private static void WhenShown<T>(Action<T> act) where T : Form
-        {
-            Timer timer = new Timer { Interval = 50 };
-            timer.Tick += delegate
-            {
-                foreach (Form form in Application.OpenForms)
-                {
-                    if (form is T && form.Visible)
-                    {
-                        timer.Dispose();
-                        act((T)form);
-                        return;
-                    }
-                }
-            };
-            timer.Start();
-        }
-
         /// <summary>Sets a bound editor's value and writes it into its row, as leaving the editor does.</summary>
         private static void Edit(Form form, string control, object value)
         {
@@ -184,17 +166,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 }
             }
             throw new InvalidOperationException(value + " is not listed");
-        }
-
-        private static T Field<T>(object owner, string name) where T : class
-        {
-            for (Type type = owner.GetType(); type != null; type = type.BaseType)
-            {
-                FieldInfo field = type.GetField(name, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public);
-                if (field != null)
-                    return (T)field.GetValue(owner);
-            }
-            throw new MissingFieldException(owner.GetType().Name, name);
         }
 
         private static object[] Row(string sql, object p)

@@ -5,7 +5,6 @@ using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using CrystalDecisions.CrystalReports.Engine;
-using Gardatra.Base;
 using Gardatra.Conto.ContractRegistry.Report;
 using Gardatra.Conto.Report;
 using Gardatra.Custom;
@@ -40,43 +39,43 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             templates.ParamItem.AddParamItemRow(item);
             StringWriter xml = new StringWriter();
             templates.WriteXml(xml, XmlWriteMode.WriteSchema);
-            CrTestKit.Scalar("DELETE FROM PluginParam WHERE Id = @Id; INSERT INTO PluginParam (Id, Value) VALUES (@Id, @Value)",
+            ModuleFormKit.Scalar("DELETE FROM PluginParam WHERE Id = @Id; INSERT INTO PluginParam (Id, Value) VALUES (@Id, @Value)",
                 "@Id", TemplateGuid, "@Value", xml.ToString());
         }
 
         public void Dispose()
         {
-            CrTestKit.Scalar("DELETE FROM PluginParam WHERE Id = @Id", "@Id", TemplateGuid);
-            CrTestKit.DeleteContracts(mContracts);
+            ModuleFormKit.Scalar("DELETE FROM PluginParam WHERE Id = @Id", "@Id", TemplateGuid);
+            ModuleFormKit.DeleteContracts(mContracts);
         }
 
         /// <summary>Opens the dialog for contractId, picks the template when asked, presses Preview; returns the report shown.</summary>
-        private static ReportDocument Preview(int contractId, bool pickTemplate, List<CMessageBox.Message> messages, out string shown)
+        private static ReportDocument Preview(int contractId, bool pickTemplate, List<string> messages, out string shown)
         {
             ReportDocument report = null;
             string text = null;
-            messages.AddRange(CrTestKit.RunUi(delegate
+            messages.AddRange(ModuleFormKit.RunUi(delegate
             {
                 using (ContractReportDialog dialog = new ContractReportDialog { ContractId = contractId, AvatarId = 0, ExtraDataCategoryId = 1 })
                 {
                     dialog.Show();
                     if (pickTemplate)
                     {
-                        CrTestKit.WhenShown<ContractTextBrowser>(delegate (ContractTextBrowser browser)
+                        ModuleFormKit.WhenShown<ContractTextBrowser>(delegate (ContractTextBrowser browser)
                         {
-                            CBrowserGrid grid = CrTestKit.Field<CBrowserGrid>(browser, "Browser");
+                            CBrowserGrid grid = ModuleFormKit.Field<CBrowserGrid>(browser, "Browser");
                             grid.CurrentCell = grid.Rows[0].Cells.Cast<DataGridViewCell>().First(c => c.Visible);
-                            CrTestKit.Click(browser, "OkBtn");
+                            ModuleFormKit.Click(browser, "OkBtn");
                         });
-                        CrTestKit.Call(dialog, "contractTypeTextEdit_EditLookup", dialog, EventArgs.Empty);
+                        ModuleFormKit.Call(dialog, "contractTypeTextEdit_EditLookup", dialog, EventArgs.Empty);
                     }
-                    CrTestKit.WhenShown(f => f.Text.StartsWith("Előnézet"), delegate (Form window)
+                    ModuleFormKit.WhenShown(f => f.Text.StartsWith("Előnézet"), delegate (Form window)
                     {
                         text = window.Controls[0].Text;
                         window.Close();
                     });
-                    CrTestKit.Field<Button>(dialog, "PreviewBtn").PerformClick();
-                    ReportLoader loader = CrTestKit.Field<ReportLoader>(dialog, "mReportLoader");
+                    ModuleFormKit.Field<Button>(dialog, "PreviewBtn").PerformClick();
+                    ReportLoader loader = ModuleFormKit.Field<ReportLoader>(dialog, "mReportLoader");
                     report = loader == null ? null : loader.ReportDoc;
                 }
             }));
@@ -87,9 +86,9 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void PrintsContractWithTemplateTextsFormulasAndSignatureRow()
         {
-            int contractId = CrTestKit.NewContract("Üzlethelyiség bérlet");
+            int contractId = ModuleFormKit.NewContract("Üzlethelyiség bérlet");
             mContracts.Add(contractId);
-            List<CMessageBox.Message> messages = new List<CMessageBox.Message>();
+            List<string> messages = new List<string>();
             string shown;
             ReportDocument report = Preview(contractId, true, messages, out shown);
 
@@ -112,25 +111,25 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void WithoutTemplateNothingIsPrinted()
         {
-            int contractId = CrTestKit.NewContract("Sablon nélkül");
+            int contractId = ModuleFormKit.NewContract("Sablon nélkül");
             mContracts.Add(contractId);
-            List<CMessageBox.Message> messages = new List<CMessageBox.Message>();
+            List<string> messages = new List<string>();
             string shown;
             Preview(contractId, false, messages, out shown);
 
             Assert.Null(shown);
-            Assert.Equal("A kötelező mezők nincsenek kitöltve.", Assert.Single(messages).Text);
+            Assert.Equal("A kötelező mezők nincsenek kitöltve.", Assert.Single(messages));
         }
 
         [Fact]
         public void UnknownContractGivesAnEmptyReport()
         {
-            List<CMessageBox.Message> messages = new List<CMessageBox.Message>();
+            List<string> messages = new List<string>();
             string shown;
             Preview(-1, true, messages, out shown);
 
             Assert.Null(shown);
-            Assert.Equal(new ReportEmptyException().Message, Assert.Single(messages).Text);
+            Assert.Equal(new ReportEmptyException().Message, Assert.Single(messages));
         }
     }
 }

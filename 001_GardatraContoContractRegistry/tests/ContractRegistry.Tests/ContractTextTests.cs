@@ -1,15 +1,11 @@
 using System;
-using System.Collections.Generic;
 using System.Data;
 using System.IO;
-using System.Reflection;
-using System.Threading;
 using System.Windows.Forms;
-using Gardatra.Base;
 using Gardatra.Conto.ContractRegistry.Report;
 using Gardatra.Custom;
-using MySqlConnector;
 using Xunit;
+using static Gardatra.Conto.ContractRegistry.Tests.ModuleFormKit;
 
 namespace Gardatra.Conto.ContractRegistry.Tests
 {
@@ -137,90 +133,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 ids[i] = table.Rows[i][column].ToString();
             Array.Sort(ids);
             return ids;
-        }
-
-        private static object Scalar(string sql, params object[] nameValues)
-        {
-            using (MySqlConnection cn = new MySqlConnection(Environment.GetEnvironmentVariable("CR_CONNECTION_STRING")))
-            using (MySqlCommand cmd = new MySqlCommand(sql, cn))
-            {
-                for (int i = 0; i < nameValues.Length; i += 2)
-                    cmd.Parameters.AddWithValue((string)nameValues[i], nameValues[i + 1]);
-                cn.Open();
-                return cmd.ExecuteScalar();
-            }
-        }
-
-        /// <summary>Runs work on an STA thread; the messages shown meanwhile are answered Yes and returned.</summary>
-        private static List<string> RunUi(Action work)
-        {
-            List<string> messages = new List<string>();
-            Exception error = null;
-            Thread thread = new Thread(delegate ()
-            {
-                CMessageBox.Handler = delegate (CMessageBox.Message m) { messages.Add(m.ToString()); return DialogResult.Yes; };
-                try
-                {
-                    work();
-                }
-                catch (Exception ex)
-                {
-                    error = ex;
-                }
-            });
-            thread.SetApartmentState(ApartmentState.STA);
-            thread.Start();
-            thread.Join();
-            if (error != null)
-                throw new Exception("UI work failed: " + error.Message, error);
-            return messages;
-        }
-
-        /// <summary>Handles the next modal form of type T once it shows.</summary>
-        private static void WhenShown<T>(Action<T> answer) where T : Form
-        {
-            System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
-            timer.Tick += delegate
-            {
-                foreach (Form form in Application.OpenForms)
-                {
-                    if (form is T && form.Visible)
-                    {
-                        timer.Stop();
-                        timer.Dispose();
-                        answer((T)form);
-                        return;
-                    }
-                }
-            };
-            timer.Start();
-        }
-
-        private static MemberInfo Member(object owner, string name)
-        {
-            for (Type type = owner.GetType(); type != null; type = type.BaseType)
-            {
-                MemberInfo[] found = type.GetMember(name, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public);
-                if (found.Length > 0)
-                    return found[0];
-            }
-            throw new MissingMemberException(owner.GetType().Name, name);
-        }
-
-        private static T Field<T>(object owner, string name)
-        {
-            return (T)((FieldInfo)Member(owner, name)).GetValue(owner);
-        }
-
-        private static object Call(object owner, string name, params object[] args)
-        {
-            return ((MethodInfo)Member(owner, name)).Invoke(owner, args);
-        }
-
-        private static void Click(Form form, string button)
-        {
-            Field<Button>(form, button).PerformClick();
-            Application.DoEvents();
         }
     }
 }

@@ -10,22 +10,44 @@ using MySqlConnector;
 namespace Gardatra.Conto.ContractRegistry.Tests
 {
     /// <summary>
-    /// Plumbing of the contract card dialog tests: the database through MySqlConnector, a contract to work on,
-    /// forms run on an STA thread with their message boxes answered, and the forms' private fields.
+    /// Plumbing of the module's form tests: the database through MySqlConnector (as DESIGN.md asks), a contract to
+    /// work on, forms run on an STA thread with their message boxes answered, and the forms' private fields.
     /// </summary>
     internal static class ModuleFormKit
     {
         public static object Scalar(string sql, params object[] nameValues)
         {
-            using (MySqlConnection connection = new MySqlConnection(Environment.GetEnvironmentVariable("CR_CONNECTION_STRING")))
+            using (MySqlConnection connection = Open())
             {
-                connection.Open();
-                MySqlCommand command = new MySqlCommand(sql, connection);
-                for (int i = 0; i < nameValues.Length; i += 2)
-                    command.Parameters.AddWithValue((string)nameValues[i], nameValues[i + 1] ?? DBNull.Value);
-                object value = command.ExecuteScalar();
+                object value = Command(connection, sql, nameValues).ExecuteScalar();
                 return value == DBNull.Value ? null : value;
             }
+        }
+
+        public static DataTable Query(string sql, params object[] nameValues)
+        {
+            using (MySqlConnection connection = Open())
+            using (MySqlDataReader reader = Command(connection, sql, nameValues).ExecuteReader())
+            {
+                DataTable table = new DataTable();
+                table.Load(reader);
+                return table;
+            }
+        }
+
+        private static MySqlConnection Open()
+        {
+            MySqlConnection connection = new MySqlConnection(Environment.GetEnvironmentVariable("CR_CONNECTION_STRING"));
+            connection.Open();
+            return connection;
+        }
+
+        private static MySqlCommand Command(MySqlConnection connection, string sql, object[] nameValues)
+        {
+            MySqlCommand command = new MySqlCommand(sql, connection);
+            for (int i = 0; i < nameValues.Length; i += 2)
+                command.Parameters.AddWithValue((string)nameValues[i], nameValues[i + 1] ?? DBNull.Value);
+            return command;
         }
 
         public static long Count(string sql, params object[] nameValues)
@@ -40,6 +62,16 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 + "VALUES (1, CURDATE(), @Name, 'Tárgy', 1, 1); SELECT LAST_INSERT_ID()", "@Name", name));
             Scalar("INSERT INTO ContractUsers (ContractId, UserId, RightTypeId) VALUES (@Id, 1, 2), (@Id, 2, 1)", "@Id", id);
             return id;
+        }
+
+        /// <summary>Deletes contracts made by a test (through their avatars, as the contract list does) and their invoices.</summary>
+        public static void DeleteContracts(IEnumerable<int> contractIds)
+        {
+            foreach (int id in contractIds)
+            {
+                Scalar("DELETE FROM Invoice WHERE Id IN (SELECT InvoiceId FROM ContractInvoicingEvent WHERE ContractId = @Id)", "@Id", id);
+                Scalar("DELETE FROM Avatar WHERE Id = (SELECT AvatarId FROM Contract WHERE Id = @Id)", "@Id", id);
+            }
         }
 
         public static int AvatarOf(int contractId)
@@ -57,7 +89,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 CMessageBox.Handler = delegate (CMessageBox.Message m)
                 {
                     messages.Add(m.ToString());
-                    return m.Buttons == MessageBoxButtons.YesNo ? DialogResult.Yes : DialogResult.OK;
+                    return m.Buttons == MessageBoxButtons.YesNo || m.Buttons == MessageBoxButtons.YesNoCancel
+                        ? DialogResult.Yes : DialogResult.OK;
                 };
                 try
                 {
@@ -80,16 +113,22 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         /// <summary>When the next form of type T shows, runs answer on it (once).</summary>
         public static void WhenShown<T>(Action<T> answer) where T : Form
         {
+            WhenShown(f => f is T, f => answer((T)f));
+        }
+
+        /// <summary>When the next visible form that match accepts shows, runs answer on it (once).</summary>
+        public static void WhenShown(Func<Form, bool> match, Action<Form> answer)
+        {
             System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
             timer.Tick += delegate
             {
                 foreach (Form form in Application.OpenForms)
                 {
-                    if (form is T && form.Visible)
+                    if (form.Visible && match(form))
                     {
                         timer.Stop();
                         timer.Dispose();
-                        answer((T)form);
+                        answer(form);
                         return;
                     }
                 }

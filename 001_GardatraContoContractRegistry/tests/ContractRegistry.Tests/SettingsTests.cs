@@ -1,12 +1,12 @@
 using System;
 using System.Collections.Generic;
 using System.Data;
-using System.Reflection;
 using System.Windows.Forms;
 using Gardatra.Base;
 using Gardatra.Custom;
 using MySqlConnector;
 using Xunit;
+using static Gardatra.Conto.ContractRegistry.Tests.ModuleFormKit;
 
 namespace Gardatra.Conto.ContractRegistry.Tests
 {
@@ -182,11 +182,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             return (T)form.Controls.Find(name, true)[0];
         }
 
-        private static T Field<T>(object owner, string name)
-        {
-            return (T)owner.GetType().GetField(name, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(owner);
-        }
-
         private static MySqlConnection Connect()
         {
             MySqlConnection cn = new MySqlConnection(Environment.GetEnvironmentVariable("CR_CONNECTION_STRING"));
@@ -212,15 +207,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         {
             using (MySqlConnection cn = Connect())
                 Command(cn, sql, nameValues).ExecuteNonQuery();
-        }
-
-        private static DataTable Query(string sql)
-        {
-            DataTable table = new DataTable();
-            using (MySqlConnection cn = Connect())
-            using (MySqlDataReader reader = Command(cn, sql, new object[0]).ExecuteReader())
-                table.Load(reader);
-            return table;
         }
     }
 }

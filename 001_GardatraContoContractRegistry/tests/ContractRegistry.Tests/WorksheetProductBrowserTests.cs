@@ -6,11 +6,10 @@ using Xunit;
 
 namespace Gardatra.Conto.ContractRegistry.Tests
 {
-    /// <summary>WorksheetProductBrowser as the invoicing set-up's picker: products (true) or services (false).</summary>
+    /// <summary>WorksheetProductBrowser as the invoicing set-up's picker of services (ContractInvoicingTests picks a product).</summary>
     public class WorksheetProductBrowserTests
     {
         [Theory]
-        [InlineData(true, "Irodaszer csomag", 1500, "db")]
         [InlineData(false, "Karbantartási díj", 25000, "hó")]
         public void PicksAnItemOfTheChosenKind(bool isProduct, string name, int price, string unit)
         {
@@ -19,16 +18,16 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             decimal pickedPrice = 0;
             int pickedTax = 0;
             DialogResult result = DialogResult.None;
-            var messages = CrTestKit.RunUi(delegate
+            var messages = ModuleFormKit.RunUi(delegate
             {
                 WorksheetProductBrowser browser = new WorksheetProductBrowser(isProduct);
-                CrTestKit.WhenShown<WorksheetProductBrowser>(delegate (WorksheetProductBrowser shown)
+                ModuleFormKit.WhenShown<WorksheetProductBrowser>(delegate (WorksheetProductBrowser shown)
                 {
-                    CrTestKit.Call(shown, "Browser_RecRefreshCommand", shown, EventArgs.Empty);
-                    CBrowserGrid grid = CrTestKit.Field<CBrowserGrid>(shown, "Browser");
+                    ModuleFormKit.Call(shown, "Browser_RecRefreshCommand", shown, EventArgs.Empty);
+                    CBrowserGrid grid = ModuleFormKit.Field<CBrowserGrid>(shown, "Browser");
                     listed = grid.Rows.Cast<DataGridViewRow>().Select(r => r.Cells[1].Value.ToString()).ToArray();
                     grid.CurrentCell = grid.Rows[0].Cells[0];
-                    CrTestKit.Click(shown, "OkBtn");
+                    ModuleFormKit.Click(shown, "OkBtn");
                 });
                 result = browser.SafeShowDialog();
                 pickedName = browser.PName;

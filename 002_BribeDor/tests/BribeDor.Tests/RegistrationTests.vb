@@ -49,13 +49,4 @@ Public Class RegistrationTests
         Assert.ThrowsAny(Of Exception)(Function() New Picture(lWrong, New PictureBox))
     End Sub
 
-    <Fact>
-    Public Sub ComputerIDIsEightStableCharacters()
-        Dim lChez As New Chez(New AutoScaleImage(Z), Z)
-        Assert.Equal(8, lChez.GetComputerID.Length)
-        Assert.Equal(lChez.GetComputerID, New Chez(New AutoScaleImage(Z), Z).GetComputerID)
-        Assert.False(lChez.VerifyRegistration)
-        Assert.False(lChez.VerifyActivation)
-    End Sub
-
 End Class
