@@ -1,6 +1,9 @@
 Imports System.IO
 Imports System.Runtime.Serialization.Formatters.Binary
 
+' Mono's libgdiplus is not safe to draw text on several threads at once (empty images, crashes): one test at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Shared setup of the tests: the daily check code, images of rendered text, a segment on
 ''' OCR's default settings and small files in a scratch folder.
