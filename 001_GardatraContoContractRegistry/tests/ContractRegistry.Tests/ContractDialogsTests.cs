@@ -79,6 +79,42 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         }
 
         [Fact]
+        public void OnTheCardAToDoIsCancelledWithItsReasonAndTheOpenOnesClosedByANewOne()
+        {
+            int contractId = NewContract("Teendők a kártyán");
+            Scalar("INSERT INTO ContractTodo (ContractId, Name, EventDate, TypeId) VALUES (@C, 'Elvetendő', NOW() - INTERVAL 2 DAY, 0), "
+                + "(@C, 'Nyitott', NOW() - INTERVAL 1 DAY, 0)", "@C", contractId);
+            List<string> messages = RunUi(delegate
+            {
+                Gardatra.Base.CInputBox.Handler = delegate (string caption, string prompt, ref string value)
+                {
+                    value = "Már nem kell";
+                    return DialogResult.OK;
+                };
+                using (ContractDialog card = CardKit.Open(contractId, 1))
+                {
+                    CBrowserGrid todos = Field<CBrowserGrid>(card, "Browser");
+                    todos.CurrentCell = todos.Rows[0].Cells[Field<DataGridViewColumn>(card, "browserNameColumn").Index];
+                    todos.PerformDelete();
+
+                    WhenShown<ContractTodoDialog>(delegate (ContractTodoDialog form)
+                    {
+                        Enter(Field<TextEdit>(form, "NameTextBox"), "Value", "Új teendő");
+                        Ok(form);
+                    });
+                    todos.PerformInsert();
+                    Assert.Equal(3, todos.Rows.Count);
+                }
+            });
+            Assert.Equal(new[] { "Kiválasztott teendőt sztornózni?", "Utolsó teendő lezárásra kerüljön?" }, messages.ToArray());
+            Assert.Equal("1 Már nem kell", Scalar("SELECT CONCAT(TypeId, ' ', StornoNote) FROM ContractTodo WHERE ContractId = @C AND Name = 'Elvetendő'", "@C", contractId));
+            Assert.Equal(2, Convert.ToInt32(Scalar("SELECT TypeId FROM ContractTodo WHERE ContractId = @C AND Name = 'Nyitott'", "@C", contractId)));
+            Assert.Equal(0, Convert.ToInt32(Scalar("SELECT TypeId FROM ContractTodo WHERE ContractId = @C AND Name = 'Új teendő'", "@C", contractId)));
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @C AND LogText = 'Teendő sztornírozása: Elvetendő'", "@C", contractId));
+            Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @C AND LogText LIKE 'Teendő lezárása: %'", "@C", contractId));
+        }
+
+        [Fact]
         public void SignedFileIsAttachedWithTheStatusChangeAndViewedFromTheList()
         {
             int contractId = NewContract("Aláírt");
