@@ -344,12 +344,12 @@ namespace Gardatra.Conto.ContractRegistry.InvoiceGeneratingBrowserDataSetTableAd
 
     public class GetMaxIncoiceDateTableAdapter : TableAdapterBase
     {
-        /// <summary>The latest invoice date of the invoice pad; 1900-01-01 while the pad has no invoice.</summary>
+        /// <summary>The latest invoice date of the invoice pad; the start of its tax year while the pad has no invoice.</summary>
         public int Fill(InvoiceGeneratingBrowserDataSet.GetMaxIncoiceDateDataTable table, int invoiceFileId)
         {
             return FillTable(table,
-                "SELECT ISNULL(MAX(InvoiceDate), CAST('19000101' AS datetime)) AS MaxIncoiceDate FROM dbo.Invoice "
-                + "WHERE InvoiceFileId = @InvoiceFileId",
+                "SELECT ISNULL(MAX(InvoiceDate), (SELECT t.StartDate FROM dbo.InvoiceFile f JOIN dbo.TaxYear t ON t.Id = f.TaxYearId "
+                + "WHERE f.Id = @InvoiceFileId)) AS MaxIncoiceDate FROM dbo.Invoice WHERE InvoiceFileId = @InvoiceFileId",
                 "@InvoiceFileId", invoiceFileId);
         }
     }

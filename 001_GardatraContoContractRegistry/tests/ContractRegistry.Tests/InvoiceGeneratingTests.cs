@@ -113,11 +113,16 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Null(Scalar("SELECT InvoiceId FROM ContractInvoicingEvent WHERE Id = @p0", removed));
         }
 
-        [Fact]
-        public void AnEmptyInvoiceDateTakesThePadsLastInvoiceDate()
+        [Theory]
+        [InlineData(true)]
+        [InlineData(false)]
+        public void AnEmptyInvoiceDateTakesThePadsLastInvoiceDateOrItsTaxYearsStart(bool padHasInvoice)
         {
             DateTime last = DateTime.Today.AddDays(-2);
-            Insert("INSERT INTO Invoice (InvoiceFileId, VoucherNum, InvoiceDate, CurrencyId, PaymentId) VALUES (@p0, 'T-0', @p1, 'HUF', 1)", mPadId, last);
+            if (padHasInvoice)
+                Insert("INSERT INTO Invoice (InvoiceFileId, VoucherNum, InvoiceDate, CurrencyId, PaymentId) VALUES (@p0, 'T-0', @p1, 'HUF', 1)", mPadId, last);
+            else
+                last = (DateTime)Scalar("SELECT StartDate FROM TaxYear WHERE StartDate <= CURDATE() AND EndDate >= CURDATE()");
             int eventId = AddContract(1);
             using (InvoiceGeneratingBrowser form = Open(DateTime.Today))
                 Run(form, null);
