@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.Data;
 using System.Data.SqlClient;
-using System.Reflection;
 using System.Text.RegularExpressions;
 
 namespace Gardatra.Conto.ContractRegistry
@@ -92,16 +91,6 @@ namespace Gardatra.Conto.ContractRegistry
             DataRow[] rows = new DataRow[table.Rows.Count];
             table.Rows.CopyTo(rows, 0);
             return Update(rows);
-        }
-
-        public virtual int Update(DataSet dataSet)
-        {
-            throw new NotSupportedException();
-        }
-
-        public virtual int Update(DataRow row)
-        {
-            return Update(new DataRow[] { row });
         }
 
         public virtual int Update(DataRow[] rows)
