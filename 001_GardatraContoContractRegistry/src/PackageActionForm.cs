@@ -48,12 +48,6 @@ namespace Gardatra.Conto.ContractRegistry
         /// <summary>The contract's avatar the messages are stored on; when not given it is read from the contract.</summary>
         public int AvatarId { get; set; }
 
-        /// <summary>The recipients offered: Selected, Name, Mobile, Email.</summary>
-        public DataTable Recipients
-        {
-            get { return recipientTable; }
-        }
-
         public string Subject
         {
             get { return SubjectTextBox.Text; }
@@ -64,18 +58,6 @@ namespace Gardatra.Conto.ContractRegistry
         {
             get { return MessageTextBox.Text; }
             set { MessageTextBox.Text = value; }
-        }
-
-        public bool IsEmail
-        {
-            get { return EmailCheckBox.Checked; }
-            set { EmailCheckBox.Checked = value; }
-        }
-
-        public bool IsSms
-        {
-            get { return SmsCheckBox.Checked; }
-            set { SmsCheckBox.Checked = value; }
         }
 
         protected override void SafeLoad()

@@ -34,8 +34,6 @@ namespace Gardatra.Conto.ContractRegistry
                 Column("ProcessStatus", typeof(int));
                 Key("Id");
             }
-
-            public DataColumn ProcessStatusColumn { get { return Columns["ProcessStatus"]; } }
         }
 
         public class ContractRow : TypedDataRow
@@ -44,8 +42,6 @@ namespace Gardatra.Conto.ContractRegistry
             {
             }
 
-            public int Id { get { return Get<int>("Id"); } }
-            public int AvatarId { get { return Get<int>("AvatarId"); } }
             public int ContractFileId { get { return Get<int>("ContractFileId"); } set { Set("ContractFileId", value); } }
             public string VoucherNum { get { return Get<string>("VoucherNum"); } }
             public string Name { get { return Get<string>("Name"); } }
@@ -71,7 +67,6 @@ namespace Gardatra.Conto.ContractRegistry
             {
             }
 
-            public int Id { get { return Get<int>("Id"); } }
             public string Name { get { return Get<string>("Name"); } }
             public int FinalizedFileId { get { return Get<int>("FinalizedFileId"); } }
             public int ArchiveFileId { get { return Get<int>("ArchiveFileId"); } }

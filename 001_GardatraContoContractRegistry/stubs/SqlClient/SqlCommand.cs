@@ -28,26 +28,8 @@ namespace System.Data.SqlClient
             Connection = connection;
         }
 
-        public SqlCommand(string commandText, SqlConnection connection, SqlTransaction transaction)
-            : this(commandText, connection)
-        {
-            Transaction = transaction;
-        }
-
         /// <summary>The T-SQL as given; it is rewritten for MariaDB when the command runs.</summary>
         public string CommandText { get; set; }
-
-        public CommandType CommandType
-        {
-            get { return mInner.CommandType; }
-            set { mInner.CommandType = value; }
-        }
-
-        public int CommandTimeout
-        {
-            get { return mInner.CommandTimeout; }
-            set { mInner.CommandTimeout = value; }
-        }
 
         public SqlConnection Connection
         {
@@ -115,11 +97,6 @@ namespace System.Data.SqlClient
         {
             mInner.CommandText = mInner.CommandType == CommandType.Text ? TSql.ToMariaDb(CommandText) : CommandText;
             mInner.Transaction = Transaction == null ? null : Transaction.Inner;
-        }
-
-        public void Cancel()
-        {
-            mInner.Cancel();
         }
 
         protected override void Dispose(bool disposing)

@@ -9,11 +9,6 @@ namespace System.Data.SqlClient
     {
         private string mConnectionString;
 
-        public SqlConnection()
-            : this(null)
-        {
-        }
-
         public SqlConnection(string connectionString)
         {
             Inner = new MySqlConnection();
@@ -30,21 +25,6 @@ namespace System.Data.SqlClient
                 mConnectionString = value;
                 Inner.ConnectionString = value ?? string.Empty;
             }
-        }
-
-        public string Database
-        {
-            get { return Inner.Database; }
-        }
-
-        public string DataSource
-        {
-            get { return Inner.DataSource; }
-        }
-
-        public int ConnectionTimeout
-        {
-            get { return Inner.ConnectionTimeout; }
         }
 
         public ConnectionState State
@@ -69,18 +49,6 @@ namespace System.Data.SqlClient
             Inner.Close();
         }
 
-        public void ChangeDatabase(string database)
-        {
-            try
-            {
-                Inner.ChangeDatabase(database);
-            }
-            catch (MySqlException ex)
-            {
-                throw new SqlException(ex);
-            }
-        }
-
         public SqlTransaction BeginTransaction()
         {
             return BeginTransaction(IsolationLevel.Unspecified);
@@ -96,11 +64,6 @@ namespace System.Data.SqlClient
             {
                 throw new SqlException(ex);
             }
-        }
-
-        public SqlCommand CreateCommand()
-        {
-            return new SqlCommand(null, this);
         }
 
         protected override void Dispose(bool disposing)

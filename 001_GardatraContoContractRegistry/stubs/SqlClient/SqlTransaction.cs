@@ -21,11 +21,6 @@ namespace System.Data.SqlClient
             get { return Inner.Connection == null ? null : mConnection; }
         }
 
-        public IsolationLevel IsolationLevel
-        {
-            get { return Inner.IsolationLevel; }
-        }
-
         public void Commit()
         {
             try
