@@ -9,4 +9,6 @@ export MONO_IOMAP=all
 bash tools/db.sh start fresh || exit 1
 trap 'bash tools/db.sh stop' EXIT
 dotnet build Solution.slnx -nologo -v q || exit 1
-xvfb-run -a dotnet test Solution.slnx --no-build -nologo --logger "console;verbosity=normal"
+# A test still running after 3 minutes is a hang: the blame collector names it and ends the run (no dump).
+xvfb-run -a dotnet test Solution.slnx --no-build -nologo --logger "console;verbosity=normal" \
+  --blame-hang-timeout 3m --blame-hang-dump-type none

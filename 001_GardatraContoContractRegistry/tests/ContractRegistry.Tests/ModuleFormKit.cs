@@ -119,40 +119,70 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         /// <summary>When the next visible form that match accepts shows, runs answer on it (once).</summary>
         public static void WhenShown(Func<Form, bool> match, Action<Form> answer)
         {
-            System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
-            timer.Tick += delegate
+            Answer(delegate
             {
                 foreach (Form form in Application.OpenForms)
-                {
                     if (form.Visible && match(form))
-                    {
-                        timer.Stop();
-                        timer.Dispose();
-                        answer(form);
-                        return;
-                    }
-                }
-            };
-            timer.Start();
+                        return form;
+                return null;
+            }, answer, f => f.Close());
         }
 
         /// <summary>Answers the next open-file dialog with path, as the user typing it and pressing Open.</summary>
         public static void WhenFileAsked(string path)
         {
+            Action<Form> open = delegate (Form form)
+            {
+                FileDialog dialog = (FileDialog)form.GetType().GetField("owner", BindingFlags.Instance | BindingFlags.NonPublic)?.GetValue(form)
+                    ?? FindFileDialog(form);
+                Field<ComboBox>(dialog, "fileNameComboBox").Text = path;
+                Field<Button>(dialog, "openSaveButton").PerformClick();
+            };
+            Answer(delegate
+            {
+                foreach (Form form in Application.OpenForms)
+                    if (form.Visible && form.GetType().Name == "DialogForm")
+                        return form;
+                return null;
+            }, open, open);
+        }
+
+        /// <summary>
+        /// A timer finds the form and answers it once. Mono's ShowDialog pumps messages while it maps the window, before
+        /// its modal loop runs, so a tick may answer a dialog still being shown: the close is then lost, or the loop waits
+        /// for a message that never comes. So the timer ticks on (waking the loop) until the answered form is gone, and
+        /// a modal one still up a second later gets again.
+        /// </summary>
+        private static void Answer(Func<Form> find, Action<Form> answer, Action<Form> again)
+        {
+            Form answered = null;
+            bool busy = false;
+            int ticks = 0;
             System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer { Interval = 50 };
             timer.Tick += delegate
             {
-                foreach (Form form in Application.OpenForms)
-                {
-                    if (!form.Visible || form.GetType().Name != "DialogForm")
-                        continue;
-                    FileDialog dialog = (FileDialog)form.GetType().GetField("owner", BindingFlags.Instance | BindingFlags.NonPublic)?.GetValue(form)
-                        ?? FindFileDialog(form);
-                    timer.Stop();
-                    timer.Dispose();
-                    Field<ComboBox>(dialog, "fileNameComboBox").Text = path;
-                    Field<Button>(dialog, "openSaveButton").PerformClick();
+                if (busy)
                     return;
+                busy = true;
+                try
+                {
+                    if (answered == null)
+                    {
+                        answered = find();
+                        if (answered != null)
+                            answer(answered);
+                    }
+                    else if (answered.IsDisposed || !answered.Visible || !answered.Modal)
+                    {
+                        timer.Stop();
+                        timer.Dispose();
+                    }
+                    else if (++ticks % 20 == 0)
+                        again(answered);
+                }
+                finally
+                {
+                    busy = false;
                 }
             };
             timer.Start();
