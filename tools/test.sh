@@ -10,6 +10,5 @@ bash tools/db.sh start fresh || exit 1
 trap 'bash tools/db.sh stop' EXIT
 dotnet build Solution.slnx -nologo -v q || exit 1
 # A test still running after 3 minutes is a hang: the blame collector names it and ends the run (no dump).
-# The X display is sought from the port's number up, so runs on other ports do not race for the same display.
-xvfb-run -a -n "$CR_DB_PORT" dotnet test Solution.slnx --no-build -nologo --logger "console;verbosity=normal" \
+xvfb-run -a dotnet test Solution.slnx --no-build -nologo --logger "console;verbosity=normal" \
   --blame-hang-timeout 3m --blame-hang-dump-type none
