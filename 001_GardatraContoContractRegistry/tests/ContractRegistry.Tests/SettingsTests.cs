@@ -4,7 +4,6 @@ using System.Data;
 using System.Windows.Forms;
 using Gardatra.Base;
 using Gardatra.Custom;
-using MySqlConnector;
 using Xunit;
 using static Gardatra.Conto.ContractRegistry.Tests.ModuleFormKit;
 
@@ -15,7 +14,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
     {
         private readonly List<string> mMessages = new List<string>();
         private readonly DataTable mSavedSetting = Query("SELECT * FROM ContractSetting");
-        private readonly string mSavedParam = Convert.ToString(Value("SELECT Value FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'"));
+        private readonly string mSavedParam = Convert.ToString(Scalar("SELECT Value FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'"));
 
         public SettingsTests()
         {
@@ -26,12 +25,12 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         {
             CMessageBox.Handler = null;
             DataRow s = mSavedSetting.Rows[0];
-            Execute("UPDATE ContractSetting SET VoucherFormat = @F, VoucherDigits = @D, VoucherSepFirst = @SF, VoucherSepLast = @SL, "
+            Scalar("UPDATE ContractSetting SET VoucherFormat = @F, VoucherDigits = @D, VoucherSepFirst = @SF, VoucherSepLast = @SL, "
                 + "YearNum = @Y, ClientNoId = @C WHERE Id = @Id", "@F", s["VoucherFormat"], "@D", s["VoucherDigits"],
                 "@SF", s["VoucherSepFirst"], "@SL", s["VoucherSepLast"], "@Y", s["YearNum"], "@C", s["ClientNoId"], "@Id", s["Id"]);
-            Execute("DELETE FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'");
+            Scalar("DELETE FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'");
             if (mSavedParam.Length > 0)
-                Execute("INSERT INTO PluginParam (Id, Value) VALUES ('b7249edb-332b-4b15-b823-81c11b4b6950', @V)", "@V", mSavedParam);
+                Scalar("INSERT INTO PluginParam (Id, Value) VALUES ('b7249edb-332b-4b15-b823-81c11b4b6950', @V)", "@V", mSavedParam);
         }
 
         [Fact]
@@ -82,7 +81,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 Get<Button>(form, "CancelBtn").PerformClick();
                 Assert.Equal(mSavedSetting.Rows[0]["YearNum"], Field<SettingsDataSet>(form, "settingsDataSet").ContractSetting.Rows[0]["YearNum"]);
             }
-            Assert.Equal(mSavedSetting.Rows[0]["YearNum"], Value("SELECT YearNum FROM ContractSetting ORDER BY Id LIMIT 1"));
+            Assert.Equal(mSavedSetting.Rows[0]["YearNum"], Scalar("SELECT YearNum FROM ContractSetting ORDER BY Id LIMIT 1"));
         }
 
         [Fact]
@@ -96,7 +95,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 more.ArchiveDb = "cr_archive";
                 PressOk(form);
             }
-            Assert.Contains("xs:schema", Convert.ToString(Value("SELECT Value FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'")));
+            Assert.Contains("xs:schema", Convert.ToString(Scalar("SELECT Value FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'")));
             SettingsValue sv = new SettingsValue();
             sv.Load();
             Assert.Equal(image, sv.SignatureImage);
@@ -133,7 +132,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 rightId = (int)right["Id"];
             }
             Assert.True(rightId > 0);
-            Assert.Equal("+36 30 123 4567", Value("SELECT Value FROM ContractUserChannel WHERE ContractUserRightId = @Id AND ChannelId = 1", "@Id", rightId));
+            Assert.Equal("+36 30 123 4567", Scalar("SELECT Value FROM ContractUserChannel WHERE ContractUserRightId = @Id AND ChannelId = 1", "@Id", rightId));
             using (Settings form = Open())
             {
                 SettingsDataSet ds = Field<SettingsDataSet>(form, "settingsDataSet");
@@ -142,8 +141,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 ds.ContractUserRight.Select("Id = " + rightId)[0].Delete();
                 PressOk(form);
             }
-            Assert.Equal(0L, Value("SELECT COUNT(*) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
-            Assert.Equal(0L, Value("SELECT COUNT(*) FROM ContractUserChannel WHERE ContractUserRightId = @Id", "@Id", rightId));
+            Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
+            Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM ContractUserChannel WHERE ContractUserRightId = @Id", "@Id", rightId));
             Assert.Empty(mMessages);
         }
 
@@ -180,33 +179,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         private static T Get<T>(Form form, string name) where T : Control
         {
             return (T)form.Controls.Find(name, true)[0];
-        }
-
-        private static MySqlConnection Connect()
-        {
-            MySqlConnection cn = new MySqlConnection(Environment.GetEnvironmentVariable("CR_CONNECTION_STRING"));
-            cn.Open();
-            return cn;
-        }
-
-        private static MySqlCommand Command(MySqlConnection cn, string sql, object[] nameValues)
-        {
-            MySqlCommand cmd = new MySqlCommand(sql, cn);
-            for (int i = 0; i < nameValues.Length; i += 2)
-                cmd.Parameters.AddWithValue((string)nameValues[i], nameValues[i + 1]);
-            return cmd;
-        }
-
-        private static object Value(string sql, params object[] nameValues)
-        {
-            using (MySqlConnection cn = Connect())
-                return Command(cn, sql, nameValues).ExecuteScalar();
-        }
-
-        private static void Execute(string sql, params object[] nameValues)
-        {
-            using (MySqlConnection cn = Connect())
-                Command(cn, sql, nameValues).ExecuteNonQuery();
         }
     }
 }
