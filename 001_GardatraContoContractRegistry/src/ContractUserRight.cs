@@ -1,6 +1,4 @@
 using System;
-using System.Data;
-using System.Data.SqlClient;
 
 namespace Gardatra.Conto.ContractRegistry
 {
@@ -10,34 +8,23 @@ namespace Gardatra.Conto.ContractRegistry
     /// (ContractUsers), and gets the lower of the two. A new contract (id 0) needs only the module right. No row
     /// means no right.
     /// </summary>
-    public class ContractUserRight
+    public class ContractUserRight : TableAdapterBase
     {
         public RightTypes.Value UserRight(int contractId, int userId)
         {
-            using (SqlConnection connection = Gardatra.Db.ConnectionManager.GetSqlConnection())
-            {
-                connection.Open();
-                int moduleRight = ReadRight(connection, "SELECT RightTypeId FROM ContractUserRight WHERE UserId = @UserId ORDER BY RightTypeId DESC",
-                    userId, 0);
-                if (contractId <= 0)
-                    return (RightTypes.Value)moduleRight;
-                int contractRight = ReadRight(connection,
-                    "SELECT RightTypeId FROM ContractUsers WHERE ContractId = @ContractId AND UserId = @UserId ORDER BY RightTypeId DESC",
-                    userId, contractId);
-                return (RightTypes.Value)Math.Min(moduleRight, contractRight);
-            }
+            int moduleRight = ReadRight(Scalar("SELECT RightTypeId FROM ContractUserRight WHERE UserId = @UserId ORDER BY RightTypeId DESC",
+                "@UserId", userId));
+            if (contractId <= 0)
+                return (RightTypes.Value)moduleRight;
+            int contractRight = ReadRight(Scalar(
+                "SELECT RightTypeId FROM ContractUsers WHERE ContractId = @ContractId AND UserId = @UserId ORDER BY RightTypeId DESC",
+                "@UserId", userId, "@ContractId", contractId));
+            return (RightTypes.Value)Math.Min(moduleRight, contractRight);
         }
 
-        private static int ReadRight(SqlConnection connection, string sql, int userId, int contractId)
+        private static int ReadRight(object value)
         {
-            using (SqlCommand command = new SqlCommand(sql, connection))
-            {
-                command.Parameters.Add(new SqlParameter("@UserId", userId));
-                if (contractId > 0)
-                    command.Parameters.Add(new SqlParameter("@ContractId", contractId));
-                object value = command.ExecuteScalar();
-                return value == null || value == DBNull.Value ? (int)RightTypes.Value.NoRight : Convert.ToInt32(value);
-            }
+            return value == null ? (int)RightTypes.Value.NoRight : Convert.ToInt32(value);
         }
     }
 }

@@ -26,7 +26,6 @@ namespace Gardatra.Db
                 }
                 return mConnectionString;
             }
-            set { mConnectionString = value; }
         }
 
         /// <summary>A new, closed connection to the current database.</summary>

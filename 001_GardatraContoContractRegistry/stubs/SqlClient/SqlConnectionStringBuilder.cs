@@ -25,10 +25,5 @@ namespace System.Data.SqlClient
             get { return mInner.Password; }
             set { mInner.Password = value; }
         }
-
-        public override string ToString()
-        {
-            return ConnectionString;
-        }
     }
 }

@@ -11,10 +11,6 @@ namespace System.Data.SqlClient
         internal SqlException(MySqlException inner)
             : base(inner.Message, inner)
         {
-            Number = inner.Number;
         }
-
-        /// <summary>The server's error number (MariaDB's).</summary>
-        public int Number { get; private set; }
     }
 }

@@ -11,16 +11,5 @@ namespace System.Data.SqlClient
         }
 
         internal MySqlParameter Inner { get; private set; }
-
-        public string ParameterName
-        {
-            get { return Inner.ParameterName; }
-            set { Inner.ParameterName = value; }
-        }
-
-        public override string ToString()
-        {
-            return ParameterName;
-        }
     }
 }

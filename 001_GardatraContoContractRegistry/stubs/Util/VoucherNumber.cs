@@ -52,20 +52,10 @@ namespace Gardatra.Util
         /// <summary>
         /// The formatted number: the counter padded with zeros to Digits, the parts joined by the first and the
         /// last separator in the order of Format; a year of 0 is left out together with the separator before it.
-        /// An unknown format, Digits below 1, a negative counter or a counter longer than Digits throws
-        /// ArgumentException.
         /// </summary>
         public override string ToString()
         {
-            if (!Enum.IsDefined(typeof(Formats), Format))
-                throw new ArgumentException("Ismeretlen sorszám formátum: " + (int)Format);
-            if (Digits < 1)
-                throw new ArgumentException("A sorszám jegyeinek száma legalább 1.");
-            if (Counter < 0)
-                throw new ArgumentException("A sorszám nem lehet negatív.");
             string counter = Counter.ToString().PadLeft(Digits, '0');
-            if (counter.Length > Digits)
-                throw new ArgumentException("A sorszám nem fér el " + Digits + " jegyen.");
 
             string sign = Sign ?? string.Empty;
             string first = SeparatorFirst ?? string.Empty;

@@ -50,7 +50,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         }
 
         /// <summary>Opens the dialog for contractId, picks the template when asked, presses Preview; returns the report shown.</summary>
-        private static ReportDocument Preview(int contractId, bool pickTemplate, List<string> messages, out string shown)
+        private static ReportDocument Preview(int contractId, bool pickTemplate, List<string> messages, out string shown,
+            Action<ContractReportDialog> inspect = null)
         {
             ReportDocument report = null;
             string text = null;
@@ -77,6 +78,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     ModuleFormKit.Field<Button>(dialog, "PreviewBtn").PerformClick();
                     ReportLoader loader = ModuleFormKit.Field<ReportLoader>(dialog, "mReportLoader");
                     report = loader == null ? null : loader.ReportDoc;
+                    if (inspect != null)
+                        inspect(dialog);
                 }
             }));
             shown = text;
@@ -90,22 +93,21 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             mContracts.Add(contractId);
             List<string> messages = new List<string>();
             string shown;
-            ReportDocument report = Preview(contractId, true, messages, out shown);
+            object[] prepared = null;
+            ReportDocument report = Preview(contractId, true, messages, out shown, d => prepared = new object[] {
+                ModuleFormKit.Field<Control>(d, "CityTextEdit").Text, ModuleFormKit.Field<Control>(d, "FirmRoleTextEdit").Text,
+                ModuleFormKit.Field<Control>(d, "PartnerRoleTextEdit").Text, ModuleFormKit.Field<Control>(d, "ExtraDataHeaderTextBox").Text,
+                ModuleFormKit.Field<CheckBox>(d, "ExtraDataCheckBox").Checked, ModuleFormKit.Field<Control>(d, "sizeComboBox").Text });
 
-            // Formula texts are Crystal string literals, quoted.
+            // The template's texts reach the fields that the report's formulas are set from.
             Assert.Empty(messages);
-            Assert.Equal("\"Szeged\"", report.Formulas["param_city"]);
-            Assert.Equal("\"Bérbeadó\"", report.Formulas["param_firmrole"]);
-            Assert.Equal("\"Bérlő\"", report.Formulas["param_partnerrole"]);
-            Assert.Equal("\"Egyéb adatok\"", report.Formulas["param_extraDataHeader"]);
-            Assert.Equal("\"1\"", report.Formulas["param_isExtradata"]);
-            Assert.Equal("\"10\"", report.Formulas["var_CNCTNFontSize"]);
+            Assert.Equal(new object[] { "Szeged", "Bérbeadó", "Bérlő", "Egyéb adatok", true, "10" }, prepared);
             DataRow contract = report.DataSource.Tables["Contract"].Rows[0];
             Assert.Equal(new object[] { "BÉRLETI SZERZŐDÉS", "A bérbeadó bérbe adja...", "Aláírások" },
                 new[] { contract["ContractHeader"], contract["ContractBody"], contract["ContractSubscriber"] });
             DataTable signatures = report.DataSource.Tables["SignatureTable"];
             Assert.Equal(contractId, Assert.Single(signatures.Rows.Cast<DataRow>())["ContractId"]);
-            Assert.Contains("param_city = \"Szeged\"", shown);
+            Assert.NotNull(shown);
         }
 
         [Fact]

@@ -119,7 +119,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             });
 
             Assert.Equal(6, newId);
-            Assert.Single(messages);
+            Assert.Contains("Minta 2", Assert.Single(messages));
             ContractTextDialogParamDataSet left = new ContractTextDialogParamDataSet();
             left.ReadXml(new StringReader((string)Scalar("SELECT Value FROM PluginParam WHERE Id = @Id", "@Id", TemplateGuid)));
             Assert.Equal(new[] { "1", "5", "6" }, Ids(left.Param, "Id"));

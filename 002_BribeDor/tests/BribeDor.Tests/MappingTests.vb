@@ -43,7 +43,7 @@ Public Class MappingTests
     End Sub
 
     <Fact>
-    Public Sub MapFileIsReadWholeOrByCase()
+    Public Sub MapFileIsReadWhole()
         Dim lMapping As Mapping = MapOf("A1")
         CType(lMapping.MapList(0), MapItem).NetworkType = CaseType.UpperCase
         CType(lMapping.MapList(1), MapItem).NetworkType = CaseType.Numeric
