@@ -149,10 +149,11 @@ Public NotInheritable Class Engine
                 Count = 0
                 For x = 0 To Total - 1
                     MI = pMapping.MapList(x)
-                    ' Only map items whose NetworkType matches this network are kept, and their
-                    ' TargetOutput is renumbered from 0; items at source positions 2, 5 and 9
-                    ' become outputs 0, 1 and 2.
+                    ' Only copies of map items whose NetworkType matches this network are kept, and
+                    ' their TargetOutput is renumbered from 0 (the caller's items keep theirs);
+                    ' items at source positions 2, 5 and 9 become outputs 0, 1 and 2.
                     If MI.NetworkType = CType(mNetworkType, CaseType) Then
+                        MI = MI.Clone
                         MI.TargetOutput = Count
                         mMP.MapList.Add(MI)
                         Count += 1

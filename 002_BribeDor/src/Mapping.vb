@@ -363,6 +363,10 @@ End Class
         End Set
     End Property
 
+    Public Function Clone() As MapItem
+        Return DirectCast(Me.MemberwiseClone, MapItem)
+    End Function
+
     Public ReadOnly Property UnicodeCharacter() As String
         Get
             Return Convert.ToChar(Me.CodeValue).ToString

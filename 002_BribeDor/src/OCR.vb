@@ -230,15 +230,15 @@ Public NotInheritable Class OCR
         Public Function CompareTo(ByVal obj As Object) As Integer Implements System.IComparable.CompareTo
             'IComparable.CompareTo
             Dim lItem As AnalyzeItem = DirectCast(obj, AnalyzeItem)
-            If lItem.DuplicateResultOrder = Me.DuplicateCount AndAlso lItem.DuplicateCount = Me.DuplicateCount Then
+            If lItem.DuplicateResultOrder = Me.DuplicateResultOrder AndAlso lItem.DuplicateCount = Me.DuplicateCount Then
                 Return 0
             End If
 
-            If lItem.DuplicateResultOrder > Me.DuplicateCount AndAlso lItem.DuplicateCount > Me.DuplicateCount Then
+            If lItem.DuplicateResultOrder > Me.DuplicateResultOrder AndAlso lItem.DuplicateCount > Me.DuplicateCount Then
                 Return 1
             End If
 
-            If lItem.DuplicateResultOrder < Me.DuplicateCount AndAlso lItem.DuplicateCount < Me.DuplicateCount Then
+            If lItem.DuplicateResultOrder < Me.DuplicateResultOrder AndAlso lItem.DuplicateCount < Me.DuplicateCount Then
                 Return -1
             End If
             Return 0
@@ -681,12 +681,12 @@ Public NotInheritable Class OCR
     End Function
 
     Public Function ThinnedSampleString(ByVal i As Integer) As String
-        'Returns Original Sample from HashTable
+        'Returns Thinned Sample from HashTable
 
         Try
             If Me.VerifyRegistered(BribeDor.ProductTypes.Text) Then
                 Dim myVector As Vector
-                myVector = Me.m_segment.HashedOriginalMatrix(i)
+                myVector = CType(Me.m_segment.HashList(i), HashValue).ThinnedMatrix
                 Return myVector.PrintRTF()
             Else
                 Return ""
@@ -1246,13 +1246,13 @@ Public NotInheritable Class OCR
 
             Dim bi As RowStatisticBar
             Dim ThinSpaceX As Integer = 1
-            ' IterateBrightness preprocesses a new copy of m_bitmap on each pass rather than
-            ' m_bitmap itself. The copy is disposed in Finally.
+            ' Each pass preprocesses a new copy of m_bitmap, as PreProcess disposes its input.
+            ' The IterateBrightness copy is disposed in Finally as well.
             If Me.ErrorCorrection = ErrorCorrectionTypes.IterateBrightness Then
                 IterateBitmap = New System.Drawing.Bitmap(m_bitmap)
                 m_bitmap2 = m_bmp.PreProcess(IterateBitmap, Me.m_PageNumber, ThinSpaceX, Me.m_resize, False, 0, 0)
             Else
-                m_bitmap2 = m_bmp.PreProcess(m_bitmap, Me.m_PageNumber, ThinSpaceX, Me.m_resize, False, 0, 0)
+                m_bitmap2 = m_bmp.PreProcess(New System.Drawing.Bitmap(m_bitmap), Me.m_PageNumber, ThinSpaceX, Me.m_resize, False, 0, 0)
             End If
             Me.m_segment.SegmentBitmap = m_bitmap2
             ' The segmenter's brightness is set again from m_BrightnessInc, which the Brightness
@@ -1371,7 +1371,7 @@ Public NotInheritable Class OCR
                     If oRowStatisticBar.StatusCode = 0 Then
                         CountG += 1
                     End If
-                    CountI = oRowStatisticBar.InvalidCount
+                    CountI += oRowStatisticBar.InvalidCount
                 Next
                 ' AndAlso binds tighter than OrElse. Read it as: the first list by default, then
                 ' more bars with StatusCode 0, then on equal valid bars more bars in total, then
@@ -2563,7 +2563,7 @@ Public NotInheritable Class OCR
             totalsum += Analyze.CharacterCount
         Next
         ' Integer average of CharacterCount over the remaining runs.
-        sumaverage = System.Convert.ToInt32(totalsum \ totalcount)
+        If totalcount > 0 Then sumaverage = System.Convert.ToInt32(totalsum \ totalcount)
 
         If totalcount > 0 Then
 
@@ -2615,7 +2615,7 @@ Public NotInheritable Class OCR
         ' candidate is chosen.
         AnalyzeList.Sort(New AnalyzeSort(AnalyzeSort.SortColumns.Winners))
 
-        Analyze = CType(AnalyzeList(AnalyzeList.Count - 1), OCR.AnalyzeItem)
+        Analyze = CType(AnalyzeList(0), OCR.AnalyzeItem)
 
         AnalyzeList.Sort(New AnalyzeSort(AnalyzeSort.SortColumns.Winners2))
 

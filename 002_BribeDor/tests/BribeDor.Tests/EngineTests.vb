@@ -90,6 +90,30 @@ Public Class EngineTests
         Assert.NotEqual(AscW("H"c), Recognise(lEngine, lSegment, lFirst))
     End Sub
 
+    ''' <summary>
+    ''' A case engine built from the all-set engine's map, as VerifyNetworks builds it, numbers its
+    ''' own outputs and leaves the all-set map's numbers alone.
+    ''' </summary>
+    <Fact>
+    Public Sub ExceptionMarksTheCharactersOwnOutputInEachEngine()
+        Dim lMapping As Mapping = MapOf("AB12")
+        CType(lMapping.MapList(2), MapItem).NetworkType = CaseType.Numeric
+        CType(lMapping.MapList(3), MapItem).NetworkType = CaseType.Numeric
+        Dim lAllFile As String = ScratchFile("all.ocrb")
+        Call New BPN(Z, 144, 1, 4, 4, 1, 4).SaveNetworkToBinaryFile(lAllFile)
+        Dim lNumericFile As String = ScratchFile("numeric.ocrb")
+        Call New BPN(Z, 144, 1, 4, 2, 1, CaseType.Numeric).SaveNetworkToBinaryFile(lNumericFile)
+        Dim lAll As New Engine(Z, lAllFile, WriteMap(lMapping))
+        Dim lNumeric As New Engine(Z, lNumericFile, lAll.MP)
+
+        lAll.SetException(AscW("2"c))
+        lNumeric.SetException(AscW("2"c))
+
+        Assert.Equal("E", lAll.NN.OutputNodeList(3).TargetDescription)
+        Assert.NotEqual("E", lAll.NN.OutputNodeList(1).TargetDescription)
+        Assert.Equal("E", lNumeric.NN.OutputNodeList(1).TargetDescription)
+    End Sub
+
     <Fact>
     Public Sub OcrNamesItsNetworksWithTheExtensionBPNLoads()
         Dim lOCR As New OCR()

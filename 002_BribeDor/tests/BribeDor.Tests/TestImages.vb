@@ -67,6 +67,13 @@ Friend Module TestImages
         Next
     End Function
 
+    ''' <summary>
+    ''' Runs a private step of OCR, as the tests reach what OCR joins behind the licence check.
+    ''' </summary>
+    Friend Function RunPrivate(ByVal pOCR As OCR, ByVal pName As String, ByVal ParamArray pArguments() As Object) As Object
+        Return GetType(OCR).GetMethod(pName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pOCR, pArguments)
+    End Function
+
     Friend Function ScratchFile(ByVal pName As String) As String
         Dim lFolder As String = Path.Combine(Path.GetTempPath, "BribeDor.Tests", Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(lFolder)
