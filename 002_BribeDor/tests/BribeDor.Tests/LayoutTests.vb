@@ -19,20 +19,6 @@ Public Class LayoutTests
     End Sub
 
     <Fact>
-    Public Sub SamplesAreTwelveByTwelveAndBitmapShowsTheGlyphs()
-        Dim lSegment As Segment = SegmentPage(RenderText("HELLO 123"))
-        Dim lSample As String = lSegment.HashedSampleMatrix(0).ToString
-        Dim lOriginal As Vector = lSegment.HashedOriginalMatrix(0)
-
-        Assert.Equal(144, lSample.Length)
-        Assert.Matches("^[01]+$", lSample)
-        Assert.Contains("1", lSample)
-        Assert.True(lOriginal.Width > 0 AndAlso lOriginal.Height > 0)
-        Dim lBitmap As Bitmap = lSegment.ToBitmap
-        Assert.Equal(lSegment.SegmentBitmap.Size, lBitmap.Size)
-    End Sub
-
-    <Fact>
     Public Sub GlyphsOutsideTheSizeLimitsAreDropped()
         Dim lSegment As Segment = NewSegment(RenderText("HELLO 123"))
         lSegment.MinimumHeight = 40

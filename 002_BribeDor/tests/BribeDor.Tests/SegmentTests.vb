@@ -8,16 +8,7 @@ Public Class SegmentTests
 
     <Fact>
     Public Sub RenderedTextSegmentsIntoCharactersRowAndWords()
-        Dim lBitmap As Bitmap = New BMP(Z).TextToImage("HELLO 123", "DejaVu Sans", 24)
-        Dim lSegment As Segment = NewSegment(lBitmap)
-
-        lSegment.ToVector()
-        lSegment.FilterX(lSegment.RemoveHorizontal)
-        lSegment.FilterY(lSegment.RemoveVertical)
-        Assert.True(lSegment.GetAllCharacters_Dynamic_ScanHorizontal())
-        Assert.True(lSegment.PG.CalculateSections())
-        Assert.True(lSegment.PG.CalculateRows())
-        Assert.True(lSegment.PG.CalculateWords())
+        Dim lSegment As Segment = SegmentPage(RenderText("HELLO 123"))
 
         Assert.Equal(8, lSegment.HashList.Count)
         Assert.Equal(1, lSegment.PG.SectionList.Count)
@@ -27,7 +18,10 @@ Public Class SegmentTests
         Assert.Equal(2, lRow.WordList.Count)
         Assert.Equal(5, CType(lRow.WordList(0), Page.Word).ElementList.Count)
         Assert.Equal(3, CType(lRow.WordList(1), Page.Word).ElementList.Count)
-        Assert.Equal(144, lSegment.HashedSampleMatrix(0).ToString.Length)
+        Dim lSample As String = lSegment.HashedSampleMatrix(0).ToString
+        Assert.Equal(144, lSample.Length)
+        Assert.Matches("^[01]*1[01]*$", lSample)
+        Assert.Equal(lSegment.SegmentBitmap.Size, lSegment.ToBitmap.Size)
     End Sub
 
 End Class
