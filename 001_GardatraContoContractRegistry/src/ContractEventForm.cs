@@ -68,7 +68,7 @@ namespace Gardatra.Conto.ContractRegistry
         protected override bool HasChanges()
         {
             if (eventRow == null)
-                return DescriptionTextBox.Text.Length > 0;
+                return true;
             return eventRow.Description != DescriptionTextBox.Text || eventRow.EventDate != EventDatePicker.Value.Date;
         }
 

@@ -141,9 +141,6 @@ namespace Gardatra.Conto.ContractRegistry
                 Close();
             }
 
-            // Mono run-time mend: Mono drops this relation DataMember while the BindingSources initialise, so the
-            // item grid would show the setup rows; it is set again while the setup list is still empty.
-            contractInvoicingItemBindingSource.DataMember = "fContractInvoicingItemContractInvoicing";
             contractInvoicingTableAdapter.Fill(contractInvoicingFormDataSet.ContractInvoicing, mContractId);
             // A contract with no invoicing setup gets a new in-memory row with default values.
             // Nothing is written until the user saves, and items and dates are not loaded because
@@ -169,9 +166,10 @@ namespace Gardatra.Conto.ContractRegistry
                 invoicingEventBrowserTableAdapter.Fill(contractInvoicingFormDataSet.InvoicingEventBrowser, mContractId);
                 contractInvoicingEventTableAdapter.Fill(contractInvoicingFormDataSet.ContractInvoicingEvent, mContractId);
             }
-            // Mono run-time mend (with the DataMember above): the item list follows the relation once the setup
-            // list is reset with its row in it, and the grid binds its columns to the items only when given them anew.
-            contractInvoicingBindingSource.ResetBindings(false);
+            // Mono run-time mend: Mono drops this relation DataMember while the BindingSources initialise, so the item
+            // grid would show the setup rows; it is set again once the lists are filled (Mono's relation view counts a row
+            // too many when items are loaded into it), and the grid binds its columns only when given the items anew.
+            contractInvoicingItemBindingSource.DataMember = "fContractInvoicingItemContractInvoicing";
             Grid.DataSource = null;
             Grid.DataSource = contractInvoicingItemBindingSource;
         }

@@ -417,7 +417,8 @@ namespace Gardatra.Conto.ContractRegistry
             {
                 // Removing a row only takes the contract out of this run; nothing is written to
                 // the database.
-                this.Browser.Rows.Remove(this.Browser.CurrentRow);
+                // Mono run-time mend: Mono's grid keeps a bound row's item and drops its last row, so the item leaves the list.
+                this.contractIncoicingBrowserBindingSource.Remove(this.Browser.CurrentRow.DataBoundItem);
             }
         }
         private void Browser_RecRefreshCommand(object sender, EventArgs e) {

@@ -74,7 +74,7 @@ namespace Gardatra.Conto.ContractRegistry
         protected override bool HasChanges()
         {
             RecipientGrid.EndEdit();
-            return MessageTextBox.Text.Trim().Length > 0;
+            return true;
         }
 
         protected override void OnPreValidate()

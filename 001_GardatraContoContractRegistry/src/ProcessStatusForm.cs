@@ -123,7 +123,7 @@ namespace Gardatra.Conto.ContractRegistry
 
         protected override bool HasChanges()
         {
-            return ProcessStatusId >= 0;
+            return true;
         }
 
         protected override void OnPreValidate()

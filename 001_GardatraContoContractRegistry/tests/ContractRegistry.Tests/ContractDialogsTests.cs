@@ -185,6 +185,39 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 + "AND LogText LIKE 'Végrehajtott funkció: állapot változtatás: Előkészített -> Hatályos (élő)%'", "@Id", contractId));
         }
 
+        /// <summary>OK with the required field left empty warns and keeps the dialog open, as for a new record.</summary>
+        [Fact]
+        public void StatusEventAndMessageWithoutTheirRequiredFieldAreWarnedOf()
+        {
+            int contractId = NewContract("Kötelező mezők");
+            List<DialogResult> afterOk = new List<DialogResult>();
+            List<string> messages = RunUi(delegate
+            {
+                Action<Form> answer = delegate (Form form)
+                {
+                    Click(form, "OkBtn");
+                    afterOk.Add(form.DialogResult);
+                    Click(form, "CancelBtn");
+                };
+                WhenShown<ProcessStatusForm>(delegate (ProcessStatusForm form)
+                {
+                    Field<TextBox>(form, "NoteTextBox").Text = "aláírva";
+                    answer(form);
+                });
+                new ProcessStatusForm(contractId, 1, AvatarOf(contractId)).ShowDialog();
+                WhenShown<ContractEventForm>(form => answer(form));
+                new ContractEventForm(0, contractId).ShowDialog();
+                WhenShown<PackageActionForm>(delegate (PackageActionForm form)
+                {
+                    Field<TextBox>(form, "SubjectTextBox").Text = "Határidő";
+                    answer(form);
+                });
+                new PackageActionForm(contractId, false).SafeShowDialog();
+            });
+            Assert.Equal(new[] { "Az új állapot megadása kötelező!", "A leírás megadása kötelező!", "Az üzenet szövegének megadása kötelező!" }, messages);
+            Assert.Equal("None None None", string.Join(" ", afterOk));
+        }
+
         [Fact]
         public void EventAndKeywordAreSaved()
         {

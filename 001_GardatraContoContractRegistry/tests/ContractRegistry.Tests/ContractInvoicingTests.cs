@@ -102,34 +102,46 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Equal(fulfilmentType, ModuleFormKit.Scalar("SELECT FulfilmentType FROM ContractInvoicing WHERE ContractId = @Id", "@Id", contractId));
         }
 
-        /// <summary>Saving again keeps the invoiced due dates and rebuilds the others from the last one kept.</summary>
+        /// <summary>
+        /// A saved set-up opens again with its items and due dates; saved with another period (monthly to quarterly) it
+        /// keeps the invoiced due dates and rebuilds the others from the last one kept.
+        /// </summary>
         [Fact]
-        public void ResaveKeepsInvoicedDatesAndRebuildsTheRest()
+        public void ReopenedSetUpShowsItsItemsAndANewPeriodRebuildsTheUninvoicedDates()
         {
             int contractId = NewContract("Negyedéves bérlet");
             int year = DateTime.Today.Year;
-            ModuleFormKit.Scalar("INSERT INTO ContractInvoicing (ContractId, InvoicePartnerId, InvoiceCurrencyId, FirstInvoicing, PeriodTypeId, "
-                + "RateTypeId, FulfilmentType, PaymentId) VALUES (@Id, 1, 'HUF', @First, 4, 4, 1, 1)", "@Id", contractId, "@First", new DateTime(year, 1, 15));
+            object setUpId = ModuleFormKit.Scalar("INSERT INTO ContractInvoicing (ContractId, InvoicePartnerId, InvoiceCurrencyId, FirstInvoicing, PeriodTypeId, "
+                + "RateTypeId, FulfilmentType, PaymentId) VALUES (@Id, 1, 'HUF', @First, 3, 4, 1, 1); SELECT LAST_INSERT_ID()", "@Id", contractId, "@First", new DateTime(year, 1, 15));
+            ModuleFormKit.Scalar("INSERT INTO ContractInvoicingItem (ContractInvoicingId, Description, Quantity, UnitPrice, TaxId, Note) "
+                + "VALUES (@Id, 'Bérleti díj', 1, 1000, 1, 'Irodák')", "@Id", setUpId);
             object invoiceId = ModuleFormKit.Scalar("INSERT INTO Invoice (InvoiceFileId, VoucherNum, InvoiceDate, CurrencyId, PaymentId) "
                 + "VALUES (1, 'SZA-001', @Date, 'HUF', 1); SELECT LAST_INSERT_ID()", "@Date", new DateTime(year, 1, 15));
-            ModuleFormKit.Scalar("INSERT INTO ContractInvoicingEvent (ContractId, DueDate, InvoiceId) VALUES (@Id, @D1, @Inv), (@Id, @D2, NULL)",
-                "@Id", contractId, "@D1", new DateTime(year, 1, 15), "@Inv", invoiceId, "@D2", new DateTime(year, 4, 15));
+            ModuleFormKit.Scalar("INSERT INTO ContractInvoicingEvent (ContractId, DueDate, InvoiceId) VALUES (@Id, @D1, @Inv), (@Id, @D2, NULL), (@Id, @D3, NULL)",
+                "@Id", contractId, "@D1", new DateTime(year, 1, 15), "@Inv", invoiceId, "@D2", new DateTime(year, 2, 15), "@D3", new DateTime(year, 3, 15));
 
-            ModuleFormKit.RunUi(delegate
+            var messages = ModuleFormKit.RunUi(delegate
             {
                 using (ContractInvoicingForm form = new ContractInvoicingForm(contractId, 1))
                 {
                     form.Show();
-                    Assert.Equal("SZA-001", ModuleFormKit.Field<CBrowserGrid>(form, "Browser").Rows[0].Cells[ModuleFormKit.Field<DataGridViewColumn>(form, "voucherNumColumn").Index].Value);
+                    CBrowserGrid events = ModuleFormKit.Field<CBrowserGrid>(form, "Browser");
+                    Assert.Equal(3, events.RowCount);
+                    Assert.Equal("SZA-001", events.Rows[0].Cells[ModuleFormKit.Field<DataGridViewColumn>(form, "voucherNumColumn").Index].Value);
+                    Assert.Equal("Bérleti díj", ModuleFormKit.Field<CDataGrid>(form, "Grid").Rows[0].Cells[ModuleFormKit.Field<DataGridViewColumn>(form, "descriptionColumn").Index].Value);
+                    Assert.Equal("Irodák", ModuleFormKit.Field<TextBox>(form, "NoteTextBox").Text);
+                    ModuleFormKit.Enter(ModuleFormKit.Field<Control>(form, "PeriodCombo"), "SelectedValue", 4);
                     ModuleFormKit.Enter(ModuleFormKit.Field<Control>(form, "LastInvoicingDateEdit"), "Value", new DateTime(year, 10, 15));
                     ModuleFormKit.Click(form, "OkBtn");
                 }
             });
+            Assert.Empty(messages);
 
             Assert.Equal(new[] { new DateTime(year, 1, 15), new DateTime(year, 4, 15), new DateTime(year, 7, 15), new DateTime(year, 10, 15) },
                 DueDates(contractId));
             Assert.Equal(1L, Convert.ToInt64(ModuleFormKit.Scalar("SELECT COUNT(*) FROM ContractInvoicingEvent WHERE ContractId = @Id AND InvoiceId = @Inv",
                 "@Id", contractId, "@Inv", invoiceId)));
+            Assert.Equal(1L, Convert.ToInt64(ModuleFormKit.Scalar("SELECT COUNT(*) FROM ContractInvoicingItem WHERE ContractInvoicingId = @Id", "@Id", setUpId)));
         }
     }
 }

@@ -240,6 +240,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Scalar("UPDATE Contract SET PartnerId = @Partner WHERE Id = @Id", "@Partner", partnerId, "@Id", contractId);
             int relatedId = CardKit.NewContract("Kapcsolt", 2);
             Scalar("INSERT INTO ContractToContract (FromContractId, ToContractId) VALUES (@From, @To)", "@From", contractId, "@To", relatedId);
+            int loneId = Convert.ToInt32(Scalar("INSERT INTO Partner (Name) VALUES ('Kapcsolat nélküli'); SELECT LAST_INSERT_ID()"));
+            Scalar("UPDATE Contract SET PartnerId = @Partner WHERE Id = @Id", "@Partner", loneId, "@Id", CardKit.NewContract("Magányos", 1));
             string opened = null;
             List<string> messages = RunUi(delegate
             {
@@ -261,6 +263,13 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                         card.Close();
                     });
                     related.PerformOpen();
+
+                    // A partner without related contracts ("only related" ticked) empties the contract and relation lists too.
+                    Field<Gardatra.Conto.Partner.PartnerEdit>(relations, "PartnerEdit").Value = loneId;
+                    Field<CBrowserGrid>(relations, "PartnerBrowser").PerformRefresh();
+                    Application.DoEvents();
+                    Assert.Equal(new[] { 0, 0, 0 }, new[] { Field<CBrowserGrid>(relations, "PartnerBrowser").RowCount,
+                        Field<CBrowserGrid>(relations, "ContractBrowser").RowCount, related.RowCount });
                 }
             });
             Assert.Empty(messages);

@@ -86,14 +86,15 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void FailedRowsStayListedWithTheirErrorAndRemovedRowsAreSkipped()
         {
+            // The first row listed is taken out of the run (not the last).
+            int removed = AddContract(1);
             int done = AddContract(1);
             int failing = AddContract(1);
-            int removed = AddContract(1);
             using (InvoiceGeneratingBrowser form = Open(DateTime.Today))
             {
                 Gardatra.Custom.CBrowserGrid grid = (Gardatra.Custom.CBrowserGrid)Field(form, "Browser");
                 grid.CurrentCell = grid.Rows[RowOf(grid, removed)].Cells[0];
-                Call(form, "RowDeleteBtn_Click", null, EventArgs.Empty);
+                ModuleFormKit.Click(form, "RowDeleteBtn");
                 // The event is invoiced elsewhere after the list was loaded, so its run finds no event to link.
                 Scalar("UPDATE ContractInvoicingEvent SET InvoiceId = 0 WHERE Id = @p0", failing);
                 // A successful row before the failed current one: the clean-up moves the current row (Mono ran
