@@ -48,18 +48,6 @@ namespace Gardatra.Conto.ContractRegistry
         /// <summary>The contract's avatar the messages are stored on; when not given it is read from the contract.</summary>
         public int AvatarId { get; set; }
 
-        public string Subject
-        {
-            get { return SubjectTextBox.Text; }
-            set { SubjectTextBox.Text = value; }
-        }
-
-        public string Message
-        {
-            get { return MessageTextBox.Text; }
-            set { MessageTextBox.Text = value; }
-        }
-
         protected override void SafeLoad()
         {
             Text = mToPartner ? "Közlemény a partnernek" : "Üzenet a felhasználóknak";
@@ -110,40 +98,26 @@ namespace Gardatra.Conto.ContractRegistry
             SqlTransaction transaction = connection.BeginTransaction();
             try
             {
-                using (SqlCommand command = new SqlCommand())
+                recipientTableAdapter.Connection = connection;
+                recipientTableAdapter.Transaction = transaction;
+                foreach (DataRow row in recipientTable.Rows)
                 {
-                    command.Connection = connection;
-                    command.Transaction = transaction;
-                    foreach (DataRow row in recipientTable.Rows)
+                    if (!(bool)row["Selected"])
+                        continue;
+                    string email = Address(row, "Email", EmailCheckBox);
+                    if (email != null)
                     {
-                        if (!(bool)row["Selected"])
-                            continue;
-                        string email = Address(row, "Email", EmailCheckBox);
-                        if (email != null)
-                        {
-                            command.Parameters.Clear();
-                            command.CommandText = "INSERT INTO Email (AvatarId, Address, Subject, Body, SendDate, Status) " +
-                                "VALUES (@AvatarId, @Address, @Subject, @Body, @SendDate, 0)";
-                            command.Parameters.Add(new SqlParameter("@AvatarId", AvatarId));
-                            command.Parameters.Add(new SqlParameter("@Address", email));
-                            command.Parameters.Add(new SqlParameter("@Subject", subject));
-                            command.Parameters.Add(new SqlParameter("@Body", text));
-                            command.Parameters.Add(new SqlParameter("@SendDate", now));
-                            command.ExecuteNonQuery();
-                            log += Environment.NewLine + "--> " + row["Name"] + " <" + email + ">";
-                        }
-                        string mobile = Address(row, "Mobile", SmsCheckBox);
-                        if (mobile != null)
-                        {
-                            command.Parameters.Clear();
-                            command.CommandText = "INSERT INTO Sms (AvatarId, Address, Text, SendDate, Status) VALUES (@AvatarId, @Address, @Text, @SendDate, 0)";
-                            command.Parameters.Add(new SqlParameter("@AvatarId", AvatarId));
-                            command.Parameters.Add(new SqlParameter("@Address", mobile));
-                            command.Parameters.Add(new SqlParameter("@Text", text));
-                            command.Parameters.Add(new SqlParameter("@SendDate", now));
-                            command.ExecuteNonQuery();
-                            log += Environment.NewLine + "--> " + row["Name"] + " (SMS " + mobile + ")";
-                        }
+                        recipientTableAdapter.Insert("INSERT INTO Email (AvatarId, Address, Subject, Body, SendDate, Status) " +
+                            "VALUES (@AvatarId, @Address, @Subject, @Body, @SendDate, 0)",
+                            "@AvatarId", AvatarId, "@Address", email, "@Subject", subject, "@Body", text, "@SendDate", now);
+                        log += Environment.NewLine + "--> " + row["Name"] + " <" + email + ">";
+                    }
+                    string mobile = Address(row, "Mobile", SmsCheckBox);
+                    if (mobile != null)
+                    {
+                        recipientTableAdapter.Insert("INSERT INTO Sms (AvatarId, Address, Text, SendDate, Status) VALUES (@AvatarId, @Address, @Text, @SendDate, 0)",
+                            "@AvatarId", AvatarId, "@Address", mobile, "@Text", text, "@SendDate", now);
+                        log += Environment.NewLine + "--> " + row["Name"] + " (SMS " + mobile + ")";
                     }
                 }
                 new ContractLog().AddNewLog(mContractId, ContoUser.Id, log, connection, transaction);
@@ -242,6 +216,12 @@ namespace Gardatra.Conto.ContractRegistry
                 return FillTable(table,
                     "SELECT pc.Name, pc.Mobil AS Mobile, pc.Email FROM ContractContact cc JOIN PartnerContact pc ON pc.Id = cc.ContactId " +
                     "WHERE cc.ContractId = @ContractId ORDER BY pc.Name", "@ContractId", contractId);
+            }
+
+            /// <summary>Stores a message to be sent (sql with its name/value pairs).</summary>
+            public void Insert(string sql, params object[] nameValues)
+            {
+                Scalar(sql, nameValues);
             }
 
             public int ContractAvatarId(int contractId)

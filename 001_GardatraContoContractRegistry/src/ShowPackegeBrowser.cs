@@ -44,12 +44,6 @@ namespace Gardatra.Conto.ContractRegistry
             set { Text = "Küldemények (sms, email): " + value; }
         }
 
-        /// <summary>The listed messages: Id, PackageTypeId (0 SMS, 1 e-mail), PackageType, Date, Address, Text.</summary>
-        public DataTable Packages
-        {
-            get { return packageTable; }
-        }
-
         protected override void SafeLoad()
         {
             Refill();

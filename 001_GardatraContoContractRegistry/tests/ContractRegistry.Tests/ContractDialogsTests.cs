@@ -263,8 +263,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             {
                 WhenShown<PackageActionForm>(delegate (PackageActionForm form)
                 {
-                    form.Subject = "Határidő";
-                    form.Message = "A szerződés jövő héten lejár.";
+                    Field<TextBox>(form, "SubjectTextBox").Text = "Határidő";
+                    Field<TextBox>(form, "MessageTextBox").Text = "A szerződés jövő héten lejár.";
                     Ok(form);
                 });
                 PackageActionForm frm = new PackageActionForm(contractId, false);
@@ -274,7 +274,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 // The contract list's "Küldemények (sms, email)" lists them.
                 WhenShown<ShowPackegeBrowser>(delegate (ShowPackegeBrowser browser)
                 {
-                    listed = browser.Packages.Rows.Count;
+                    listed = Field<DataGridView>(browser, "PackageGrid").Rows.Count;
                     browser.Close();
                 });
                 ShowPackegeBrowser packages = new ShowPackegeBrowser(avatarId);
