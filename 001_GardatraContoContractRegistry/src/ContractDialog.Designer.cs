@@ -1285,7 +1285,8 @@ namespace Gardatra.Conto.ContractRegistry
             // 
             // The child rows saved with the contract are bound through the contract's relations once the
             // contract's binding source is initialized (Mono's BindingSource drops a relation member it cannot
-            // resolve yet), and rebound when the contract row arrives, which Mono's BindingSource does not follow.
+            // resolve yet), and rebound when the contract row arrives, which Mono's BindingSource does not follow; their
+            // grids are given the lists anew then, as Mono's grids bind their columns only to a list given them.
             // 
             this.contractKeyWordBindingSource.DataMember = "FK_Contract_ContractKeyWord";
             this.contractKeyWordBindingSource.DataSource = this.contractBindingSource;
@@ -1297,8 +1298,15 @@ namespace Gardatra.Conto.ContractRegistry
             this.contractContactBindingSource.DataSource = this.contractBindingSource;
             this.contractBindingSource.ListChanged += delegate (object sender, System.ComponentModel.ListChangedEventArgs e)
             {
-                if (e.ListChangedType == System.ComponentModel.ListChangedType.ItemAdded)
-                    this.contractBindingSource.ResetBindings(false);
+                if (e.ListChangedType != System.ComponentModel.ListChangedType.ItemAdded)
+                    return;
+                this.contractBindingSource.ResetBindings(false);
+                foreach (Gardatra.Custom.CDataGrid grid in new Gardatra.Custom.CDataGrid[] { this.UsersGrid, this.KeywordGrid, this.LicencingGrid, this.ContactGrid })
+                {
+                    object list = grid.DataSource;
+                    grid.DataSource = null;
+                    grid.DataSource = list;
+                }
             };
         }
     }

@@ -148,6 +148,12 @@ namespace Gardatra.Custom
                 ToolStrip.UpdateButtons();
         }
 
+        protected override void OnColumnAdded(DataGridViewColumnEventArgs e)
+        {
+            ListComboBoxCell.Use(e.Column);
+            base.OnColumnAdded(e);
+        }
+
         protected override void OnCellDoubleClick(DataGridViewCellEventArgs e)
         {
             base.OnCellDoubleClick(e);

@@ -1,5 +1,7 @@
 // Stand-in for Gardatra.Custom.CDataGrid of the absent host libraries: the editable grid (a DataGridView) that a
 // DataGridToolStrip works on.
+using System;
+using System.ComponentModel;
 using System.Windows.Forms;
 
 namespace Gardatra.Custom
@@ -16,6 +18,41 @@ namespace Gardatra.Custom
             if (rowIndex >= 0 && list != null && list.Position >= list.Count)
                 return false;
             return base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick);
+        }
+
+        // Mono run-time mend: when a new row's edit ends, Mono's DataView announces the row again, and Mono's grid adds
+        // an unbound row past the list's end (editing it fails); that row is dropped.
+        protected override void OnDataSourceChanged(EventArgs e)
+        {
+            base.OnDataSourceChanged(e);
+            BindingSource source = DataSource as BindingSource;
+            if (source != null)
+            {
+                source.ListChanged -= DropUnboundRow;
+                source.ListChanged += DropUnboundRow;
+            }
+        }
+
+        private void DropUnboundRow(object sender, ListChangedEventArgs e)
+        {
+            BindingSource source = (BindingSource)sender;
+            if (e.ListChangedType == ListChangedType.ItemAdded && DataSource == source && Rows.Count > source.Count
+                && !Rows[source.Count].IsNewRow)
+                Rows.RemoveAt(source.Count);
+        }
+
+        // Mono run-time mend: leaving Mono's grid ends its cell's edit but not its row's; the row is ended in its list.
+        protected override void OnLeave(EventArgs e)
+        {
+            base.OnLeave(e);
+            if (DataSource != null && BindingContext != null)
+                BindingContext[DataSource, DataMember].EndCurrentEdit();
+        }
+
+        protected override void OnColumnAdded(DataGridViewColumnEventArgs e)
+        {
+            ListComboBoxCell.Use(e.Column);
+            base.OnColumnAdded(e);
         }
     }
 }

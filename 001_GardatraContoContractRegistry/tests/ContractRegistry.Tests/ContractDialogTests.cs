@@ -20,17 +20,25 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         {
             string name = "Kártya " + Guid.NewGuid().ToString("N");
             int contractId = 0;
+            string creator = null;
             DialogResult result = DialogResult.None;
             List<string> messages = RunUi(delegate
             {
                 using (ContractDialog card = CardKit.Open(0, 1))
                 {
+                    DataGridView users = Field<DataGridView>(card, "UsersGrid");
+                    creator = users.Rows[0].Cells["userIdColumn2"].FormattedValue + " " + users.Rows[0].Cells["rightTypeIdColumn"].FormattedValue;
                     Enter(Field<Control>(card, "ContractNameEdit"), "Value", name);
                     Enter(Field<Control>(card, "SubjectTextEdit"), "Value", "Bérleti szerződés");
                     Enter(Field<Control>(card, "PartnerEdit"), "Value", 1);
-                    CardKit.AddRow(card, "contractUsersBindingSource", "UserId", 2, "RightTypeId", 1);
-                    CardKit.AddRow(card, "contractKeyWordBindingSource", "KeyWordId", 2);
-                    CardKit.AddRow(card, "contractLicensingBindingSource", "UserId", 2, "DeadLine", DateTime.Today.AddDays(5));
+                    NewGridRow(card, "UsersToolStrip");
+                    EnterCell(users, 1, "userIdColumn2", "Nagy Béla");
+                    EnterCell(users, 1, "rightTypeIdColumn", "Olvasás");
+                    NewGridRow(card, "dataGridToolStrip");
+                    EnterCell(Field<DataGridView>(card, "KeywordGrid"), 0, "keyWordIdColumn", "Karbantartás");
+                    NewGridRow(card, "licencingToolStrip");
+                    EnterCell(Field<DataGridView>(card, "LicencingGrid"), 0, "userIdColumn1", "Nagy Béla");
+                    Field<Button>(card, "OkBtn").Focus();
                     Ok(card);
                     result = card.DialogResult;
                     contractId = card.ContractId;
@@ -39,6 +47,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
 
             Assert.Empty(messages);
             Assert.Equal(DialogResult.OK, result);
+            Assert.Equal("Kovács Anna Írás", creator);
             Assert.Equal("1 1 0 1", Scalar("SELECT CONCAT_WS(' ', PartnerId, ResponsibleUser, ProcessStatus, "
                 + "VoucherNum LIKE 'SZ%' AND OrdinalNumber > 0 AND AvatarId IS NOT NULL) FROM Contract WHERE Id = @Id AND Name = @Name", "@Id", contractId, "@Name", name));
             Assert.Equal("1:2 2:1", Scalar("SELECT GROUP_CONCAT(CONCAT(UserId, ':', RightTypeId) ORDER BY UserId SEPARATOR ' ') FROM ContractUsers WHERE ContractId = @Id", "@Id", contractId));
@@ -60,7 +69,10 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     Assert.Equal("Budapest", Field<Control>(card, "CityTextEdit").Text);
                     Assert.Equal(LocalText.ProcessStatusDraft, Field<Label>(card, "ProcessStatusTextLabel").Text);
                     Enter(Field<Control>(card, "ContractNameEdit"), "Value", "Átnevezett " + contractId);
-                    CardKit.AddRow(card, "contractContactBindingSource", "ContactId", 1);
+                    Field<TabControl>(card, "tabControl").SelectedTab = Field<TabPage>(card, "NotePage");
+                    NewGridRow(card, "ContactToolStrip");
+                    EnterCell(Field<DataGridView>(card, "ContactGrid"), 0, "contactIdDataGridViewTextBoxColumn", "Minta Mária");
+                    Field<Button>(card, "OkBtn").Focus();
                     Ok(card);
                     Assert.Equal(DialogResult.OK, card.DialogResult);
                 }
@@ -104,7 +116,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 ContoUser.Login(2);
                 using (ContractDialog card = CardKit.Open(contractId, 1))
                 {
-                    CardKit.AddRow(card, "contractLicensingBindingSource", "UserId", 2);
+                    NewGridRow(card, "licencingToolStrip");
+                    EnterCell(Field<DataGridView>(card, "LicencingGrid"), 0, "userIdColumn1", "Nagy Béla");
                     Enter(Field<Control>(card, "SubjectTextEdit"), "Value", "Módosította Béla");
                     Ok(card);
                 }
@@ -142,7 +155,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         }
     }
 
-    /// <summary>The contract card as its callers open it, and its grids' rows.</summary>
+    /// <summary>The contract card as its callers open it.</summary>
     internal static class CardKit
     {
         /// <summary>A draft named (and with the subject) name, of partner 1 and user 1 in the file, users 1 and 2 (write) on it.</summary>
@@ -165,15 +178,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             card.Show();
             Application.DoEvents();
             return card;
-        }
-
-        /// <summary>Adds a row through a grid's binding source, as the grid's New row button and a finished line do.</summary>
-        public static void AddRow(Form form, string bindingSource, params object[] columnValues)
-        {
-            DataRowView row = (DataRowView)Field<BindingSource>(form, bindingSource).AddNew();
-            for (int i = 0; i < columnValues.Length; i += 2)
-                row.Row[(string)columnValues[i]] = columnValues[i + 1];
-            row.EndEdit();
         }
     }
 }

@@ -31,8 +31,11 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     Enter(Field<Control>(card, "ContractNameEdit"), "Value", name);
                     Enter(Field<Control>(card, "SubjectTextEdit"), "Value", name);
                     Enter(Field<Control>(card, "PartnerEdit"), "Value", 1);
-                    CardKit.AddRow(card, "contractUsersBindingSource", "UserId", 2, "RightTypeId", 2);
-                    CardKit.AddRow(card, "contractLicensingBindingSource", "UserId", 2);
+                    NewGridRow(card, "UsersToolStrip");
+                    EnterCell(Field<DataGridView>(card, "UsersGrid"), 1, "userIdColumn2", "Nagy Béla");
+                    NewGridRow(card, "licencingToolStrip");
+                    EnterCell(Field<DataGridView>(card, "LicencingGrid"), 0, "userIdColumn1", "Nagy Béla");
+                    Field<Button>(card, "OkBtn").Focus();
                     Ok(card);
                     contractId = card.ContractId;
                 }

@@ -245,6 +245,27 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             throw new MissingMethodException(owner.GetType().Name, name);
         }
 
+        /// <summary>Presses a grid toolbar's New row button; the new row is the grid's last, and the user clicks into it.</summary>
+        public static void NewGridRow(Form form, string toolStrip)
+        {
+            foreach (ToolStripItem item in Field<ToolStrip>(form, toolStrip).Items)
+                if (item.Text == "Új sor")
+                    item.PerformClick();
+        }
+
+        /// <summary>Clicks a grid cell and types the text, or picks it from the cell's list; leaving the cell ends the edit.</summary>
+        public static void EnterCell(DataGridView grid, int row, string column, string text)
+        {
+            grid.Focus();
+            grid.CurrentCell = grid.Rows[row].Cells[column];
+            grid.BeginEdit(true);
+            ComboBox list = grid.EditingControl as ComboBox;
+            if (list != null)
+                list.SelectedIndex = list.FindStringExact(text);
+            else
+                grid.EditingControl.Text = text;
+        }
+
         /// <summary>Sets a bound editor's value and writes it into the bound row, as leaving the editor does.</summary>
         public static void Enter(Control control, string property, object value)
         {

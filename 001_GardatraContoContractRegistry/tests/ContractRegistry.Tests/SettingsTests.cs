@@ -110,35 +110,32 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             int rightId;
             using (Settings form = Open())
             {
-                // As a user: a new right row in the rights grid, then a channel row for it in the channel grid.
-                SettingsDataSet ds = Field<SettingsDataSet>(form, "settingsDataSet");
+                // As a user: a new right picked in the rights grid, then a channel for it in the channel grid, and OK.
                 CDataGrid rights = Get<CDataGrid>(form, "Grid");
-                NewRow(form, "dataGridToolStrip");
-                DataGridViewRow row = rights.Rows[rights.NewRowIndex - 1];
-                rights.CurrentCell = row.Cells["userIdColumn"];
-                row.Cells["userIdColumn"].Value = 2;
-                row.Cells["rightTypeIdColumn"].Value = 1;
-                DataRow right = ((DataRowView)row.DataBoundItem).Row;
-                // Leaving an entered row commits it to its list.
-                Field<BindingSource>(form, "contractUserRightBindingSource").EndEdit();
                 CDataGrid channels = Get<CDataGrid>(form, "cDataGrid1");
-                NewRow(form, "dataGridToolStrip1");
-                row = channels.Rows[channels.NewRowIndex - 1];
-                channels.CurrentCell = row.Cells["valueDataGridViewTextBoxColumn"];
-                row.Cells["channelIdDataGridViewTextBoxColumn"].Value = 1;
-                row.Cells["valueDataGridViewTextBoxColumn"].Value = "+36 30 123 4567";
-                Field<BindingSource>(form, "contractUserChannelBindingSource").EndEdit();
+                NewGridRow(form, "dataGridToolStrip");
+                int row = rights.Rows.Count - 1;
+                EnterCell(rights, row, "userIdColumn", "Nagy Béla");
+                EnterCell(rights, row, "rightTypeIdColumn", "Olvasás");
+                DataRow right = ((DataRowView)rights.Rows[row].DataBoundItem).Row;
+                channels.Focus();
+                NewGridRow(form, "dataGridToolStrip1");
+                EnterCell(channels, 0, "channelIdDataGridViewTextBoxColumn", "SMS");
+                EnterCell(channels, 0, "valueDataGridViewTextBoxColumn", "+36 30 123 4567");
                 PressOk(form);
                 rightId = (int)right["Id"];
             }
-            Assert.True(rightId > 0);
+            Assert.Equal("2 1", Scalar("SELECT CONCAT_WS(' ', UserId, RightTypeId) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
             Assert.Equal("+36 30 123 4567", Scalar("SELECT Value FROM ContractUserChannel WHERE ContractUserRightId = @Id AND ChannelId = 1", "@Id", rightId));
             using (Settings form = Open())
             {
-                SettingsDataSet ds = Field<SettingsDataSet>(form, "settingsDataSet");
-                foreach (DataRow channel in ds.ContractUserChannel.Select("ContractUserRightId = " + rightId))
-                    channel.Delete();
-                ds.ContractUserRight.Select("Id = " + rightId)[0].Delete();
+                CDataGrid rights = Get<CDataGrid>(form, "Grid");
+                foreach (DataGridViewRow row in rights.Rows)
+                    if (((DataRowView)row.DataBoundItem)["Id"].Equals(rightId))
+                        rights.CurrentCell = row.Cells["userIdColumn"];
+                foreach (ToolStripItem item in Get<ToolStrip>(form, "dataGridToolStrip").Items)
+                    if (item.Text == "Sor törlése")
+                        item.PerformClick();
                 PressOk(form);
             }
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
@@ -152,13 +149,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             form.Show();
             Application.DoEvents();
             return form;
-        }
-
-        private static void NewRow(Settings form, string toolStrip)
-        {
-            foreach (ToolStripItem item in Get<ToolStrip>(form, toolStrip).Items)
-                if (item.Text == "Új sor")
-                    item.PerformClick();
         }
 
         private static void PressOk(Settings form)
