@@ -24,16 +24,13 @@ namespace Gardatra.Conto.ContractRegistry
 
         private ProcessStatusFormDataSet processStatusFormDataSet = new ProcessStatusFormDataSet();
         private ContractEventTableAdapter contractEventTableAdapter = new ContractEventTableAdapter();
-        private ProcessStatusFormDataSet.ContractEventRow eventRow = null;
-        private int mEventId = 0;
         private int mContractId = 0;
 
-        /// <summary>An event id of 0 records a new event of the contract.</summary>
+        /// <summary>Records a new event of the contract (its only caller passes an event id of 0).</summary>
         public ContractEventForm(int AEventId, int AContractId)
         {
             InitializeComponent();
             SetConnection();
-            mEventId = AEventId;
             mContractId = AContractId;
         }
 
@@ -46,30 +43,15 @@ namespace Gardatra.Conto.ContractRegistry
 
         protected override void SafeLoad()
         {
-            if (mEventId > 0)
-            {
-                contractEventTableAdapter.Fill(processStatusFormDataSet.ContractEvent, mEventId);
-                if (processStatusFormDataSet.ContractEvent.Rows.Count == 0)
-                    throw new InvalidValueException("Hibás esemény azonosító!");
-                eventRow = processStatusFormDataSet.ContractEvent[0];
-                EventDatePicker.Value = eventRow.EventDate;
-                DescriptionTextBox.Text = eventRow.Description;
-                ProcessStatusId = eventRow.ProcessStatusId;
-            }
-            else
-            {
-                IsNewRec = true;
-                EventDatePicker.Value = DateTime.Today;
-            }
+            IsNewRec = true;
+            EventDatePicker.Value = DateTime.Today;
             ProcessStatusTextLabel.Text = ProcessStatusTypes.Name(ProcessStatusId);
             EventDatePicker.Enabled = DescriptionTextBox.Enabled = !ReadOnly;
         }
 
         protected override bool HasChanges()
         {
-            if (eventRow == null)
-                return true;
-            return eventRow.Description != DescriptionTextBox.Text || eventRow.EventDate != EventDatePicker.Value.Date;
+            return true;
         }
 
         protected override void OnPreValidate()
@@ -87,21 +69,16 @@ namespace Gardatra.Conto.ContractRegistry
             {
                 contractEventTableAdapter.Connection = connection;
                 contractEventTableAdapter.Transaction = transaction;
-                if (eventRow == null)
-                {
-                    eventRow = processStatusFormDataSet.ContractEvent.NewContractEventRow();
-                    eventRow.ContractId = mContractId;
-                    eventRow.ProcessStatusId = ProcessStatusId;
-                    eventRow.IsGenerated = false;
-                }
+                ProcessStatusFormDataSet.ContractEventRow eventRow = processStatusFormDataSet.ContractEvent.NewContractEventRow();
+                eventRow.ContractId = mContractId;
+                eventRow.ProcessStatusId = ProcessStatusId;
+                eventRow.IsGenerated = false;
                 eventRow.EventDate = EventDatePicker.Value.Date;
                 eventRow.Description = DescriptionTextBox.Text.Trim();
-                if (eventRow.RowState == System.Data.DataRowState.Detached)
-                    processStatusFormDataSet.ContractEvent.AddContractEventRow(eventRow);
+                processStatusFormDataSet.ContractEvent.AddContractEventRow(eventRow);
                 contractEventTableAdapter.Update(processStatusFormDataSet.ContractEvent);
-                mEventId = eventRow.Id;
 
-                string message = (IsNewRec ? "Esemény rögzítése: " : "Esemény módosítása: ") + eventRow.Description;
+                string message = "Esemény rögzítése: " + eventRow.Description;
                 new ContractLog().AddNewLog(mContractId, ContoUser.Id, message, connection, transaction);
                 transaction.Commit();
                 processStatusFormDataSet.AcceptChanges();
@@ -110,11 +87,7 @@ namespace Gardatra.Conto.ContractRegistry
             {
                 transaction.Rollback();
                 // The adapter accepts the row it wrote, so a rolled-back new event is dropped by hand.
-                if (IsNewRec)
-                {
-                    processStatusFormDataSet.ContractEvent.Clear();
-                    eventRow = null;
-                }
+                processStatusFormDataSet.ContractEvent.Clear();
                 throw;
             }
             finally

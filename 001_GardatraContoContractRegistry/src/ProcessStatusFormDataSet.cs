@@ -154,12 +154,6 @@ namespace Gardatra.Conto.ContractRegistry.ProcessStatusFormDataSetTableAdapters
 
     public class ContractEventTableAdapter : TableAdapterBase
     {
-        public int Fill(ProcessStatusFormDataSet.ContractEventDataTable table, int eventId)
-        {
-            return FillTable(table,
-                "SELECT Id, ContractId, EventDate, ProcessStatusId, Description, IsGenerated FROM ContractEvent WHERE Id = @Id", "@Id", eventId);
-        }
-
         protected override string InsertSql
         {
             get
@@ -168,15 +162,5 @@ namespace Gardatra.Conto.ContractRegistry.ProcessStatusFormDataSetTableAdapters
                     "VALUES (@ContractId, @EventDate, @ProcessStatusId, @Description, @IsGenerated); " +
                     "SELECT Id, ContractId, EventDate, ProcessStatusId, Description, IsGenerated FROM ContractEvent WHERE Id = SCOPE_IDENTITY()";
             }
-        }
-
-        protected override string UpdateSql
-        {
-            get
-            {
-                return "UPDATE ContractEvent SET EventDate = @EventDate, ProcessStatusId = @ProcessStatusId, Description = @Description " +
-                    "WHERE Id = @Original_Id";
-            }
-        }
-    }
+        }    }
 }
