@@ -50,6 +50,12 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             return command;
         }
 
+        /// <summary>Runs an INSERT and returns the new row's Id.</summary>
+        public static int Insert(string sql, params object[] nameValues)
+        {
+            return Convert.ToInt32(Scalar(sql + "; SELECT LAST_INSERT_ID()", nameValues));
+        }
+
         public static long Count(string sql, params object[] nameValues)
         {
             return Convert.ToInt64(Scalar(sql, nameValues));
