@@ -95,6 +95,7 @@ namespace Gardatra.Conto.ContractRegistry
 			KeyWordForm form = new KeyWordForm();
 			if (form.SafeShowDialog() == DialogResult.OK)
 			{
+				keyWordTableAdapter.Fill(contractDialogDataSet.KeyWord);
 				contractKeyWordTableAdapter.Fill(contractDialogDataSet.ContractKeyWord, mContractId);
 			}
 		}

@@ -49,9 +49,6 @@ namespace Gardatra.Conto.ContractRegistry {
         }
         protected override void SafeLoad() {
             contoUserTableAdapter.Fill(contractTodoDialogDataSet.ContoUser);
-            // The current login is the default responsible user. This runs after the user list is
-            // filled, so the value exists among the combo's items.
-            UserFileCombo.SelectedValue = Gardatra.Conto.Login.ContoUser.Id;
             // An id below 1 means a new to-do is being recorded.
             if (mTodoId < 1) {
                 base.IsNewRec = true;
@@ -61,6 +58,10 @@ namespace Gardatra.Conto.ContractRegistry {
                 row.EventDate = DateTime.Today;
                 row.TypeId = 0;
                 contractTodoDialogDataSet.ContractTodo.AddContractTodoRow(row);
+                // The current login is the default responsible user. This runs after the user list is
+                // filled, so the value exists among the combo's items, and after the new row is bound,
+                // which would empty the combo again.
+                UserFileCombo.SelectedValue = Gardatra.Conto.Login.ContoUser.Id;
             } else {
                 contractTodoTableAdapter.Fill(contractTodoDialogDataSet.ContractTodo, mTodoId);
                 // The loaded row is the one "Lezárással" closes in AcceptChanges (it was left null here).

@@ -5,17 +5,19 @@ using System.Drawing;
 using System.Windows.Forms;
 
 using Gardatra.Base;
+using Gardatra.Custom;
 using Gardatra.Util;
 
 namespace Gardatra.Conto.ContractRegistry
 {
     /// <summary>
     /// Maintains the keyword list (table KeyWord) that contracts are tagged with: add, rename and delete in a
-    /// grid, saved in one transaction on OK.
+    /// grid (rows added by its toolbar, as the card's grids), saved in one transaction on OK.
     /// </summary>
     public class KeyWordForm : DialogBase
     {
-        private DataGridView KeyWordGrid;
+        private CDataGrid KeyWordGrid;
+        private BindingSource keyWordBindingSource = new BindingSource();
         private DataTable keyWordTable = new DataTable("KeyWord");
         private KeyWordTableAdapter keyWordTableAdapter = new KeyWordTableAdapter();
 
@@ -40,14 +42,17 @@ namespace Gardatra.Conto.ContractRegistry
         protected override void SafeLoad()
         {
             keyWordTableAdapter.Fill(keyWordTable);
+            // Mono's grid shows no rows that its list got after it was bound, so it is bound here.
+            keyWordBindingSource.DataSource = keyWordTable;
+            KeyWordGrid.DataSource = keyWordBindingSource;
             KeyWordGrid.ReadOnly = ReadOnly;
-            KeyWordGrid.AllowUserToAddRows = KeyWordGrid.AllowUserToDeleteRows = !ReadOnly;
+            KeyWordGrid.AllowUserToDeleteRows = !ReadOnly;
         }
 
         protected override bool HasChanges()
         {
             KeyWordGrid.EndEdit();
-            BindingContext[keyWordTable].EndCurrentEdit();
+            keyWordBindingSource.EndEdit();
             // The grid's blank new row is no keyword.
             foreach (DataRow row in keyWordTable.Select(null, null, DataViewRowState.Added))
                 if (row["Name"] == DBNull.Value || ((string)row["Name"]).Trim().Length == 0)
@@ -98,18 +103,20 @@ namespace Gardatra.Conto.ContractRegistry
 
         private void InitializeComponent()
         {
-            KeyWordGrid = new DataGridView();
+            KeyWordGrid = new CDataGrid();
+            DataGridToolStrip toolStrip = new DataGridToolStrip { DataGrid = KeyWordGrid, Dock = DockStyle.Top, GripStyle = ToolStripGripStyle.Hidden };
             SuspendLayout();
             KeyWordGrid.Dock = DockStyle.Fill;
             KeyWordGrid.AutoGenerateColumns = false;
+            KeyWordGrid.AllowUserToAddRows = false;
             KeyWordGrid.RowHeadersWidth = 24;
             DataGridViewTextBoxColumn nameColumn = new DataGridViewTextBoxColumn();
             nameColumn.DataPropertyName = "Name";
             nameColumn.HeaderText = "Kulcsszó";
             nameColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill;
             KeyWordGrid.Columns.Add(nameColumn);
-            KeyWordGrid.DataSource = keyWordTable;
             DataPanel.Controls.Add(KeyWordGrid);
+            DataPanel.Controls.Add(toolStrip);
             DataPanel.Padding = new Padding(6);
             ClientSize = new Size(400, 420);
             Name = "KeyWordForm";

@@ -1,4 +1,6 @@
 // Stand-in for Gardatra.Util.Developer of the absent host libraries: ends the pending edit of a binding.
+using System;
+using System.ComponentModel;
 using System.Windows.Forms;
 
 namespace Gardatra.Util
@@ -6,8 +8,8 @@ namespace Gardatra.Util
     public static class Developer
     {
         /// <summary>
-        /// Pushes the value still pending in the focused editor into the bound row (by validating the form's
-        /// active control) and ends the binding source's current edit.
+        /// Pushes the values still pending in the bound editors into the row (by validating the form's active
+        /// control, and writing those that show other than the row) and ends the binding source's current edit.
         /// </summary>
         public static void EndEditBinding(BindingSource bindingSource)
         {
@@ -20,7 +22,22 @@ namespace Gardatra.Util
                     break;
                 }
             }
+            // Mono's EndCurrentEdit, unlike .NET's, does not pull the values changed in the bound controls (by code, or
+            // in an editor not left yet; Mono's Validate is not implemented): those that show other than the row are.
+            foreach (Binding binding in bindingSource.CurrencyManager.Bindings)
+                if (binding.IsBinding && bindingSource.Current != null
+                    && !Same(TypeDescriptor.GetProperties(binding.BindableComponent)[binding.PropertyName].GetValue(binding.BindableComponent),
+                        bindingSource.CurrencyManager.GetItemProperties().Find(binding.BindingMemberInfo.BindingField, true).GetValue(bindingSource.Current)))
+                    binding.WriteValue();
             bindingSource.EndEdit();
+        }
+
+        /// <summary>True when an editor's value shows the row's (a date editor shows the day of a time).</summary>
+        private static bool Same(object shown, object stored)
+        {
+            if (shown is DateTime && stored is DateTime)
+                return ((DateTime)shown).Date == ((DateTime)stored).Date;
+            return Convert.ToString(shown) == Convert.ToString(stored);
         }
     }
 }

@@ -74,6 +74,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Empty(messages);
             Assert.Equal("Ajánlat bekérve", Scalar("SELECT Name FROM ContractTodo WHERE Id = @Id", "@Id", todoId));
             Assert.Equal(2, Convert.ToInt32(Scalar("SELECT TypeId FROM ContractTodo WHERE Id = @Id", "@Id", todoId)));
+            Assert.Equal(1, Convert.ToInt32(Scalar("SELECT ResponsibleUser FROM ContractTodo WHERE Id = @Id", "@Id", todoId)));
             Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText LIKE 'Teendő létrehozása: Ajánlat bekérése%'", "@Id", contractId));
             Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText LIKE 'Teendő módosítása (lezárással): Ajánlat bekérve%'", "@Id", contractId));
         }
@@ -190,6 +191,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         {
             int contractId = NewContract("Esemény");
             string keyword = "Kulcs " + contractId;
+            long listed = 0, refilled = 0, keywords = Count("SELECT COUNT(*) FROM KeyWord");
             List<string> messages = RunUi(delegate
             {
                 WhenShown<ContractEventForm>(delegate (ContractEventForm form)
@@ -205,15 +207,27 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     Assert.Equal(DialogResult.OK, frm.ShowDialog());
                 }
 
-                WhenShown<KeyWordForm>(delegate (KeyWordForm form)
+                // The card's keyword toolbar opens the keyword list; a keyword is typed into a new row of its grid.
+                using (ContractDialog card = CardKit.Open(contractId, 1))
                 {
-                    DataRow row = form.KeyWord.NewRow();
-                    row["Name"] = keyword;
-                    form.KeyWord.Rows.Add(row);
-                    Ok(form);
-                });
-                Assert.Equal(DialogResult.OK, new KeyWordForm().SafeShowDialog());
+                    WhenShown<KeyWordForm>(delegate (KeyWordForm form)
+                    {
+                        CDataGrid grid = Field<CDataGrid>(form, "KeyWordGrid");
+                        listed = grid.Rows.Count;
+                        foreach (Control strip in grid.Parent.Controls)
+                            if (strip is DataGridToolStrip)
+                                ((DataGridToolStrip)strip).Items[0].PerformClick();
+                        grid.CurrentCell = grid.Rows[(int)listed].Cells[0];
+                        grid.CurrentCell.Value = keyword;
+                        Ok(form);
+                    });
+                    ToolStrip keywordBar = Field<ToolStrip>(card, "dataGridToolStrip");
+                    Call(keywordBar, "OnItemClicked", new ToolStripItemClickedEventArgs(keywordBar.Items[0]));
+                    refilled = Field<ContractDialogDataSet>(card, "contractDialogDataSet").KeyWord.Select("Name = '" + keyword + "'").Length;
+                }
             });
+            Assert.Equal(keywords, listed);
+            Assert.Equal(1, refilled);
             Assert.Empty(messages);
             Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractEvent WHERE ContractId = @Id AND Description = 'Helyszíni bejárás' AND IsGenerated = 0 AND ProcessStatusId = 0", "@Id", contractId));
             Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText = 'Esemény rögzítése: Helyszíni bejárás'", "@Id", contractId));

@@ -72,6 +72,28 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         }
 
         [Fact]
+        public void AnArchiveFileIsStoredWithoutPrefixOrNumberingAndAnEmptyCategoryShowsEmpty()
+        {
+            string name = "Archív " + Guid.NewGuid().ToString("N").Substring(0, 8);
+            using (ContractFileForm form = new ContractFileForm(0))
+            {
+                form.Show();
+                ComboBox category = Field<ComboBox>(form, "CategoryCombo");
+                Assert.Equal("", category.Text);
+                Edit(form, "NameEdit", name);
+                Edit(form, "VoucherNumberingCheckBox", true);
+                Edit(form, "VoucherSignEdit", "AR");
+                Edit(form, "CategoryCombo", 2);
+                // The user empties the category again, then ticks "Archív állomány", which clears prefix and numbering.
+                category.Text = "";
+                Edit(form, "ArchivedAssetsCheckBox", true);
+                Field<Button>(form, "OkBtn").PerformClick();
+            }
+            Assert.Equal(new object[] { "", false, true, DBNull.Value },
+                Row("SELECT VoucherSign, IsGeneratedVoucher, IsArchive, ExtraDataCategoryId FROM ContractFile WHERE Name = @p", name));
+        }
+
+        [Fact]
         public void FileHoldingContractsIsNotDeletedAndKeepsItsNumbering()
         {
             int fileId = Execute("INSERT INTO ContractFile (Name, VoucherSign, IsGeneratedVoucher, IsArchive) VALUES (@p, 'T', 1, 0)", "Teli állomány");

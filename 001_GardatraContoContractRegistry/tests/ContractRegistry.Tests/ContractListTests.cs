@@ -30,7 +30,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 {
                     Enter(Field<Control>(card, "ContractNameEdit"), "Value", name);
                     Enter(Field<Control>(card, "SubjectTextEdit"), "Value", name);
-                    Enter(Field<Control>(card, "PartnerEdit"), "Value", 1);
+                    Enter(Field<Control>(card, "PartnerEdit"), "Text", "Minta");
                     CardKit.AddRow(card, "contractUsersBindingSource", "UserId", 2, "RightTypeId", 2);
                     CardKit.AddRow(card, "contractLicensingBindingSource", "UserId", 2);
                     Ok(card);
@@ -217,7 +217,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     if (filter == "KeywordCombo")
                         Field<ComboBox>(search, filter).SelectedValue = keyWordId;
                     else if (filter == "PartnerEdit")
-                        Field<Gardatra.Conto.Partner.PartnerEdit>(search, filter).Value = partnerId;
+                        Field<Gardatra.Conto.Partner.PartnerEdit>(search, filter).Text = "P" + token;
                     else if (filter == "FromDate")
                         Field<DateEdit>(search, "FromDate").Value = Field<DateEdit>(search, "ToDate").Value = date;
                     else
@@ -229,6 +229,25 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 }
             });
             Assert.Equal(new object[] { contractId }, found);
+        }
+
+        [Fact]
+        public void AnUnknownPartnerNameIsClearedAndTheSearchRunsWithoutIt()
+        {
+            string shown = null;
+            List<string> messages = RunUi(delegate
+            {
+                using (ContractDataMining search = new ContractDataMining())
+                {
+                    search.Show();
+                    Application.DoEvents();
+                    Field<Control>(search, "PartnerEdit").Text = "Nemlétező Kft.";
+                    Field<CBrowserGrid>(search, "Browser").PerformRefresh();
+                    shown = Field<Control>(search, "PartnerEdit").Text;
+                }
+            });
+            Assert.Empty(messages);
+            Assert.Equal("", shown);
         }
 
         [Fact]

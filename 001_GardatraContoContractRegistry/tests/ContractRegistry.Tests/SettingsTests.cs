@@ -92,7 +92,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             {
                 SettingsParamDataSet.ContractSettingMoreRow more = Field<SettingsParamDataSet.ContractSettingMoreRow>(form, "mRow");
                 more.SignatureImage = image;
-                more.ArchiveDb = "cr_archive";
+                Get<TextBox>(form, "archiveDbTextBox").Text = "cr_archive";
                 PressOk(form);
             }
             Assert.Contains("xs:schema", Convert.ToString(Scalar("SELECT Value FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'")));
