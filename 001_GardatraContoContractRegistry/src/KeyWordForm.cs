@@ -33,12 +33,6 @@ namespace Gardatra.Conto.ContractRegistry
             SetConnection();
         }
 
-        /// <summary>The keyword list being edited.</summary>
-        public DataTable KeyWord
-        {
-            get { return keyWordTable; }
-        }
-
         protected override void SafeLoad()
         {
             keyWordTableAdapter.Fill(keyWordTable);

@@ -59,7 +59,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void ASavedCardOpensWithItsDataAndSavesChangesAndContacts()
         {
-            int contractId = CardKit.NewContract("Megnyitás " + Guid.NewGuid().ToString("N"), 1);
+            int contractId = NewContract("Megnyitás " + Guid.NewGuid().ToString("N"), 1);
             List<string> messages = RunUi(delegate
             {
                 using (ContractDialog card = CardKit.Open(contractId, 1))
@@ -110,7 +110,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void ApprovalsAreSavedOnlyByTheResponsibleUser()
         {
-            int contractId = CardKit.NewContract("Engedélyező " + Guid.NewGuid().ToString("N"), 1);
+            int contractId = NewContract("Engedélyező " + Guid.NewGuid().ToString("N"), 1);
             RunUi(delegate
             {
                 ContoUser.Login(2);
@@ -130,8 +130,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void ARelatedContractOpensInItsOwnFile()
         {
-            int contractId = CardKit.NewContract("Kapcsoló " + Guid.NewGuid().ToString("N"), 1);
-            int relatedId = CardKit.NewContract("Kapcsolt " + Guid.NewGuid().ToString("N"), 2);
+            int contractId = NewContract("Kapcsoló " + Guid.NewGuid().ToString("N"), 1);
+            int relatedId = NewContract("Kapcsolt " + Guid.NewGuid().ToString("N"), 2);
             Scalar("INSERT INTO ContractToContract (FromContractId, ToContractId) VALUES (@From, @To)", "@From", contractId, "@To", relatedId);
             string related = null;
             List<string> messages = RunUi(delegate
@@ -158,15 +158,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
     /// <summary>The contract card as its callers open it.</summary>
     internal static class CardKit
     {
-        /// <summary>A draft named (and with the subject) name, of partner 1 and user 1 in the file, users 1 and 2 (write) on it.</summary>
-        public static int NewContract(string name, int fileId)
-        {
-            int id = Convert.ToInt32(Scalar("INSERT INTO Contract (ContractFileId, VoucherDate, Name, Subject, PartnerId, ResponsibleUser) "
-                + "VALUES (@File, CURDATE(), @Name, @Name, 1, 1); SELECT LAST_INSERT_ID()", "@File", fileId, "@Name", name));
-            Scalar("INSERT INTO ContractUsers (ContractId, UserId, RightTypeId) VALUES (@Id, 1, 2), (@Id, 2, 2)", "@Id", id);
-            return id;
-        }
-
         /// <summary>The card as the contract list opens it: its file, and the archive database of the settings.</summary>
         public static ContractDialog Open(int contractId, int fileId)
         {

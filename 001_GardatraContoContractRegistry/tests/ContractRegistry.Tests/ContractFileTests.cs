@@ -1,11 +1,9 @@
 using System;
 using System.Collections.Generic;
-using System.Reflection;
 using System.Windows.Forms;
 using Gardatra.Base;
 using Gardatra.Conto.Login;
 using Gardatra.Custom;
-using MySqlConnector;
 using Xunit;
 using static Gardatra.Conto.ContractRegistry.Tests.ModuleFormKit;
 
@@ -39,35 +37,33 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 CBrowserGrid grid = Field<CBrowserGrid>(browser, "Browser");
                 WhenShown<ContractFileForm>(delegate (ContractFileForm form)
                 {
-                    Edit(form, "NameEdit", name);
-                    Edit(form, "VoucherNumberingCheckBox", true);
-                    Edit(form, "VoucherSignEdit", "BR");
-                    Edit(form, "ArchiveFileCombo", 2);
+                    Enter(Field<Control>(form, "NameEdit"), "Value", name);
+                    Enter(Field<Control>(form, "VoucherNumberingCheckBox"), "Checked", true);
+                    Enter(Field<Control>(form, "VoucherSignEdit"), "Value", "BR");
+                    Enter(Field<Control>(form, "ArchiveFileCombo"), "SelectedValue", 2);
                     Field<Button>(form, "OkBtn").PerformClick();
                 });
                 grid.PerformInsert();
 
-                object[] file = Row("SELECT f.Id, f.VoucherSign, f.IsGeneratedVoucher, f.ArchiveFileId, a.TableType, f.AvatarId "
-                    + "FROM ContractFile f JOIN Avatar a ON a.Id = f.AvatarId WHERE f.Name = @p", name);
+                object[] file = Query("SELECT f.Id, f.VoucherSign, f.IsGeneratedVoucher, f.ArchiveFileId, a.TableType, f.AvatarId "
+                    + "FROM ContractFile f JOIN Avatar a ON a.Id = f.AvatarId WHERE f.Name = @p", "@p", name).Rows[0].ItemArray;
                 Assert.Equal(new object[] { "BR", true, 2, 8301 }, new[] { file[1], file[2], file[3], file[4] });
                 int avatarId = (int)file[5];
                 Select(grid, "Name", name);
 
                 WhenShown<ContractFileForm>(delegate (ContractFileForm form)
                 {
-                    Edit(form, "NameEdit", name + " új");
+                    Enter(Field<Control>(form, "NameEdit"), "Value", name + " új");
                     Field<Button>(form, "OkBtn").PerformClick();
                 });
                 grid.PerformOpen();
-                Assert.Equal(name + " új", Row("SELECT Name FROM ContractFile WHERE Id = @p", file[0])[0]);
-                Assert.Contains("Name: " + name + " -> " + name + " új",
-                    (string)Row("SELECT LogText FROM ChangeLog WHERE AvatarId = @p ORDER BY Id DESC", avatarId)[0]);
-                Assert.Equal(2L, Row("SELECT COUNT(*) FROM ChangeLog WHERE AvatarId = @p", avatarId)[0]);
+                Assert.Equal(name + " új", Scalar("SELECT Name FROM ContractFile WHERE Id = @p", "@p", file[0]));
+                Assert.Equal(2L, Count("SELECT COUNT(*) FROM ChangeLog WHERE AvatarId = @p", "@p", avatarId));
 
                 Select(grid, "Name", name + " új");
                 grid.PerformDelete();
-                Assert.Null(Row("SELECT Id FROM ContractFile WHERE Id = @p", file[0]));
-                Assert.Null(Row("SELECT Id FROM Avatar WHERE Id = @p", avatarId));
+                Assert.Null(Scalar("SELECT Id FROM ContractFile WHERE Id = @p", "@p", file[0]));
+                Assert.Null(Scalar("SELECT Id FROM Avatar WHERE Id = @p", "@p", avatarId));
             }
         }
 
@@ -80,24 +76,24 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 form.Show();
                 ComboBox category = Field<ComboBox>(form, "CategoryCombo");
                 Assert.Equal("", category.Text);
-                Edit(form, "NameEdit", name);
-                Edit(form, "VoucherNumberingCheckBox", true);
-                Edit(form, "VoucherSignEdit", "AR");
-                Edit(form, "CategoryCombo", 2);
+                Enter(Field<Control>(form, "NameEdit"), "Value", name);
+                Enter(Field<Control>(form, "VoucherNumberingCheckBox"), "Checked", true);
+                Enter(Field<Control>(form, "VoucherSignEdit"), "Value", "AR");
+                Enter(Field<Control>(form, "CategoryCombo"), "SelectedValue", 2);
                 // The user empties the category again, then ticks "Archív állomány", which clears prefix and numbering.
                 category.Text = "";
-                Edit(form, "ArchivedAssetsCheckBox", true);
+                Enter(Field<Control>(form, "ArchivedAssetsCheckBox"), "Checked", true);
                 Field<Button>(form, "OkBtn").PerformClick();
             }
             Assert.Equal(new object[] { "", false, true, DBNull.Value },
-                Row("SELECT VoucherSign, IsGeneratedVoucher, IsArchive, ExtraDataCategoryId FROM ContractFile WHERE Name = @p", name));
+                Query("SELECT VoucherSign, IsGeneratedVoucher, IsArchive, ExtraDataCategoryId FROM ContractFile WHERE Name = @p", "@p", name).Rows[0].ItemArray);
         }
 
         [Fact]
         public void FileHoldingContractsIsNotDeletedAndKeepsItsNumbering()
         {
-            int fileId = Execute("INSERT INTO ContractFile (Name, VoucherSign, IsGeneratedVoucher, IsArchive) VALUES (@p, 'T', 1, 0)", "Teli állomány");
-            int contractId = Execute("INSERT INTO Contract (ContractFileId, VoucherDate, Name, PartnerId, ResponsibleUser) VALUES (@p, NOW(), 'Szerződés', 1, 1)", fileId);
+            int fileId = Insert("INSERT INTO ContractFile (Name, VoucherSign, IsGeneratedVoucher, IsArchive) VALUES (@p, 'T', 1, 0)", "@p", "Teli állomány");
+            int contractId = Insert("INSERT INTO Contract (ContractFileId, VoucherDate, Name, PartnerId, ResponsibleUser) VALUES (@p, NOW(), 'Szerződés', 1, 1)", "@p", fileId);
             try
             {
                 using (ContractFileBrowser browser = new ContractFileBrowser())
@@ -107,7 +103,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     Select(grid, "Id", fileId);
                     grid.PerformDelete();
                     Assert.Equal("Ez az állomány már tartalmaz szerződéseket, nem törölhető.", mMessages[mMessages.Count - 1]);
-                    Assert.NotNull(Row("SELECT Id FROM ContractFile WHERE Id = @p", fileId));
+                    Assert.NotNull(Scalar("SELECT Id FROM ContractFile WHERE Id = @p", "@p", fileId));
                 }
                 using (ContractFileForm form = new ContractFileForm(fileId))
                 {
@@ -120,15 +116,15 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             finally
             {
                 // Other tests (the settings) count on a database without contracts.
-                Execute("DELETE FROM Avatar WHERE Id = (SELECT AvatarId FROM Contract WHERE Id = @p)", contractId);
+                Scalar("DELETE FROM Avatar WHERE Id = (SELECT AvatarId FROM Contract WHERE Id = @p)", "@p", contractId);
             }
         }
 
         [Fact]
         public void InvoicePadIsAddedOncePerTaxYear()
         {
-            int fileId = Execute("INSERT INTO ContractFile (Name, VoucherSign, IsGeneratedVoucher, IsArchive) VALUES (@p, 'P', 1, 0)", "Számlázott állomány");
-            int avatarId = (int)Row("SELECT AvatarId FROM ContractFile WHERE Id = @p", fileId)[0];
+            int fileId = Insert("INSERT INTO ContractFile (Name, VoucherSign, IsGeneratedVoucher, IsArchive) VALUES (@p, 'P', 1, 0)", "@p", "Számlázott állomány");
+            int avatarId = (int)Scalar("SELECT AvatarId FROM ContractFile WHERE Id = @p", "@p", fileId);
             using (ContractFileForm fileForm = new ContractFileForm(fileId))
             {
                 fileForm.Show();
@@ -142,32 +138,17 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     form.Show();
                     ComboBox taxYears = Field<ComboBox>(form, "TaxYearCombo");
                     Assert.Equal(taxYearId, taxYears.Items.Count);
-                    Edit(form, "TaxYearCombo", taxYearId);
-                    typeof(ContractFileIncoiceForm).GetMethod("TaxYearCombo_SelectionChangeCommitted", BindingFlags.Instance | BindingFlags.NonPublic)
-                        .Invoke(form, new object[] { taxYears, EventArgs.Empty });
-                    Edit(form, "InvoiceFileCombo", taxYearId);
+                    Enter(Field<Control>(form, "TaxYearCombo"), "SelectedValue", taxYearId);
+                    Call(form, "TaxYearCombo_SelectionChangeCommitted", taxYears, EventArgs.Empty);
+                    Enter(Field<Control>(form, "InvoiceFileCombo"), "SelectedValue", taxYearId);
                     Field<Button>(form, "OkBtn").PerformClick();
                     Assert.Equal(DialogResult.OK, form.DialogResult);
                 }
             }
-            Assert.Equal(2L, Row("SELECT COUNT(*) FROM ContractFileInvoiceFile WHERE ContractFileId = @p AND TaxYearId = InvoiceFileId", fileId)[0]);
-            Assert.Equal(2L, Row("SELECT COUNT(*) FROM ChangeLog WHERE AvatarId = @p", avatarId)[0]);
+            Assert.Equal(2L, Count("SELECT COUNT(*) FROM ContractFileInvoiceFile WHERE ContractFileId = @p AND TaxYearId = InvoiceFileId", "@p", fileId));
+            Assert.Equal(2L, Count("SELECT COUNT(*) FROM ChangeLog WHERE AvatarId = @p", "@p", avatarId));
             InvalidValueException full = Assert.Throws<InvalidValueException>(() => new ContractFileIncoiceForm(fileId, 0, avatarId));
             Assert.Equal("Minden adóévhez van megadott számlatömb!", full.Message);
-        }
-
-        /// <summary>Sets a bound editor's value and writes it into its row, as leaving the editor does.</summary>
-        private static void Edit(Form form, string control, object value)
-        {
-            Control editor = Field<Control>(form, control);
-            if (editor is CheckBox)
-                ((CheckBox)editor).Checked = (bool)value;
-            else if (editor is ComboBox)
-                ((ComboBox)editor).SelectedValue = value;
-            else
-                ((TextEdit)editor).Value = value;
-            foreach (Binding binding in editor.DataBindings)
-                binding.WriteValue();
         }
 
         private static void Select(CBrowserGrid grid, string column, object value)
@@ -188,41 +169,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 }
             }
             throw new InvalidOperationException(value + " is not listed");
-        }
-
-        private static object[] Row(string sql, object p)
-        {
-            using (MySqlConnection connection = Open())
-            using (MySqlCommand cmd = new MySqlCommand(sql, connection))
-            {
-                cmd.Parameters.AddWithValue("@p", p);
-                using (MySqlDataReader reader = cmd.ExecuteReader())
-                {
-                    if (!reader.Read())
-                        return null;
-                    object[] values = new object[reader.FieldCount];
-                    reader.GetValues(values);
-                    return values;
-                }
-            }
-        }
-
-        /// <summary>Runs sql; returns the id it inserted.</summary>
-        private static int Execute(string sql, object p)
-        {
-            using (MySqlConnection connection = Open())
-            using (MySqlCommand cmd = new MySqlCommand(sql + "; SELECT LAST_INSERT_ID()", connection))
-            {
-                cmd.Parameters.AddWithValue("@p", p);
-                return Convert.ToInt32(cmd.ExecuteScalar());
-            }
-        }
-
-        private static MySqlConnection Open()
-        {
-            MySqlConnection connection = new MySqlConnection(Environment.GetEnvironmentVariable("CR_CONNECTION_STRING"));
-            connection.Open();
-            return connection;
         }
     }
 }

@@ -73,7 +73,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         public void OpeningFollowsTheUsersRightOnTheContract(int rightTypeOfUser2, string expected)
         {
             string name = "Jog " + Guid.NewGuid().ToString("N");
-            int contractId = CardKit.NewContract(name, 1);
+            int contractId = NewContract(name, 1);
             Scalar("DELETE FROM ContractUsers WHERE ContractId = @Id AND UserId = 2", "@Id", contractId);
             if (rightTypeOfUser2 > 0)
                 Scalar("INSERT INTO ContractUsers (ContractId, UserId, RightTypeId) VALUES (@Id, 2, @Right)", "@Id", contractId, "@Right", rightTypeOfUser2);
@@ -84,7 +84,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         public void TheClosedListOpensContractsReadOnly()
         {
             string name = "Lezárt " + Guid.NewGuid().ToString("N");
-            int contractId = CardKit.NewContract(name, 2);
+            int contractId = NewContract(name, 2);
             Scalar("UPDATE Contract SET ProcessStatus = 3 WHERE Id = @Id", "@Id", contractId);
             Assert.Equal("read only", OpenedAs(1, 5, name));
         }
@@ -93,7 +93,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         public void AContractChangedOrDeletedSinceListingIsNeitherOpenedNorDeleted()
         {
             string name = "Verzió " + Guid.NewGuid().ToString("N");
-            int contractId = CardKit.NewContract(name, 1);
+            int contractId = NewContract(name, 1);
             List<string> messages = RunUi(delegate
             {
                 using (ContarctBrowser list = OpenList(0, name))
@@ -124,7 +124,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [InlineData(FComboBox.FilterTypes.Exact, "Autó", "SubjectCombo", "SubjectTextEdit", 0)]
         public void TheListFiltersByNumberAndSubjectInTheChosenMatchMode(FComboBox.FilterTypes mode, string text, string combo, string edit, int found)
         {
-            int contractId = CardKit.NewContract("Szűrő " + Guid.NewGuid().ToString("N"), 1);
+            int contractId = NewContract("Szűrő " + Guid.NewGuid().ToString("N"), 1);
             Scalar("UPDATE Contract SET Subject = 'Autó bérlet', VoucherNum = CONCAT('Autó bérlet ', Id) WHERE Id = @Id", "@Id", contractId);
             int listed = -1;
             RunUi(delegate
@@ -149,8 +149,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void ApprovalApprovesTheMarkedContractsAndKeepsTheUnmarkedOnesWaiting()
         {
-            int approved = CardKit.NewContract("Engedélyezett " + Guid.NewGuid().ToString("N"), 1);
-            int withdrawn = CardKit.NewContract("Visszavont " + Guid.NewGuid().ToString("N"), 1);
+            int approved = NewContract("Engedélyezett " + Guid.NewGuid().ToString("N"), 1);
+            int withdrawn = NewContract("Visszavont " + Guid.NewGuid().ToString("N"), 1);
             Scalar("INSERT INTO ContractLicensing (ContractId, UserId, IsLicenced) VALUES (@A, 1, 0), (@W, 1, 0)", "@A", approved, "@W", withdrawn);
             RunUi(delegate
             {
@@ -258,12 +258,12 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         {
             int partnerId = Convert.ToInt32(Scalar("INSERT INTO Partner (Name) VALUES (@Name); SELECT LAST_INSERT_ID()",
                 "@Name", "Kapcsolat partner " + Guid.NewGuid().ToString("N")));
-            int contractId = CardKit.NewContract("Fő", 1);
+            int contractId = NewContract("Fő", 1);
             Scalar("UPDATE Contract SET PartnerId = @Partner WHERE Id = @Id", "@Partner", partnerId, "@Id", contractId);
-            int relatedId = CardKit.NewContract("Kapcsolt", 2);
+            int relatedId = NewContract("Kapcsolt", 2);
             Scalar("INSERT INTO ContractToContract (FromContractId, ToContractId) VALUES (@From, @To)", "@From", contractId, "@To", relatedId);
             int loneId = Convert.ToInt32(Scalar("INSERT INTO Partner (Name) VALUES ('Kapcsolat nélküli'); SELECT LAST_INSERT_ID()"));
-            Scalar("UPDATE Contract SET PartnerId = @Partner WHERE Id = @Id", "@Partner", loneId, "@Id", CardKit.NewContract("Magányos", 1));
+            Scalar("UPDATE Contract SET PartnerId = @Partner WHERE Id = @Id", "@Partner", loneId, "@Id", NewContract("Magányos", 1));
             string opened = null;
             List<string> messages = RunUi(delegate
             {

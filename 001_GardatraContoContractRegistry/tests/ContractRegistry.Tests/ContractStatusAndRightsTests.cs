@@ -15,6 +15,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             int contractId = NewContract("Jogok");
             int reader = NewUser("Olvasó", 1);
             int stranger = NewUser("Idegen", -1);
+            Scalar("UPDATE ContractUsers SET RightTypeId = 1 WHERE ContractId = @C AND UserId = 2", "@C", contractId);
             Scalar("INSERT INTO ContractUsers (ContractId, UserId, RightTypeId) VALUES (@C, @R, 2), (@C, @S, 2)", "@C", contractId, "@R", reader, "@S", stranger);
             ContractUserRight right = new ContractUserRight();
 

@@ -61,12 +61,12 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             return Convert.ToInt64(Scalar(sql, nameValues));
         }
 
-        /// <summary>A draft contract in file 1 of partner 1, with users 1 and 2 on it; returns its Id.</summary>
-        public static int NewContract(string name)
+        /// <summary>A draft named (and with the subject) name, of partner 1 and user 1 in the file, users 1 and 2 (write) on it.</summary>
+        public static int NewContract(string name, int fileId = 1)
         {
-            int id = Convert.ToInt32(Scalar("INSERT INTO Contract (ContractFileId, VoucherDate, Name, Subject, PartnerId, ResponsibleUser) "
-                + "VALUES (1, CURDATE(), @Name, 'Tárgy', 1, 1); SELECT LAST_INSERT_ID()", "@Name", name));
-            Scalar("INSERT INTO ContractUsers (ContractId, UserId, RightTypeId) VALUES (@Id, 1, 2), (@Id, 2, 1)", "@Id", id);
+            int id = Insert("INSERT INTO Contract (ContractFileId, VoucherDate, Name, Subject, PartnerId, ResponsibleUser) "
+                + "VALUES (@File, CURDATE(), @Name, @Name, 1, 1)", "@File", fileId, "@Name", name);
+            Scalar("INSERT INTO ContractUsers (ContractId, UserId, RightTypeId) VALUES (@Id, 1, 2), (@Id, 2, 2)", "@Id", id);
             return id;
         }
 

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Data;
+using System.Linq;
 using System.Windows.Forms;
 using Gardatra.Base;
 using Gardatra.Custom;
@@ -36,35 +37,29 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         [Fact]
         public void SettingsSavedOnOkComeBackThroughSettingsValue()
         {
-            // The number format can be edited only while no contract is recorded (other tests' contracts lock it);
-            // while locked, the stored format must come back unchanged.
-            DataRow stored = mSavedSetting.Rows[0];
-            bool formatOpen;
+            // The number format can be edited only while no contract is recorded: other tests' contracts go first.
+            DeleteContracts(Query("SELECT Id FROM Contract").Rows.Cast<DataRow>().Select(r => Convert.ToInt32(r["Id"])).ToList());
             using (Settings form = Open())
             {
                 Assert.False(Get<GroupBox>(form, "archiveGroupBox").Enabled);
-                formatOpen = Get<ComboBox>(form, "voucherFormatCombo").Enabled;
-                if (formatOpen)
-                {
-                    Edit(Get<ComboBox>(form, "voucherFormatCombo"), c => c.SelectedValue = (int)Gardatra.Util.VoucherNumber.Formats.SignYearCounter);
-                    Edit(Get<IntegerEdit>(form, "voucherDigitsEdit"), c => c.Value = 5);
-                    Edit(Get<TextEdit>(form, "voucherFirstSepTextEdit"), c => c.Value = "-");
-                    Edit(Get<TextEdit>(form, "voucherLastSepTextEdit"), c => c.Value = "/");
-                }
+                Assert.True(Get<ComboBox>(form, "voucherFormatCombo").Enabled);
+                Edit(Get<ComboBox>(form, "voucherFormatCombo"), c => c.SelectedValue = (int)Gardatra.Util.VoucherNumber.Formats.SignYearCounter);
+                Edit(Get<IntegerEdit>(form, "voucherDigitsEdit"), c => c.Value = 5);
+                Edit(Get<TextEdit>(form, "voucherFirstSepTextEdit"), c => c.Value = "-");
+                Edit(Get<TextEdit>(form, "voucherLastSepTextEdit"), c => c.Value = "/");
                 Edit(Get<IntegerEdit>(form, "YearNumIntegerEdit"), c => c.Value = 2024);
                 Edit(Get<ComboBox>(form, "ClientNoCombo"), c => c.SelectedValue = 2);
                 Edit(Get<CheckBox>(form, "isMustDefaultAttachementCheckBox"), c => c.Checked = true);
-                if (formatOpen)
-                    Assert.Equal("XXX-2024/00000", Get<TextEdit>(form, "voucherSablonTextEdit").Text);
+                Assert.Equal("XXX-2024/00000", Get<TextEdit>(form, "voucherSablonTextEdit").Text);
                 PressOk(form);
             }
             SettingsValue sv = new SettingsValue();
             sv.Load();
             Assert.Empty(mMessages);
-            Assert.Equal(formatOpen ? 3 : Convert.ToInt32(stored["VoucherFormat"]), sv.VoucherFormat);
-            Assert.Equal(formatOpen ? 5 : Convert.ToInt32(stored["VoucherDigits"]), sv.VoucherDigits);
-            Assert.Equal(formatOpen ? "-" : Convert.ToString(stored["VoucherSepFirst"]), sv.VoucherSepFirst);
-            Assert.Equal(formatOpen ? "/" : Convert.ToString(stored["VoucherSepLast"]), sv.VoucherSepLast);
+            Assert.Equal(3, sv.VoucherFormat);
+            Assert.Equal(5, sv.VoucherDigits);
+            Assert.Equal("-", sv.VoucherSepFirst);
+            Assert.Equal("/", sv.VoucherSepLast);
             Assert.Equal(2024, sv.YearNum);
             Assert.Equal(2, sv.ClientNoId);
             Assert.True(sv.IsMustDefaultAttachement);
