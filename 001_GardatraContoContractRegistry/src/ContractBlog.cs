@@ -2,6 +2,7 @@ using System;
 using System.ComponentModel;
 using System.Data;
 using System.Drawing;
+using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using System.Data.SqlClient;
 using Gardatra.Base;
@@ -136,8 +137,11 @@ namespace Gardatra.Conto.ContractRegistry
 
             // Both the RTF and its plain-text copy are kept in the single blog row, so the whole
             // log is stored again on each save.
-            blogRow.BlogRtf = tmp.Rtf;
-            blogRow.BlogText = tmp.Text;
+            // Mono's clipboard passes a character from U+0100 to U+01FF (ő, ű) on as a control character and a hex
+            // digit (ő as \x15 and 1): such a pair is put back, in the RTF as \uN?.
+            MatchEvaluator code = m => ((char)(m.Value[0] * 16 + Convert.ToInt32(m.Value.Substring(1), 16))).ToString();
+            blogRow.BlogRtf = Regex.Replace(tmp.Rtf, @"[\x10-\x1F][0-9A-F]", m => @"\u" + (int)code(m)[0] + "?");
+            blogRow.BlogText = Regex.Replace(tmp.Text, @"[\x10-\x1F][0-9A-F]", code);
             return true;
         }
 

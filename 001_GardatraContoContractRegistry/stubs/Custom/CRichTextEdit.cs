@@ -78,7 +78,7 @@ namespace Gardatra.Custom
 
         public string RtfText
         {
-            get { return mRichTextBox.Rtf; }
+            get { return GetRtf(); }
             set { SetContent(value); }
         }
 
@@ -92,13 +92,35 @@ namespace Gardatra.Custom
         /// <summary>The content: RTF (or plain text) as a string, or its bytes; DBNull/null empties the editor.</summary>
         public object Value
         {
-            get { return mRichTextBox.Rtf; }
+            get { return GetRtf(); }
             set
             {
                 byte[] bytes = value as byte[];
                 SetContent(bytes != null ? Encoding.Default.GetString(bytes)
                     : value == null || value == DBNull.Value ? string.Empty : value.ToString());
             }
+        }
+
+        /// <summary>
+        /// Mono's RTF writes a character past U+00FF as \' and its hex code (ő as \'151), which its reader takes as a
+        /// control character and a digit; such a character is written as \uN? instead. Mono's reader also ends the text
+        /// with a line for the last \par, so the last \par is left out and a save adds no empty line.
+        /// </summary>
+        private string GetRtf()
+        {
+            string rtf = mRichTextBox.Rtf;
+            int at = 0;
+            foreach (char c in mRichTextBox.Text)
+            {
+                string escape = @"\'" + ((int)c).ToString("X");
+                int found = c > 0xFF ? rtf.IndexOf(escape, at, StringComparison.Ordinal) : -1;
+                if (found < 0)
+                    continue;
+                rtf = rtf.Substring(0, found) + @"\u" + (short)c + "?" + rtf.Substring(found + escape.Length);
+                at = found;
+            }
+            at = rtf.LastIndexOf(@"\par", StringComparison.Ordinal);
+            return at < 0 ? rtf : rtf.Remove(at, 4);
         }
 
         private void SetContent(string content)

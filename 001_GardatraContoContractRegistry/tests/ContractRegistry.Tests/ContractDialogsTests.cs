@@ -17,16 +17,18 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         {
             int contractId = NewContract("Chat");
             DialogResult result = DialogResult.None;
+            string shown = null;
             List<string> messages = RunUi(delegate
             {
                 WhenShown<ContractBlog>(delegate (ContractBlog form)
                 {
-                    Field<CRichTextEdit>(form, "NewBlogTextBox").RichTextBox.Text = "Az ajánlat megérkezett";
+                    Field<CRichTextEdit>(form, "NewBlogTextBox").RichTextBox.Text = "A szerződő fél műszaki átadást kér";
                     Ok(form);
                 });
                 result = new ContractBlog(contractId).ShowDialog();
                 WhenShown<ContractBlog>(delegate (ContractBlog form)
                 {
+                    shown = Field<CRichTextEdit>(form, "BlogTextBox").Text;
                     Field<CRichTextEdit>(form, "NewBlogTextBox").RichTextBox.Text = "Aláírásra vár";
                     Ok(form);
                 });
@@ -36,8 +38,9 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Equal(DialogResult.OK, result);
             string text = (string)Scalar("SELECT BlogText FROM ContractBlog WHERE ContactId = @Id", "@Id", contractId);
             Assert.Contains("Kovács Anna (", text);
-            Assert.Contains("Az ajánlat megérkezett", text);
-            Assert.True(text.IndexOf("Az ajánlat megérkezett") < text.IndexOf("Aláírásra vár"));
+            Assert.Contains("A szerződő fél műszaki átadást kér", shown);
+            Assert.Contains("A szerződő fél műszaki átadást kér", text);
+            Assert.True(text.IndexOf("A szerződő fél műszaki átadást kér") < text.IndexOf("Aláírásra vár"));
         }
 
         [Fact]

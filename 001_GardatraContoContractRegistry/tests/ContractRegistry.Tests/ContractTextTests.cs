@@ -40,7 +40,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     WhenShown<ContractTextDialog>(delegate (ContractTextDialog dialog)
                     {
                         Field<TextEdit>(dialog, "contractNameTextEdit").Value = "Bérleti szerződés";
-                        Field<CRichTextEdit>(dialog, "titleRichTextEdit").Text = "Bérleti díj";
+                        Field<CRichTextEdit>(dialog, "titleRichTextEdit").Text = "Bérleti díj a szerződő fél műhelyéért";
                         Field<TextEdit>(dialog, "CityTextEdit").Value = "Győr";
                         Field<ComboBox>(dialog, "sizeComboBox").SelectedIndex = 3;
                         Click(dialog, "OkBtn");
@@ -70,7 +70,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Equal(1, id);
             Assert.Equal("Bérleti szerződés", listed);
             Assert.Equal("Bérleti szerződés", name);
-            Assert.Equal("Bérleti díj", title.TrimEnd());
+            Assert.Equal("Bérleti díj a szerződő fél műhelyéért", title);
             Assert.Equal("Győr", city);
             Assert.Equal("12", size);
             string xml = (string)Scalar("SELECT Value FROM PluginParam WHERE Id = @Id", "@Id", TemplateGuid);
