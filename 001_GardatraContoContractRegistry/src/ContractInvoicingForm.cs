@@ -168,10 +168,14 @@ namespace Gardatra.Conto.ContractRegistry
             }
             // Mono run-time mend: Mono drops this relation DataMember while the BindingSources initialise, so the item
             // grid would show the setup rows; it is set again once the lists are filled (Mono's relation view counts a row
-            // too many when items are loaded into it), and the grid binds its columns only when given the items anew.
+            // too many when items are loaded into it), and the grid binds its columns only when given the items anew. The
+            // note box keeps what it showed of the set-up row while there is no item, so it is emptied first. Mono's grid
+            // stores a blank row begun on its new-row line, so rows are added by the toolbar (as on the card).
+            NoteTextBox.Text = string.Empty;
             contractInvoicingItemBindingSource.DataMember = "fContractInvoicingItemContractInvoicing";
             Grid.DataSource = null;
             Grid.DataSource = contractInvoicingItemBindingSource;
+            Grid.AllowUserToAddRows = false;
         }
 
         protected override void AcceptChanges()

@@ -2,6 +2,7 @@
 // DataGridToolStrip works on.
 using System;
 using System.ComponentModel;
+using System.Data;
 using System.Windows.Forms;
 
 namespace Gardatra.Custom
@@ -45,8 +46,16 @@ namespace Gardatra.Custom
         protected override void OnLeave(EventArgs e)
         {
             base.OnLeave(e);
-            if (DataSource != null && BindingContext != null)
-                BindingContext[DataSource, DataMember].EndCurrentEdit();
+            try
+            {
+                if (DataSource != null && BindingContext != null)
+                    BindingContext[DataSource, DataMember].EndCurrentEdit();
+            }
+            catch (DataException)
+            {
+                // A row its table refuses (a required value not picked) stays in edit, as .NET's grid leaves it; the
+                // form's save reports it.
+            }
         }
 
         protected override void OnColumnAdded(DataGridViewColumnEventArgs e)

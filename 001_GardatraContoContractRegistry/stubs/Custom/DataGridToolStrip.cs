@@ -52,6 +52,8 @@ namespace Gardatra.Custom
             CDataGrid grid = Grid;
             if (grid == null || grid.ReadOnly)
                 return;
+            // Going to the grid first ends the row of a grid left (such as the parent row of this grid's list).
+            grid.Focus();
             BindingSource source = grid.DataSource as BindingSource;
             if (source != null)
             {

@@ -99,11 +99,16 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     Click(card, "OkBtn");
                     Enter(Field<Control>(card, "PartnerEdit"), "Value", 1);
                     Click(card, "OkBtn");
+                    // A keyword row left without a pick is for the save to refuse: leaving its grid raises nothing.
+                    NewGridRow(card, "dataGridToolStrip");
+                    Field<Button>(card, "OkBtn").Focus();
+                    Click(card, "OkBtn");
                     Assert.True(card.Visible);
                 }
             });
 
-            Assert.Equal(new[] { CMessageBox.MsgErrNotNull, "Minimum 2 hozzáféérési jogosult kell" }, messages);
+            Assert.Equal(new[] { CMessageBox.MsgErrNotNull, "Minimum 2 hozzáféérési jogosult kell" }, messages.GetRange(0, 2));
+            Assert.Contains("'KeyWordId'", Assert.Single(messages.GetRange(2, messages.Count - 2)));
             Assert.Equal(0, Count("SELECT COUNT(*) FROM Contract WHERE Name = @Name", "@Name", name));
         }
 

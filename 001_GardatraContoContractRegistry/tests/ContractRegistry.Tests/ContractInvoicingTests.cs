@@ -40,6 +40,8 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 using (ContractInvoicingForm form = new ContractInvoicingForm(contractId, 1))
                 {
                     form.Show();
+                    // A new set-up has no item: the item's note box shows nothing.
+                    Assert.Equal("", ModuleFormKit.Field<TextBox>(form, "NoteTextBox").Text);
                     ModuleFormKit.Field<ToolStrip>(form, "dataGridToolStrip").Items.Cast<ToolStripItem>().First(i => i.Text == "Új sor").PerformClick();
                     CDataGrid grid = ModuleFormKit.Field<CDataGrid>(form, "Grid");
                     grid.CurrentCell = grid.Rows[0].Cells[ModuleFormKit.Field<DataGridViewColumn>(form, "descriptionColumn").Index];

@@ -113,7 +113,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 EnterCell(rights, row, "userIdColumn", "Nagy Béla");
                 EnterCell(rights, row, "rightTypeIdColumn", "Olvasás");
                 DataRow right = ((DataRowView)rights.Rows[row].DataBoundItem).Row;
-                channels.Focus();
                 NewGridRow(form, "dataGridToolStrip1");
                 EnterCell(channels, 0, "channelIdDataGridViewTextBoxColumn", "SMS");
                 EnterCell(channels, 0, "valueDataGridViewTextBoxColumn", "+36 30 123 4567");
