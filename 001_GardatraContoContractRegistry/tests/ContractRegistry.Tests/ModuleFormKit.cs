@@ -134,15 +134,21 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             }, answer, f => f.Close());
         }
 
-        /// <summary>Answers the next open-file dialog with path, as the user typing it and pressing Open.</summary>
+        /// <summary>
+        /// Answers the next open-file dialog with path, as the user typing its folder and pressing Open, then the path and
+        /// Open (Mono's dialog refuses any name while it is in a folder that does not exist, such as one it remembers).
+        /// </summary>
         public static void WhenFileAsked(string path)
         {
             Action<Form> open = delegate (Form form)
             {
                 FileDialog dialog = (FileDialog)form.GetType().GetField("owner", BindingFlags.Instance | BindingFlags.NonPublic)?.GetValue(form)
                     ?? FindFileDialog(form);
-                Field<ComboBox>(dialog, "fileNameComboBox").Text = path;
-                Field<Button>(dialog, "openSaveButton").PerformClick();
+                foreach (string text in new[] { System.IO.Path.GetDirectoryName(path), path })
+                {
+                    Field<ComboBox>(dialog, "fileNameComboBox").Text = text;
+                    Field<Button>(dialog, "openSaveButton").PerformClick();
+                }
             };
             Answer(delegate
             {
