@@ -32,6 +32,21 @@ namespace Gardatra.Custom
                 source.ListChanged -= DropUnboundRow;
                 source.ListChanged += DropUnboundRow;
             }
+            BindingSource parent = source == null ? null : source.DataSource as BindingSource;
+            if (parent != null)
+            {
+                parent.CurrentChanged -= FirstChildRow;
+                parent.CurrentChanged += FirstChildRow;
+            }
+        }
+
+        // Mono run-time mend: when the parent row changes, Mono's list keeps its position while the grid rebuilds its rows
+        // for the new child list, and moving to a row past that list's end fails; the list goes to its first row before.
+        private void FirstChildRow(object sender, EventArgs e)
+        {
+            BindingSource source = DataSource as BindingSource;
+            if (source != null && source.Position > 0)
+                source.Position = 0;
         }
 
         private void DropUnboundRow(object sender, ListChangedEventArgs e)

@@ -30,6 +30,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 + "YearNum = @Y, ClientNoId = @C WHERE Id = @Id", "@F", s["VoucherFormat"], "@D", s["VoucherDigits"],
                 "@SF", s["VoucherSepFirst"], "@SL", s["VoucherSepLast"], "@Y", s["YearNum"], "@C", s["ClientNoId"], "@Id", s["Id"]);
             Scalar("DELETE FROM PluginParam WHERE Id = 'b7249edb-332b-4b15-b823-81c11b4b6950'");
+            Scalar("DELETE FROM ContractUserChannel WHERE ContractUserRightId = 1 AND Id <> 1");
             if (mSavedParam.Length > 0)
                 Scalar("INSERT INTO PluginParam (Id, Value) VALUES ('b7249edb-332b-4b15-b823-81c11b4b6950', @V)", "@V", mSavedParam);
         }
@@ -116,17 +117,30 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 NewGridRow(form, "dataGridToolStrip1");
                 EnterCell(channels, 0, "channelIdDataGridViewTextBoxColumn", "SMS");
                 EnterCell(channels, 0, "valueDataGridViewTextBoxColumn", "+36 30 123 4567");
+                // A second channel, then a right with fewer channels is clicked and given a channel too.
+                NewGridRow(form, "dataGridToolStrip1");
+                EnterCell(channels, 1, "channelIdDataGridViewTextBoxColumn", "E-mail");
+                EnterCell(channels, 1, "valueDataGridViewTextBoxColumn", "bela2@ceg.example");
+                SelectRight(rights, 1);
+                Assert.Equal(1, channels.Rows.Count);
+                NewGridRow(form, "dataGridToolStrip1");
+                EnterCell(channels, 1, "channelIdDataGridViewTextBoxColumn", "SMS");
+                EnterCell(channels, 1, "valueDataGridViewTextBoxColumn", "+36 30 111 2222");
                 PressOk(form);
                 rightId = (int)right["Id"];
             }
             Assert.Equal("2 1", Scalar("SELECT CONCAT_WS(' ', UserId, RightTypeId) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
             Assert.Equal("+36 30 123 4567", Scalar("SELECT Value FROM ContractUserChannel WHERE ContractUserRightId = @Id AND ChannelId = 1", "@Id", rightId));
+            Assert.Equal("bela2@ceg.example", Scalar("SELECT Value FROM ContractUserChannel WHERE ContractUserRightId = @Id AND ChannelId = 2", "@Id", rightId));
+            Assert.Equal("+36 30 111 2222", Scalar("SELECT Value FROM ContractUserChannel WHERE ContractUserRightId = 1 AND ChannelId = 1"));
             using (Settings form = Open())
             {
                 CDataGrid rights = Get<CDataGrid>(form, "Grid");
-                foreach (DataGridViewRow row in rights.Rows)
-                    if (((DataRowView)row.DataBoundItem)["Id"].Equals(rightId))
-                        rights.CurrentCell = row.Cells["userIdColumn"];
+                CDataGrid channels = Get<CDataGrid>(form, "cDataGrid1");
+                SelectRight(rights, 1);
+                Assert.Equal(2, channels.Rows.Count);
+                SelectRight(rights, rightId);
+                Assert.Equal(2, channels.Rows.Count);
                 foreach (ToolStripItem item in Get<ToolStrip>(form, "dataGridToolStrip").Items)
                     if (item.Text == "Sor törlése")
                         item.PerformClick();
@@ -135,6 +149,15 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM ContractUserChannel WHERE ContractUserRightId = @Id", "@Id", rightId));
             Assert.Empty(mMessages);
+        }
+
+        /// <summary>Clicks the right's row in the rights grid.</summary>
+        private static void SelectRight(CDataGrid rights, int rightId)
+        {
+            rights.Focus();
+            foreach (DataGridViewRow row in rights.Rows)
+                if (((DataRowView)row.DataBoundItem)["Id"].Equals(rightId))
+                    rights.CurrentCell = row.Cells["userIdColumn"];
         }
 
         private static Settings Open()
