@@ -150,25 +150,5 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             InvalidValueException full = Assert.Throws<InvalidValueException>(() => new ContractFileIncoiceForm(fileId, 0, avatarId));
             Assert.Equal("Minden adóévhez van megadott számlatömb!", full.Message);
         }
-
-        private static void Select(CBrowserGrid grid, string column, object value)
-        {
-            foreach (DataGridViewRow row in grid.Rows)
-            {
-                System.Data.DataRowView item = row.DataBoundItem as System.Data.DataRowView;
-                if (item != null && Equals(item[column], value))
-                {
-                    foreach (DataGridViewCell cell in row.Cells)
-                    {
-                        if (cell.Visible)
-                        {
-                            grid.CurrentCell = cell;
-                            return;
-                        }
-                    }
-                }
-            }
-            throw new InvalidOperationException(value + " is not listed");
-        }
     }
 }

@@ -265,6 +265,28 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     item.PerformClick();
         }
 
+        /// <summary>Clicks the grid row whose column holds value (its first visible cell).</summary>
+        public static void Select(DataGridView grid, string column, object value)
+        {
+            grid.Focus();
+            foreach (DataGridViewRow row in grid.Rows)
+            {
+                DataRowView item = row.DataBoundItem as DataRowView;
+                if (item != null && Equals(item[column], value))
+                {
+                    foreach (DataGridViewCell cell in row.Cells)
+                    {
+                        if (cell.Visible)
+                        {
+                            grid.CurrentCell = cell;
+                            return;
+                        }
+                    }
+                }
+            }
+            throw new InvalidOperationException(value + " is not listed");
+        }
+
         /// <summary>Clicks a grid cell and types the text, or picks it from the cell's list; leaving the cell ends the edit.</summary>
         public static void EnterCell(DataGridView grid, int row, string column, string text)
         {

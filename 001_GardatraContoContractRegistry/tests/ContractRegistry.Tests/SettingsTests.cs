@@ -121,7 +121,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 NewGridRow(form, "dataGridToolStrip1");
                 EnterCell(channels, 1, "channelIdDataGridViewTextBoxColumn", "E-mail");
                 EnterCell(channels, 1, "valueDataGridViewTextBoxColumn", "bela2@ceg.example");
-                SelectRight(rights, 1);
+                Select(rights, "Id", 1);
                 Assert.Equal(1, channels.Rows.Count);
                 NewGridRow(form, "dataGridToolStrip1");
                 EnterCell(channels, 1, "channelIdDataGridViewTextBoxColumn", "SMS");
@@ -137,9 +137,9 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             {
                 CDataGrid rights = Get<CDataGrid>(form, "Grid");
                 CDataGrid channels = Get<CDataGrid>(form, "cDataGrid1");
-                SelectRight(rights, 1);
+                Select(rights, "Id", 1);
                 Assert.Equal(2, channels.Rows.Count);
-                SelectRight(rights, rightId);
+                Select(rights, "Id", rightId);
                 Assert.Equal(2, channels.Rows.Count);
                 foreach (ToolStripItem item in Get<ToolStrip>(form, "dataGridToolStrip").Items)
                     if (item.Text == "Sor törlése")
@@ -149,15 +149,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM ContractUserChannel WHERE ContractUserRightId = @Id", "@Id", rightId));
             Assert.Empty(mMessages);
-        }
-
-        /// <summary>Clicks the right's row in the rights grid.</summary>
-        private static void SelectRight(CDataGrid rights, int rightId)
-        {
-            rights.Focus();
-            foreach (DataGridViewRow row in rights.Rows)
-                if (((DataRowView)row.DataBoundItem)["Id"].Equals(rightId))
-                    rights.CurrentCell = row.Cells["userIdColumn"];
         }
 
         private static Settings Open()
