@@ -494,9 +494,8 @@ namespace Gardatra.Conto.ContractRegistry
             if (PartnerEdit.DataField.IsNull)
                 throw new InvalidValueException(CMessageBox.MsgErrNotNull);
 
-            // Checks the row count, not unique users, and deleted rows still count until changes
-            // are accepted.
-            if (contractDialogDataSet.ContractUsers.Rows.Count < 2)
+            // Checks the row count, not unique users; deleted rows are not counted.
+            if (contractDialogDataSet.ContractUsers.Select(null, null, DataViewRowState.CurrentRows).Length < 2)
             {
                 throw new InvalidValueException("Minimum 2 hozzáféérési jogosult kell");
             }
