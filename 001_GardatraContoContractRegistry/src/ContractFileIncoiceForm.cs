@@ -128,10 +128,14 @@ namespace Gardatra.Conto.ContractRegistry
                 // runs inside dbTran.
                 contractFileInvoiceTableAdapter.Connection = dbConn;
                 contractFileInvoiceTableAdapter.Transaction = dbTran;
-                // The change log is built before Update, because Update accepts the row changes
-                // and the row states it reads would then be gone.
+                // The change log is built before Update. Update runs on a copy of the pending
+                // changes, so the rows here keep their states until Commit.
                 string occurr = ChangeLog.MakeRecordChangeLog(contractFileFormDataSet.ContractFileInvoice);
-                contractFileInvoiceTableAdapter.Update(contractFileFormDataSet.ContractFileInvoice);
+                DataTable changes = contractFileFormDataSet.ContractFileInvoice.GetChanges();
+                if (changes != null)
+                {
+                    contractFileInvoiceTableAdapter.Update((ContractFileFormDataSet.ContractFileInvoiceDataTable)changes);
+                }
                 // The log is written on the same connection and transaction as the record, so both
                 // are committed or rolled back together.
                 ChangeLog.StoreRecordChangeLog(occurr, mAvatarId, ContoUser.Id, dbConn, dbTran);
