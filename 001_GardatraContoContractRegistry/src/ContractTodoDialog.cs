@@ -69,7 +69,7 @@ namespace Gardatra.Conto.ContractRegistry {
                 // The packaging option can only be chosen when the item is created.
                 IsPackagingCheckBox.Enabled = false;
             }
-            EventDateEdit.Value = DateTime.Now;
+            if (base.IsNewRec) EventDateEdit.Value = DateTime.Now;
         }
         protected override void AcceptChanges() {
             System.Data.SqlClient.SqlConnection connection = base.Connection;
