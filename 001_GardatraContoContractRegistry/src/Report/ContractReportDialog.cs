@@ -48,6 +48,7 @@ namespace Gardatra.Conto.ContractRegistry.Report
         string contractBody = String.Empty;
         string contractSubscriber = String.Empty;
         int mFormatId = 0;
+        private bool loadingSettings = false;
         #endregion
 
         #region Constructor
@@ -203,7 +204,18 @@ namespace Gardatra.Conto.ContractRegistry.Report
                 {
                     PluginParam.ReadXml(contractTextDialogParamDataSet,(String)contractTextDialogDataSet.PluginParam.Rows[0]["Value"]);
 
-                    LoadSettings();
+                    if (!loadingSettings)
+                    {
+                        loadingSettings = true;
+                        try
+                        {
+                            LoadSettings();
+                        }
+                        finally
+                        {
+                            loadingSettings = false;
+                        }
+                    }
                 }
                 catch (Exception ex)
                 {
