@@ -114,7 +114,7 @@ namespace Gardatra.Conto.ContractRegistry
       string[] ports = System.IO.Ports.SerialPort.GetPortNames();
 
       // The stream is disposed right after the image is loaded from it. GDI+ expects that stream
-      // to stay open for the image's lifetime.
+      // to stay open for the image's lifetime, so the panel gets an independent copy.
       if (!sRow.IsHeaderLogoNull())
       {
         System.IO.MemoryStream s = new System.IO.MemoryStream(sRow.HeaderLogo);
@@ -122,7 +122,7 @@ namespace Gardatra.Conto.ContractRegistry
         {
           HeaderPicturePanel.Visible = true;
           HeaderPictureExplanationLabel.Visible = false;
-          HeaderPicturePanel.BackgroundImage = Image.FromStream(s);
+          HeaderPicturePanel.BackgroundImage = new Bitmap(Image.FromStream(s));
         }
       }
 
