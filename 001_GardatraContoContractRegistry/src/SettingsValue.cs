@@ -120,6 +120,9 @@ namespace Gardatra.Conto.ContractRegistry
                 }
                 catch (Exception)
                 {
+                    mRow = settingsParamDataSet.ContractSettingMore.NewContractSettingMoreRow();
+                    mRow.IsMustDefaultAttachement = false;
+                    settingsParamDataSet.ContractSettingMore.AddContractSettingMoreRow(mRow);
                 }
             }
 
