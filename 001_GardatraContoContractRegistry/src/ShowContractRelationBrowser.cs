@@ -31,6 +31,8 @@ namespace Gardatra.Conto.ContractRegistry {
             // than appends.
             partnerTableAdapter.Fill(showContractRelationBrowserDataSet.Partner, !RealtionContractingPartnerCheckBox.Checked, PartnerEdit.PartnerId);
 
+            showContractRelationBrowserDataSet.ContractRelation.Clear();
+            showContractRelationBrowserDataSet.Contract.Clear();
             // Ha van partner akkor feleltöltjük a szerződését
             if (PartnerBrowser.RowCount > 0) {
                 // The partner id is read as int?, so a null id cell still reaches the adapter
@@ -54,6 +56,7 @@ namespace Gardatra.Conto.ContractRegistry {
             if (PartnerBrowser.CurrentRow == null) return;
             // Uses e.RowIndex, not CurrentRow, because RowEnter fires before CurrentRow moves to
             // the entered row.
+            showContractRelationBrowserDataSet.ContractRelation.Clear();
             contractTableAdapter.Fill(showContractRelationBrowserDataSet.Contract, (int?)PartnerBrowser.Rows[e.RowIndex].Cells[partnrIdColumn.Index].Value);
 
             // Ha van szerződésünk, akkor feltöltjük a kapcsolatokat
