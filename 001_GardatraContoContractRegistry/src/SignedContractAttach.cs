@@ -89,6 +89,7 @@ namespace Gardatra.Conto.ContractRegistry
             SqlConnection conn = Connection;
             conn.Open();
             SqlTransaction trans = conn.BeginTransaction();
+            SignedContractAttachDataSet work = (SignedContractAttachDataSet)signedContractAttachDataSet.Copy();
             try
             {
                 // Both adapters must share this connection and transaction, otherwise their
@@ -100,24 +101,24 @@ namespace Gardatra.Conto.ContractRegistry
                 attachmentTableAdapter.Transaction = trans;
 
                 // Update
-                this.fileStoreTableAdapter.Update(signedContractAttachDataSet.FileStore);
+                this.fileStoreTableAdapter.Update(work.FileStore);
 
                 // ChangeLog
-                ChangeLog.StoreTableChangeLog(signedContractAttachDataSet.FileStore, 1, ContoUser.Id, conn, trans);
+                ChangeLog.StoreTableChangeLog(work.FileStore, 1, ContoUser.Id, conn, trans);
 
 
                 // Csatolás létrehozása (tranzakciót nem TableAdapter hozza létre, ezért nem zárhatja!)
-                foreach (SignedContractAttachDataSet.FileStoreRow item in signedContractAttachDataSet.FileStore.Rows)
+                foreach (SignedContractAttachDataSet.FileStoreRow item in work.FileStore.Rows)
                 {
-                    SignedContractAttachDataSet.AttachmentRow attachment = signedContractAttachDataSet.Attachment.NewAttachmentRow();
+                    SignedContractAttachDataSet.AttachmentRow attachment = work.Attachment.NewAttachmentRow();
                     attachment.FromAvatarId = item.SrcAvatarId;
                     attachment.ToFileStoreId = item.Id;
                     attachment.IsGenerated = true;
                     attachment.IsDefault = true;
-                    signedContractAttachDataSet.Attachment.AddAttachmentRow(attachment);
+                    work.Attachment.AddAttachmentRow(attachment);
                 }
 
-                attachmentTableAdapter.Update(signedContractAttachDataSet.Attachment);
+                attachmentTableAdapter.Update(work.Attachment);
 
                 // Naplóbejegyzés létrehozása a szerződéshez
                 string logText = "Végrehajtott funkció: aláírt szerződés csatolása ";
