@@ -86,10 +86,13 @@ namespace Gardatra.Conto.ContractRegistry {
                 string updatedAt = Gardatra.Conto.Data.ChangeLog.MakeRecordChangeLog(contractTodoDialogDataSet.ContractTodo);
                 // Closing sets TypeId to 2. New rows start at 0.
                 if (FinelizedCheckBox.Checked) row.TypeId = 2;
-                contractTodoTableAdapter.Update(contractTodoDialogDataSet.ContractTodo);
+                // Update runs on a copy and accepts its rows, so the rows here keep their states
+                // until Commit.
+                DataTable work = contractTodoDialogDataSet.ContractTodo.Copy();
+                contractTodoTableAdapter.Update(work);
                 // Rows[0] is read after Update so a newly inserted row gives back its database id.
                 // The table is expected to hold exactly the one row this dialog loaded or created.
-                mTodoId = (int)contractTodoDialogDataSet.ContractTodo.Rows[0][contractTodoDialogDataSet.ContractTodo.IdColumn];
+                mTodoId = (int)work.Rows[0]["Id"];
                 string message = "Teendő létrehozása";
                 if (!base.IsNewRec) message = "Teendő módosítása";
                 if (FinelizedCheckBox.Checked) {
