@@ -113,6 +113,27 @@ namespace Gardatra.Conto.ContractRegistry.Tests
         }
 
         [Fact]
+        public void ASavedCardIsNotSavedWithOneUserLeft()
+        {
+            int contractId = NewContract("Egy jogosult " + Guid.NewGuid().ToString("N"), 1);
+            List<string> messages = RunUi(delegate
+            {
+                using (ContractDialog card = CardKit.Open(contractId, 1))
+                {
+                    Select(Field<DataGridView>(card, "UsersGrid"), "UserId", 2);
+                    foreach (ToolStripItem item in Field<ToolStrip>(card, "UsersToolStrip").Items)
+                        if (item.Text == "Sor törlése")
+                            item.PerformClick();
+                    Click(card, "OkBtn");
+                    Assert.True(card.Visible);
+                }
+            });
+
+            Assert.Equal(new[] { "Minimum 2 hozzáféérési jogosult kell" }, messages);
+            Assert.Equal(2, Count("SELECT COUNT(*) FROM ContractUsers WHERE ContractId = @Id", "@Id", contractId));
+        }
+
+        [Fact]
         public void ApprovalsAreSavedOnlyByTheResponsibleUser()
         {
             int contractId = NewContract("Engedélyező " + Guid.NewGuid().ToString("N"), 1);

@@ -58,6 +58,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 ContractTodoDialog dialog = new ContractTodoDialog(contractId, 0);
                 Assert.Equal(DialogResult.OK, dialog.SafeShowDialog());
                 todoId = dialog.TodoId;
+                Scalar("UPDATE ContractTodo SET EventDate = '2026-01-05 08:00:00' WHERE Id = @Id", "@Id", todoId);
 
                 WhenShown<ContractTodoDialog>(delegate (ContractTodoDialog form)
                 {
@@ -78,6 +79,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Equal("Ajánlat bekérve", Scalar("SELECT Name FROM ContractTodo WHERE Id = @Id", "@Id", todoId));
             Assert.Equal(2, Convert.ToInt32(Scalar("SELECT TypeId FROM ContractTodo WHERE Id = @Id", "@Id", todoId)));
             Assert.Equal(1, Convert.ToInt32(Scalar("SELECT ResponsibleUser FROM ContractTodo WHERE Id = @Id", "@Id", todoId)));
+            Assert.Equal(new DateTime(2026, 1, 5, 8, 0, 0), Scalar("SELECT EventDate FROM ContractTodo WHERE Id = @Id", "@Id", todoId));
             Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText LIKE 'Teendő létrehozása: Ajánlat bekérése%'", "@Id", contractId));
             Assert.Equal(1, Count("SELECT COUNT(*) FROM ContractLog WHERE ContractId = @Id AND LogText LIKE 'Teendő módosítása (lezárással): Ajánlat bekérve%'", "@Id", contractId));
         }
