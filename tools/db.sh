@@ -8,7 +8,7 @@ top=$(cd "$(dirname "$0")/.." && pwd)
 port=${CR_DB_PORT:-3307}
 db=${CR_DB_NAME:-contractregistry}
 dir=${CR_DB_DIR:-$top/.db}
-schema=$top/001_GardatraContoContractRegistry/db/schema.sql
+schema=$top/GardatraContoContractRegistry/db/schema.sql
 client() { mariadb --protocol=tcp -h 127.0.0.1 -P "$port" -u root "$@"; }
 case "${1:-}" in
 start)

@@ -9,7 +9,7 @@ export MONO_IOMAP=all
 if [ -n "${CR_DB_PORT:-}" ] && [ -z "${CR_CONNECTION_STRING:-}" ]; then
   export CR_CONNECTION_STRING="Server=127.0.0.1;Port=$CR_DB_PORT;Database=${CR_DB_NAME:-contractregistry};User ID=root;SslMode=None;AllowUserVariables=true;CharSet=utf8mb4"
 fi
-host=001_GardatraContoContractRegistry/stubs/ContoHost
+host=GardatraContoContractRegistry/stubs/ContoHost
 dotnet build "$host/ContoHost.csproj" -nologo -v q || exit 1
 bash tools/db.sh start || exit 1
 trap 'bash tools/db.sh stop' EXIT
