@@ -64,7 +64,7 @@ namespace Gardatra.Conto.ContractRegistry {
                 UserFileCombo.SelectedValue = Gardatra.Conto.Login.ContoUser.Id;
             } else {
                 contractTodoTableAdapter.Fill(contractTodoDialogDataSet.ContractTodo, mTodoId);
-                // The loaded row is the one "Lezárással" closes in AcceptChanges (it was left null here).
+                // The loaded row is the one "Lezárással" closes in AcceptChanges.
                 row = (ContractTodoDialogDataSet.ContractTodoRow)contractTodoDialogDataSet.ContractTodo.Rows[0];
                 // The packaging option can only be chosen when the item is created.
                 IsPackagingCheckBox.Enabled = false;
