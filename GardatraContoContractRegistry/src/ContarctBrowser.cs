@@ -112,8 +112,8 @@ namespace Gardatra.Conto.ContractRegistry {
             int contractFileId = 0;
             // The right key is 830 followed by a dot and the file id. For example, file 12 gives
             // "830.12". Without this right the file id stays 0 and a no-rights message is shown.
-            string stateControl = 830.ToString() + "." + ContractFileCombo.SelectedValue.ToString();
-            if (ContoUser.HasAccessRight(stateControl)) 
+            string fileRight = 830.ToString() + "." + ContractFileCombo.SelectedValue.ToString();
+            if (ContoUser.HasAccessRight(fileRight)) 
             {
                 contractFileId = (int) ContractFileCombo.SelectedValue;
             }
@@ -122,8 +122,8 @@ namespace Gardatra.Conto.ContractRegistry {
                 CMessageBox.NoRights();
             }
 
-            string identifierControl = SqlFilter.BuildFilter(IdentifierCombo.FilterType, IdentifierFilterEdit.Text);
-            string subjectControl = SqlFilter.BuildFilter(SubjectCombo.FilterType, SubjectTextEdit.Text);
+            string identifierFilter = SqlFilter.BuildFilter(IdentifierCombo.FilterType, IdentifierFilterEdit.Text);
+            string subjectFilter = SqlFilter.BuildFilter(SubjectCombo.FilterType, SubjectTextEdit.Text);
             int partnerId = 0;
             // An empty partner field means no partner filter, which is passed as 0.
             if (PartnerEdit.TextLength > 0)
@@ -149,8 +149,8 @@ namespace Gardatra.Conto.ContractRegistry {
                             Browser.CurrentTopCount,
                             contractFileId,
                             partnerId,
-                            identifierControl,
-                            subjectControl,
+                            identifierFilter,
+                            subjectFilter,
                             valueOfProcessStatusIsArchive);
 
         }
@@ -295,7 +295,7 @@ namespace Gardatra.Conto.ContractRegistry {
                     SqlTransaction tran = base.Connection.BeginTransaction();
                     try {
                         using (SqlCommand comm = new SqlCommand()) {
-                            SqlBinary dbCurrentSlStatusTimeStamp = SqlBinary.Null;
+                            SqlBinary dbCurrentTimeStamp = SqlBinary.Null;
                             comm.Connection = base.Connection;
                             comm.Transaction = tran;
                             comm.Parameters.Clear();
@@ -306,7 +306,7 @@ namespace Gardatra.Conto.ContractRegistry {
                             if (reader.Read()) {
                                 Console.WriteLine(string.Format("{0}", reader["timestamp"]));
                                 byte[] ts = reader["timestamp"] as byte[];
-                                dbCurrentSlStatusTimeStamp = new SqlBinary(ts);
+                                dbCurrentTimeStamp = new SqlBinary(ts);
                             }
                             reader.Close();
 
@@ -320,14 +320,14 @@ namespace Gardatra.Conto.ContractRegistry {
                             }
 
                             // ha nem létezik => akkor töröltnek vehető
-                            if (dbCurrentSlStatusTimeStamp.IsNull) {
+                            if (dbCurrentTimeStamp.IsNull) {
                                 res = RecResults.Deleted;
                             } else {
                                 // Compares the row version read from the database with the one
                                 // cached when the list was filled. A difference means another user
                                 // changed the contract, so nothing is deleted and the user is told
                                 // to look again.
-                                if (dbCurrentSlStatusTimeStamp.CompareTo(oldTimeStamp) != 0) {
+                                if (dbCurrentTimeStamp.CompareTo(oldTimeStamp) != 0) {
                                     res = RecResults.TimeStampChanged;
                                 } else {
                                     comm.Parameters.Clear();

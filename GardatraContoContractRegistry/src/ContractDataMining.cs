@@ -118,7 +118,7 @@ namespace Gardatra.Conto.ContractRegistry
         
 		#region Load
 
-		private void ContarctBrowser_Load(object sender, EventArgs e)
+		private void ContractDataMining_Load(object sender, EventArgs e)
 		{
 
 		}
@@ -1030,7 +1030,7 @@ namespace Gardatra.Conto.ContractRegistry
             this.Name = "ContractDataMining";
             this.ShowInfoLabel = false;
             this.Text = "Adatbányászat szzerződésekben";
-            this.Load += new System.EventHandler(this.ContarctBrowser_Load);
+            this.Load += new System.EventHandler(this.ContractDataMining_Load);
             this.FunctionPanel.ResumeLayout(false);
             this.DataPanel.ResumeLayout(false);
             this.ButtonsPanel.ResumeLayout(false);

@@ -533,23 +533,23 @@ namespace Gardatra.Conto.ContractRegistry
 		private void PackageBrowserRefill()
 		{
 			bool IsChecked = OnlySentEmailCheckBox.Checked;
-			// emailType 1 restricts the list to messages sent successfully. -2 is passed to list
+			// messageStatus 1 restricts the list to messages sent successfully. -2 is passed to list
 			// every state.
 			if (IsChecked)
 			{
 				// csakis a sikerreslt elkuldottek
-				emailType = 1;
+				messageStatus = 1;
 			}
 			else
 			{
 				// mindegy melyik...
-				emailType = -2;
+				messageStatus = -2;
 			}
 			
 			// Constraints are cleared before filling, so rows from the package query that break
 			// the typed table's constraints do not make Fill throw.
 			contractDialogDataSet.ShowPackages.Constraints.Clear();
-			showPackagesTableAdapter.Fill(contractDialogDataSet.ShowPackages, AvatarId, emailType);
+			showPackagesTableAdapter.Fill(contractDialogDataSet.ShowPackages, AvatarId, messageStatus);
 			foreach (ContractDialogDataSet.ShowPackagesRow row in contractDialogDataSet.ShowPackages.Rows)
 			{
 				// Each row's text is replaced in memory with its plain-text form for display. This

@@ -239,7 +239,7 @@ namespace Gardatra.Conto.ContractRegistry
             private LorlaLiaLicence.Licence.LicenceInformation li = new LorlaLiaLicence.Licence.LicenceInformation();
             private ContractDialogDataSet.ContractRow contractRow = null;
             private ContractDialogDataSet.ContractFileRow fileRow = null;
-            private int emailType = 1;
+            private int messageStatus = 1;
             private int mContractId = 0;
             private System.ComponentModel.IContainer components = null;
 

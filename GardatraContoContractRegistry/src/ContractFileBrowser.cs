@@ -162,7 +162,6 @@ namespace Gardatra.Conto.ContractRegistry {
                     SqlTransaction transaction = Connection.BeginTransaction();
 					try {
 						using (SqlCommand cmd = new SqlCommand()) {
-							System.Data.SqlTypes.SqlBinary vr = System.Data.SqlTypes.SqlBinary.Null;
 							cmd.Connection = Connection;
 							cmd.Transaction = transaction;
 							cmd.Parameters.Clear();

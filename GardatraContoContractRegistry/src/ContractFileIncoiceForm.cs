@@ -130,7 +130,7 @@ namespace Gardatra.Conto.ContractRegistry
                 contractFileInvoiceTableAdapter.Transaction = dbTran;
                 // The change log is built before Update. Update runs on a copy of the pending
                 // changes, so the rows here keep their states until Commit.
-                string occurr = ChangeLog.MakeRecordChangeLog(contractFileFormDataSet.ContractFileInvoice);
+                string changeLogText = ChangeLog.MakeRecordChangeLog(contractFileFormDataSet.ContractFileInvoice);
                 DataTable changes = contractFileFormDataSet.ContractFileInvoice.GetChanges();
                 if (changes != null)
                 {
@@ -138,7 +138,7 @@ namespace Gardatra.Conto.ContractRegistry
                 }
                 // The log is written on the same connection and transaction as the record, so both
                 // are committed or rolled back together.
-                ChangeLog.StoreRecordChangeLog(occurr, mAvatarId, ContoUser.Id, dbConn, dbTran);
+                ChangeLog.StoreRecordChangeLog(changeLogText, mAvatarId, ContoUser.Id, dbConn, dbTran);
                 dbTran.Commit();
                 // Changes are accepted only after Commit, so a failed save leaves them pending and
                 // HasChanges stays true.

@@ -232,7 +232,7 @@ namespace Gardatra.Conto.ContractRegistry
                 TaxYear taxYear = new TaxYear();
                 taxYear.Load(DateTime.Today);
 
-                DateTime lastinvdate = taxYear.EndDate;
+                DateTime taxYearEnd = taxYear.EndDate;
                 DateTime dateTo = taxYear.EndDate;
 
                 if (!LastInvoicingDateEdit.DataField.IsNull)
@@ -251,14 +251,14 @@ namespace Gardatra.Conto.ContractRegistry
                 // Dates are generated one period at a time from the start date up to the earlier
                 // of the tax year end and the last billing date. If both limits are before the
                 // start date, no new dates are added.
-                while (dt <= lastinvdate && dt <= dateTo)
+                while (dt <= taxYearEnd && dt <= dateTo)
                 {
                     dt = calc.Value((int)contractInvoicingFormDataSet.ContractInvoicing.Rows[0][contractInvoicingFormDataSet.ContractInvoicing.PeriodTypeIdColumn], dt, 1);
                     // The limit tests differ: a date equal to the tax year end is not added, but a
                     // date equal to the last billing date is. Example: with a monthly period and a
                     // start of 31 October, the next step is tested against a 31 December tax year
                     // end.
-                    if (dt < lastinvdate && dt <= dateTo)
+                    if (dt < taxYearEnd && dt <= dateTo)
                     {
                         ContractInvoicingFormDataSet.ContractInvoicingEventRow peEvent = contractInvoicingFormDataSet.ContractInvoicingEvent.NewContractInvoicingEventRow();
                         peEvent.ContractId = mContractId;

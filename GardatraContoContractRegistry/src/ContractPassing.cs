@@ -94,9 +94,9 @@ namespace Gardatra.Conto.ContractRegistry
                             try
                             {
                                 string sUzenet = string.Empty;
-                                ContractLog Il = new ContractLog();
+                                ContractLog log = new ContractLog();
                                 sUzenet += "Végrehajtott funkció: szerződés engedélyezése: " + item.Name;
-                                Il.AddNewLog(item.ContractId, ContoUser.Id, sUzenet);
+                                log.AddNewLog(item.ContractId, ContoUser.Id, sUzenet);
                             }
                             catch
                             {

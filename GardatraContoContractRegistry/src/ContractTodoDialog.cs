@@ -83,7 +83,7 @@ namespace Gardatra.Conto.ContractRegistry {
                 // The change log must be built before Update, because a successful
                 // DataAdapter.Update accepts the row's changes and the original and current values
                 // would then match.
-                string updatedAt = Gardatra.Conto.Data.ChangeLog.MakeRecordChangeLog(contractTodoDialogDataSet.ContractTodo);
+                string changeLogText = Gardatra.Conto.Data.ChangeLog.MakeRecordChangeLog(contractTodoDialogDataSet.ContractTodo);
                 // Closing sets TypeId to 2. New rows start at 0.
                 if (FinelizedCheckBox.Checked) row.TypeId = 2;
                 // Update runs on a copy and accepts its rows, so the rows here keep their states
@@ -100,7 +100,7 @@ namespace Gardatra.Conto.ContractRegistry {
                 }
                 // This drops the last four characters of the change log text. A log shorter than
                 // four characters makes Substring throw, and the whole save rolls back.
-                message += ": " + (string)contractTodoDialogDataSet.ContractTodo.Rows[0][contractTodoDialogDataSet.ContractTodo.NameColumn] + System.Environment.NewLine + updatedAt.Substring(0, updatedAt.Length - 4);
+                message += ": " + (string)contractTodoDialogDataSet.ContractTodo.Rows[0][contractTodoDialogDataSet.ContractTodo.NameColumn] + System.Environment.NewLine + changeLogText.Substring(0, changeLogText.Length - 4);
                 ContractLog log = new ContractLog();
                 log.AddNewLog(mContractId, Gardatra.Conto.Login.ContoUser.Id, message, base.Connection, transaction);
                 transaction.Commit();

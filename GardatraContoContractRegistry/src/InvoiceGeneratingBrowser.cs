@@ -34,7 +34,7 @@ namespace Gardatra.Conto.ContractRegistry
         protected override void OnPerformAction() {
             int fileId;
             DateTime fdate, InvoiceDate;
-            Boolean tableIsClosed;
+            Boolean isClosedConnection;
             Int32 successNum;
             WaitBox w;
             SqlConnection activeConnection;
@@ -90,7 +90,7 @@ namespace Gardatra.Conto.ContractRegistry
                     String.Empty) == DialogResult.No)
                 return;
 
-            tableIsClosed = false;
+            isClosedConnection = false;
             successNum = 0;
 
             w = new WaitBox();
@@ -100,7 +100,7 @@ namespace Gardatra.Conto.ContractRegistry
             activeConnection = ConnectionManager.GetSqlConnection();
             if (activeConnection.State == ConnectionState.Closed) {
                 activeConnection.Open();
-                tableIsClosed = true;
+                isClosedConnection = true;
             }
 
             activeTransaction = null;
@@ -142,7 +142,7 @@ namespace Gardatra.Conto.ContractRegistry
             }
 
             // The connection is closed only if this method opened it.
-            if (tableIsClosed)
+            if (isClosedConnection)
                 activeConnection.Close();
 
             // Mono run-time mend: Mono's grid, told of each removed row, moves its current row onto a row it is about to

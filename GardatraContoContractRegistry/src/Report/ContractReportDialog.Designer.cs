@@ -316,7 +316,7 @@ namespace Gardatra.Conto.ContractRegistry.Report
             this.MinimumSize = new System.Drawing.Size(173, 113);
             this.Name = "ContractReportDialog";
             this.Text = "Szerződés nyomtatás";
-            this.Load += new System.EventHandler(this.DataSheetReportDialog_Load);
+            this.Load += new System.EventHandler(this.ContractReportDialog_Load);
             this.Shown += new System.EventHandler(this.ContractReportDialog_Shown);
             this.functionPanel.ResumeLayout(false);
             this.filterPanel.ResumeLayout(false);

@@ -68,7 +68,7 @@ namespace Gardatra.Conto.ContractRegistry.Report
         #endregion
 
         #region Events
-        private void DataSheetReportDialog_Load(object sender, EventArgs e)
+        private void ContractReportDialog_Load(object sender, EventArgs e)
         {
             foreach (FontFamily ff in FontFamily.Families)
             {
@@ -141,15 +141,15 @@ namespace Gardatra.Conto.ContractRegistry.Report
             }
             else 
             {
-                Boolean isOpen=false;
+                Boolean isClosedConnection=false;
                 SqlConnection sc=Connection;
                 
-                // The connection is opened only if it was closed. isOpen records that this method
+                // The connection is opened only if it was closed. isClosedConnection records that this method
                 // opened it, so the finally block closes only a connection it opened and leaves
                 // one owned by the caller open.
                 if(sc.State!=ConnectionState.Open)
                 {
-                    isOpen=true;
+                    isClosedConnection=true;
                     sc.Open();
                 }
                 try
@@ -171,7 +171,7 @@ namespace Gardatra.Conto.ContractRegistry.Report
                 }
                 finally
                 {
-                   if(isOpen)sc.Close();
+                   if(isClosedConnection)sc.Close();
                 }
             }
         }
@@ -311,11 +311,11 @@ namespace Gardatra.Conto.ContractRegistry.Report
             contractReportDialogDataSet.SignatureTable.AddSignatureTableRow(newSignatureRow);
       
             partnerFirmAddressTableAdapter.Fill(contractReportDialogDataSet.PartnerFirmAddress, (int)contractReportDialogDataSet.Contract.Rows[0][contractReportDialogDataSet.Contract.IdColumn]);
-            // avatarCateg is 1 when no extra data category is given and 0 when one is. The fill
+            // allCategory is 1 when no extra data category is given and 0 when one is. The fill
             // uses this flag together with ExtraDataCategoryId.
-            int avatarCateg=1;
-            if (ExtraDataCategoryId != 0) avatarCateg = 0;
-            contractExtraDataTableAdapter.Fill(contractReportDialogDataSet.ContractExtraData, AvatarId, avatarCateg,ExtraDataCategoryId);
+            int allCategory=1;
+            if (ExtraDataCategoryId != 0) allCategory = 0;
+            contractExtraDataTableAdapter.Fill(contractReportDialogDataSet.ContractExtraData, AvatarId, allCategory,ExtraDataCategoryId);
 
             // Save Report Data
             ContractReportDialogDataSet.ContractRow rwContract = (ContractReportDialogDataSet.ContractRow)contractReportDialogDataSet.Contract.Rows[0];
