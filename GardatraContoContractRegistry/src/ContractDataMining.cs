@@ -155,7 +155,7 @@ namespace Gardatra.Conto.ContractRegistry
 			// With none or several, nothing is selected and Refill passes 0.
 			if (this.contractDataMiningDataSet.ContractFile.Rows.Count == 1)
 			{
-				this.ContractFileCombo.SelectedValue = (int)this.contractDataMiningDataSet.ContractFile.Rows[0][this.contractDataMiningDataSet.ContractFile.IdColumn];
+				this.ContractFileCombo.SelectedValue = this.contractDataMiningDataSet.ContractFile.Rows[0][this.contractDataMiningDataSet.ContractFile.IdColumn];
 			}
 			else
 			{

@@ -216,9 +216,8 @@ namespace Gardatra.Conto.ContractRegistry {
         /// Módosítás naplózás
         /// </summary>
         private void formManager_FormChangeLog(object sender, EventArgs e) {
-            // The enum value is cast through int so that the local table type maps onto the shared
-            // TableType.
-            Gardatra.Conto.Data.ChangeLog.ShowTableChangeLog((TableType)(int)Locals.TableType.CONTRACT_FILE, this);
+            // The local table type maps onto the shared TableType by its value.
+            Gardatra.Conto.Data.ChangeLog.ShowTableChangeLog((TableType)Locals.TableType.CONTRACT_FILE, this);
         }
 
         protected override void Dispose(bool disposing) {

@@ -134,7 +134,7 @@ namespace Gardatra.Conto.ContractRegistry
                 DataTable changes = contractFileFormDataSet.ContractFileInvoice.GetChanges();
                 if (changes != null)
                 {
-                    contractFileInvoiceTableAdapter.Update((ContractFileFormDataSet.ContractFileInvoiceDataTable)changes);
+                    contractFileInvoiceTableAdapter.Update(changes);
                 }
                 // The log is written on the same connection and transaction as the record, so both
                 // are committed or rolled back together.
