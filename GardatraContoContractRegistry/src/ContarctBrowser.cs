@@ -57,7 +57,7 @@ namespace Gardatra.Conto.ContractRegistry {
             mAProcessStatusId = AProcessStatusId;
             // Status ids 0 and 2 are live lists, and anything above 2 is the archive. The flag
             // selects which contract files are loaded.
-            if (AProcessStatusId > 2) mIsArchive = true;
+            if (AProcessStatusId > ProcessStatusTypes.Operation) mIsArchive = true;
         }
 
         private void ContarctBrowser_Load(object sender, EventArgs e) {
@@ -85,7 +85,7 @@ namespace Gardatra.Conto.ContractRegistry {
             // deleted. Closed ones allow no insert, no delete and no status change.
             switch (mAProcessStatusId)
             {
-                case 0:  // Draft
+                case ProcessStatusTypes.Draft:
                     Text += " (előkészített szerződések)";
                     if (!sv.IsDraftDeletable)
                     {
@@ -93,7 +93,7 @@ namespace Gardatra.Conto.ContractRegistry {
                     }
                     unLicencedColumn.Visible = true;
                     break;
-                case 2:
+                case ProcessStatusTypes.Operation:
                     Text += " (hatályos (élő) szerződések)";
                     Browser.ShowDelete = false;
                     break;
@@ -134,10 +134,10 @@ namespace Gardatra.Conto.ContractRegistry {
             int valueOfProcessStatusIsArchive = 0;
             switch (mAProcessStatusId)
             {
-                case 0: // draft
+                case ProcessStatusTypes.Draft:
                     valueOfProcessStatusIsArchive = 0;
                     break;
-                case 2:
+                case ProcessStatusTypes.Operation:
                     valueOfProcessStatusIsArchive = 1;
                     break;
                 default:
@@ -184,7 +184,7 @@ namespace Gardatra.Conto.ContractRegistry {
             res = 0;
             // Status ids above 2 are archived lists and are always opened read-only, whatever the
             // user's right.
-            if ((mAProcessStatusId > 2)) isReadOnly = true;
+            if ((mAProcessStatusId > ProcessStatusTypes.Operation)) isReadOnly = true;
 
             using (ContractDialog dlg = new ContractDialog(AContractId)) {
                 dlg.ContractFileId = (int)ContractFileCombo.SelectedValue;
@@ -463,7 +463,7 @@ namespace Gardatra.Conto.ContractRegistry {
                     ContractBlog dlg = new ContractBlog((int)Browser.CurrentRow.Cells[idColumn.Index].Value);
                     // Users with more than read rights still get a read-only chat for archived
                     // contracts.
-                    if (mAProcessStatusId > 2) dlg.ReadOnly = true;
+                    if (mAProcessStatusId > ProcessStatusTypes.Operation) dlg.ReadOnly = true;
                     dlg.ShowDialog();
                     break;
             }

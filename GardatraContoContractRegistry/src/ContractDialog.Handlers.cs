@@ -159,7 +159,7 @@ namespace Gardatra.Conto.ContractRegistry
 						// selected row. Each row is set to TypeId 2 inside the same transaction.
 						foreach (ContractDialogDataSet.ContractTodoRow row in contractDialogDataSet.ContractTodo.Rows)
 						{
-							if (row.TypeId == 0)
+							if (row.TypeId == ContractTodoRowStateColumn.Open)
 							{
 								command.Parameters.Clear();
 								command.CommandText = @"UPDATE ContractTodo SET TypeId = 2 WHERE (Id = @Id)";
@@ -221,7 +221,7 @@ namespace Gardatra.Conto.ContractRegistry
 			ContractTodoDialog frm = new ContractTodoDialog(mContractId, toDoId);
 			// A to-do that is no longer open (TypeId other than 0, i.e. cancelled or closed) can
 			// only be viewed, not edited.
-			if (typeId != 0) frm.ReadOnly = true;
+			if (typeId != ContractTodoRowStateColumn.Open) frm.ReadOnly = true;
 
 			if (frm.SafeShowDialog() == DialogResult.OK)
 			{
@@ -248,7 +248,7 @@ namespace Gardatra.Conto.ContractRegistry
 		{
 			// Rows with TypeId 1 are already cancelled, so the command returns without doing
 			// anything. Closed rows (TypeId 2) can still be cancelled.
-			if ((Browser.CurrentRow == null) || ((int)Browser.CurrentRow.Cells[typeIdColumn.Index].Value == 1)) return;
+			if ((Browser.CurrentRow == null) || ((int)Browser.CurrentRow.Cells[typeIdColumn.Index].Value == ContractTodoRowStateColumn.Cancelled)) return;
 			if (CMessageBox.Show(this, "Kiválasztott teendőt sztornózni?", string.Empty, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, string.Empty) == DialogResult.No) return;
 
 			string StornoText = string.Empty;
@@ -316,7 +316,7 @@ namespace Gardatra.Conto.ContractRegistry
 		private void Browser_RowEnter(object sender, DataGridViewCellEventArgs e)
 		{
 			// Only cancelled to-dos (TypeId 1) show the panel with the cancellation reason.
-			if ((int)Browser.Rows[e.RowIndex].Cells[typeIdColumn.Index].Value == 1)
+			if ((int)Browser.Rows[e.RowIndex].Cells[typeIdColumn.Index].Value == ContractTodoRowStateColumn.Cancelled)
 			{
 				StornoDescriptionPanel.Visible = true;
 			}
@@ -455,12 +455,12 @@ namespace Gardatra.Conto.ContractRegistry
 		{
 			// The argument is the process status the contract browser is filtered by: 0, 2 or 5
 			// depending on the button.
-			AddRelationContract(0);
+			AddRelationContract(ProcessStatusTypes.Draft);
 		}
 
 		private void AddFinalizetContractBtn_Click(object sender, EventArgs e)
 		{
-			AddRelationContract(2);
+			AddRelationContract(ProcessStatusTypes.Operation);
 		}
 
 		private void AddArchiveContractBtn_Click(object sender, EventArgs e)

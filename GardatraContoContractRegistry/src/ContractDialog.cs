@@ -396,7 +396,7 @@ namespace Gardatra.Conto.ContractRegistry
                 contractRow.VoucherNum = "-";
                 contractRow.Name = string.Empty;
                 contractRow.Subject = string.Empty;
-                contractRow.ProcessStatus = 0;
+                contractRow.ProcessStatus = ProcessStatusTypes.Draft;
                 contractRow.ResponsibleUser = Gardatra.Conto.Login.ContoUser.Id;
                 contractRow.VoucherDate = DateTime.Today;
                 contractDialogDataSet.Contract.AddContractRow(contractRow);
@@ -406,7 +406,7 @@ namespace Gardatra.Conto.ContractRegistry
                     contractDialogDataSet.ContractUsers.NewContractUsersRow();
                 contractUsersRow.ContractId = contractRow.Id;
                 contractUsersRow.UserId = Gardatra.Conto.Login.ContoUser.Id;
-                contractUsersRow.RightTypeId = 2;
+                contractUsersRow.RightTypeId = (int)RightTypes.Value.WriteRight;
                 contractDialogDataSet.ContractUsers.AddContractUsersRow(contractUsersRow);
                 // Rereads the row from the table so contractRow points at the row actually stored
                 // in the dataset.
@@ -433,7 +433,7 @@ namespace Gardatra.Conto.ContractRegistry
 
             // Defaults for rows added through the grids: not licensed, and access right type 2.
             contractDialogDataSet.ContractLicensing.IsLicencedColumn.DefaultValue = false;
-            contractDialogDataSet.ContractUsers.RightTypeIdColumn.DefaultValue = 2;
+            contractDialogDataSet.ContractUsers.RightTypeIdColumn.DefaultValue = (int)RightTypes.Value.WriteRight;
 
             // This runs after the status-based check above, so InvoicingBtn ends up enabled
             // exactly when the dialog is not read-only and the contract is already saved.

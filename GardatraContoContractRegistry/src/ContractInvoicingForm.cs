@@ -151,10 +151,10 @@ namespace Gardatra.Conto.ContractRegistry
                 row.ContractId = mContractId;
                 row.InvoiceCurrencyId = "HUF";
                 row.FirstInvoicing = DateTime.Today;
-                row.PeriodTypeId = 3;
+                row.PeriodTypeId = (int)ConstantVariable.PeriodType.monthly;
                 row.InvoicePartnerId = mPartnerId;
                 row.RateTypeId = 4;
-                row.FulfilmentType = 1;
+                row.FulfilmentType = FulfilmentTypes.InvoiceDate;
                 row.PaymentId = 1;
                 contractInvoicingFormDataSet.ContractInvoicing.AddContractInvoicingRow(row);
             }

@@ -56,7 +56,7 @@ namespace Gardatra.Conto.ContractRegistry {
                 row.ContractId = mContractId;
                 row.Name = string.Empty;
                 row.EventDate = DateTime.Today;
-                row.TypeId = 0;
+                row.TypeId = ContractTodoRowStateColumn.Open;
                 contractTodoDialogDataSet.ContractTodo.AddContractTodoRow(row);
                 // The current login is the default responsible user. This runs after the user list is
                 // filled, so the value exists among the combo's items, and after the new row is bound,
@@ -85,7 +85,7 @@ namespace Gardatra.Conto.ContractRegistry {
                 // would then match.
                 string changeLogText = Gardatra.Conto.Data.ChangeLog.MakeRecordChangeLog(contractTodoDialogDataSet.ContractTodo);
                 // Closing sets TypeId to 2. New rows start at 0.
-                if (FinelizedCheckBox.Checked) row.TypeId = 2;
+                if (FinelizedCheckBox.Checked) row.TypeId = ContractTodoRowStateColumn.Finished;
                 // Update runs on a copy and accepts its rows, so the rows here keep their states
                 // until Commit.
                 DataTable work = contractTodoDialogDataSet.ContractTodo.Copy();
