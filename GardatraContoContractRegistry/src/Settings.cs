@@ -298,8 +298,7 @@ namespace Gardatra.Conto.ContractRegistry
 
     private void headerLogoRemoveBtn_Click(object sender, EventArgs e)
     {
-      Image img = null;
-      HeaderPicturePanel.BackgroundImage = img;
+      HeaderPicturePanel.BackgroundImage = null;
       sRow.SetHeaderLogoNull();
       sRow.SetHeightLogoNull();
       sRow.SetWidthLogoNull();
