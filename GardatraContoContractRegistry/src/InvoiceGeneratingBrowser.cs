@@ -259,17 +259,17 @@ namespace Gardatra.Conto.ContractRegistry
 
             Int32 vatType = 0;     // ÁFA csoport - internal
             Int32 domesticTaxType = 0;  // domestic
-            Int32 row = 0;
+            Int32 itemNr = 0;
 
             // Itt futtatjuk be a ContractInvoiceciingItem-et
             this.contractInvoicingItemTableAdapter.Fill(invoiceGeneratingBrowserDataSet.ContractInvoicingItem, iRow.ContractId);
             foreach (InvoiceGeneratingBrowserDataSet.ContractInvoicingItemRow contractInvoicingItemRow in this.invoiceGeneratingBrowserDataSet.ContractInvoicingItem.Rows)
             {
-                row++;
+                itemNr++;
 
                 InvoiceItemRow insertRow = new InvoiceItemRow();
                 // Item numbers start at 1 and follow the order the adapter returns the rows in.
-                insertRow.ItemNr = row;
+                insertRow.ItemNr = itemNr;
                 if (contractInvoicingItemRow.IsCNNull() == false) { insertRow.CN = contractInvoicingItemRow.CN; };
                 if (contractInvoicingItemRow.IsMeasureNull() == false) { insertRow.MeasureDefault = contractInvoicingItemRow.Measure; };
                 // Missing fields fall back to description "x", quantity 1 and unit price 1, so an

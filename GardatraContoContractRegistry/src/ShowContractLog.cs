@@ -103,14 +103,14 @@ namespace Gardatra.Conto.ContractRegistry
             this.contractLogTableAdapter.Fill(showContractLogDataSet.ContractLog, mContractId, UserId, FDate, TDate);
             this.LogTextBox.Text = string.Empty;
             this.LogNrLabel.Text = showContractLogDataSet.ContractLog.Rows.Count.ToString();
-            foreach (ShowContractLogDataSet.ContractLogRow dt in showContractLogDataSet.ContractLog.Rows)
+            foreach (ShowContractLogDataSet.ContractLogRow logRow in showContractLogDataSet.ContractLog.Rows)
             {
                 string Contract = string.Empty;
                 // A contract id of 0 means no single contract is fixed, so each entry has to name
                 // its own contract.
                 if (mContractId == 0)
                 {
-                    Contract = "Szerződés: " + dt.ContractVoucher + Environment.NewLine;
+                    Contract = "Szerződés: " + logRow.ContractVoucher + Environment.NewLine;
                 }
 
                 string sline = "------------------------------------------------------------------------------------------" + Environment.NewLine;
@@ -118,8 +118,8 @@ namespace Gardatra.Conto.ContractRegistry
                 // order from the adapter. Each entry shows the log time, the user's full name, the
                 // contract voucher only when no contract is fixed, then the text and two blank
                 // lines.
-                this.LogTextBox.Text = this.LogTextBox.Text + sline + "Naplózva: " + dt.LogDate.ToString() + Environment.NewLine + "Felhasználó: " +
-                dt.FullName + Environment.NewLine + Contract + dt.LogText + Environment.NewLine + Environment.NewLine + Environment.NewLine;
+                this.LogTextBox.Text = this.LogTextBox.Text + sline + "Naplózva: " + logRow.LogDate.ToString() + Environment.NewLine + "Felhasználó: " +
+                logRow.FullName + Environment.NewLine + Contract + logRow.LogText + Environment.NewLine + Environment.NewLine + Environment.NewLine;
             }
         }
 
