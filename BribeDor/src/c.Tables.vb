@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Table and column names of the network export (Network.SaveNetworkToXMLFilex): NT the
 ''' network table, ST the sample table. Like every string of c they are declared without values.
-''' They take the place of the String fields nt and st, which clashed with them by name.
+''' c has no String fields nt and st: VB names ignore case, so these classes take those names.
 ''' </summary>
 Partial Public Class c
 
