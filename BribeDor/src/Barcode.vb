@@ -325,7 +325,7 @@ Public NotInheritable Class Barcode
     ''' </summary>
     Public Function Process_Width_Statistics(ByVal RS As RowStatisticBar, ByVal pWidthList As ArrayList, ByVal pY1 As Integer, ByVal pY2 As Integer) As Boolean
         Dim k As Integer = 0
-        Dim Added As Boolean = False
+        Dim AlreadyListed As Boolean = False
         Dim iCount As Integer = RS.Items.Count
 
         Dim i As RowStatisticBar.Item
@@ -347,16 +347,16 @@ Public NotInheritable Class Barcode
                 k += 1
             Loop
 
-            Added = WidthExists(ObjWidthItem, pWidthList)
-            If Added = False Then
+            AlreadyListed = WidthExists(ObjWidthItem, pWidthList)
+            If AlreadyListed = False Then
                 pWidthList.Add(ObjWidthItem)
             End If
-            Added = WidthExists(ObjWidthItemMin, pWidthList)
-            If Added = False Then
+            AlreadyListed = WidthExists(ObjWidthItemMin, pWidthList)
+            If AlreadyListed = False Then
                 pWidthList.Add(ObjWidthItemMin)
             End If
-            Added = WidthExists(ObjWidthItemMax, pWidthList)
-            If Added = False Then
+            AlreadyListed = WidthExists(ObjWidthItemMax, pWidthList)
+            If AlreadyListed = False Then
                 pWidthList.Add(ObjWidthItemMax)
             End If
             Return True
@@ -596,8 +596,8 @@ Public NotInheritable Class Barcode
                     ObjWidthItem.BarWidthList(iCount - 1) = iSpace.Width
                 End If
 
-                Dim Added As Boolean = WidthExists(ObjWidthItem, pWidthList)
-                If Added = False Then
+                Dim AlreadyListed As Boolean = WidthExists(ObjWidthItem, pWidthList)
+                If AlreadyListed = False Then
                     pWidthList.Add(ObjWidthItem)
                 End If
 

@@ -1075,7 +1075,7 @@ Public NotInheritable Class OCR
         'Processes the image as Text or as Barcodes
 
         Dim CurrentBrightNess As Double = Me.Brightness
-        Dim ThreadCount As New ArrayList
+        Dim CandidateBarLists As New ArrayList
 
         Try
             'Initialize values
@@ -1134,7 +1134,7 @@ Public NotInheritable Class OCR
 
                     ProcessGood = ProcessBarcode()
                     If ProcessGood Then : ProcessException = True : End If
-                    AddThread(ThreadCount, m_segment.BarList)
+                    AddThread(CandidateBarLists, m_segment.BarList)
                     ' Leaves after the first pass that reads a barcode. Also leaves after one pass
                     ' when margin or step is zero or less, which is the normal single-pass case
                     ' with ErrorCorrection None.
@@ -1146,8 +1146,8 @@ Public NotInheritable Class OCR
                 ' When no pass succeeded, the candidate bar lists kept by AddThread are compared
                 ' and the best becomes m_segment.BarList. A single kept list is already in place,
                 ' so no comparison is needed.
-                If Not ProcessException AndAlso ThreadCount.Count > 1 Then
-                    CollectBestThread(ThreadCount)
+                If Not ProcessException AndAlso CandidateBarLists.Count > 1 Then
+                    CollectBestThread(CandidateBarLists)
                 End If
 
             End If
@@ -1245,14 +1245,14 @@ Public NotInheritable Class OCR
             End If
 
             Dim bi As RowStatisticBar
-            Dim ThinSpaceX As Integer = 1
+            Dim ImagePageCount As Integer = 1
             ' Each pass preprocesses a new copy of m_bitmap, as PreProcess disposes its input.
             ' The IterateBrightness copy is disposed in Finally as well.
             If Me.ErrorCorrection = ErrorCorrectionTypes.IterateBrightness Then
                 IterateBitmap = New System.Drawing.Bitmap(m_bitmap)
-                m_bitmap2 = m_bmp.PreProcess(IterateBitmap, Me.m_PageNumber, ThinSpaceX, Me.m_resize, False, 0, 0)
+                m_bitmap2 = m_bmp.PreProcess(IterateBitmap, Me.m_PageNumber, ImagePageCount, Me.m_resize, False, 0, 0)
             Else
-                m_bitmap2 = m_bmp.PreProcess(New System.Drawing.Bitmap(m_bitmap), Me.m_PageNumber, ThinSpaceX, Me.m_resize, False, 0, 0)
+                m_bitmap2 = m_bmp.PreProcess(New System.Drawing.Bitmap(m_bitmap), Me.m_PageNumber, ImagePageCount, Me.m_resize, False, 0, 0)
             End If
             Me.m_segment.SegmentBitmap = m_bitmap2
             ' The segmenter's brightness is set again from m_BrightnessInc, which the Brightness
@@ -1413,7 +1413,7 @@ Public NotInheritable Class OCR
                     oWorkingArray.RemoveAt(i)
                 End If
             Next
-            ' A pass that leaves no bars adds nothing, so ThreadCount counts only passes that
+            ' A pass that leaves no bars adds nothing, so CandidateBarLists counts only passes that
             ' found something.
             If oWorkingArray.Count > 0 Then
                 pThreadList.Add(oWorkingArray)
@@ -1494,10 +1494,10 @@ Public NotInheritable Class OCR
             End If
             Me.m_segment.DebugTime(c.afr)
 
-            Dim ThinSpaceX As Integer = 1
+            Dim ImagePageCount As Integer = 1
             ' Only text processing deskews; it always uses page 1 here, while barcodes use
             ' PageNumber.
-            m_bitmap2 = m_bmp.PreProcess(m_bitmap, 1, ThinSpaceX, Me.m_resize, Me.m_Deskew, Me.m_DeskewMinimumAngle, Me.m_DeskewMaximumAngle)
+            m_bitmap2 = m_bmp.PreProcess(m_bitmap, 1, ImagePageCount, Me.m_resize, Me.m_Deskew, Me.m_DeskewMinimumAngle, Me.m_DeskewMaximumAngle)
             Me.m_segment.SegmentBitmap = m_bitmap2
             ' From here on BitmapImage returns the preprocessed bitmap, not the one that was
             ' loaded. A second Process or Analyze pass therefore preprocesses an already processed
@@ -1706,18 +1706,18 @@ Public NotInheritable Class OCR
         'Process a single element. This method examines the hash table in potpElement
         'and places the strongest character and point-of-overlay in the potpElement structure
         Dim hashstr As String = m_segment.HashedSampleMatrix(potpElement.HashTableIndex).ToString.Trim ' Get the hash vector
-        Dim ExceptionList(0) As Integer
-        Dim ExceptionList2(0) As Integer
-        Dim ExceptionListUsed As Boolean
-        Dim ExceptionListEmployed As Boolean
+        Dim IsAList(0) As Integer
+        Dim IsNotAList(0) As Integer
+        Dim IsAExists As Boolean
+        Dim IsNotAExists As Boolean
 
-        ExceptionListUsed = False
-        ExceptionListEmployed = False
+        IsAExists = False
+        IsNotAExists = False
         ' Exceptions found for this hash are set on the case engines before the networks run.
         If Me.m_ExceptionAnalysis Then
-            Me.m_exceptionlist.GetExceptionList(hashstr, ExceptionList, ExceptionList2, ExceptionListUsed, ExceptionListEmployed)
-            If ExceptionListEmployed Then ' There are exceptions in this character that require updating of the characters networks
-                ProcessCharacterExceptions(Me.m_AllNetworkEngine, ExceptionList2)
+            Me.m_exceptionlist.GetExceptionList(hashstr, IsAList, IsNotAList, IsAExists, IsNotAExists)
+            If IsNotAExists Then ' There are exceptions in this character that require updating of the characters networks
+                ProcessCharacterExceptions(Me.m_AllNetworkEngine, IsNotAList)
             End If
         End If
 
@@ -1735,8 +1735,8 @@ Public NotInheritable Class OCR
 
         ' When the exception list was used, the element is pre-processed with the original list
         ' after the networks have run.
-        If ExceptionListUsed Then    ' The exception list was used for the character networks, so run character networks with original exceptions
-            potpElement.PreProcess(ExceptionList)
+        If IsAExists Then    ' The exception list was used for the character networks, so run character networks with original exceptions
+            potpElement.PreProcess(IsAList)
         End If
 
         potpElement.Process()

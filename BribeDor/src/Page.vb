@@ -1049,9 +1049,9 @@ Partial Public NotInheritable Class Page
 
         ' Only A's tallest element counts. For an A with no elements the value is -1 and the
         ' allowance rounds to 0.
-        Dim mmm As Integer = pls_GetRowIntRowMargin(pLeft, pRight)
+        Dim TallestHeight As Integer = pls_GetRowIntRowMargin(pLeft, pRight)
 
-        If ((pRight.Y1 >= (pLeft.Y0 - CInt(mmm * 0.15F)))) Then
+        If ((pRight.Y1 >= (pLeft.Y0 - CInt(TallestHeight * 0.15F)))) Then
             Return True
         Else
             Return False
@@ -1196,10 +1196,10 @@ Partial Public NotInheritable Class Page
         Dim myElement As Page.Element
         Dim myBest As Integer = -1
         Dim myMargin As Integer = -1
-        Dim rtb As Integer = -1
-        Dim tbb As Integer = -1
-        Dim rbl As Integer = -1
-        Dim lr As Integer = -1
+        Dim LeftGap As Integer = -1
+        Dim TopGap As Integer = -1
+        Dim RightGap As Integer = -1
+        Dim BottomGap As Integer = -1
         Dim v1 As Integer = -1
         Dim v2 As Integer = -1
 
@@ -1207,34 +1207,34 @@ Partial Public NotInheritable Class Page
 
         For Each mySectionElement As Page.Element In pSectionA.ElementList
             If (mySectionElement.X0 >= myElement.X0) Then
-                rtb = mySectionElement.X0 - myElement.X0
+                LeftGap = mySectionElement.X0 - myElement.X0
             Else
-                rtb = myElement.X0 - mySectionElement.X0
+                LeftGap = myElement.X0 - mySectionElement.X0
             End If
             If (mySectionElement.X1 >= myElement.X1) Then
-                rbl = mySectionElement.X1 - myElement.X1
+                RightGap = mySectionElement.X1 - myElement.X1
             Else
-                rbl = myElement.X1 - mySectionElement.X1
+                RightGap = myElement.X1 - mySectionElement.X1
             End If
             If (mySectionElement.Y0 >= myElement.Y0) Then
-                tbb = mySectionElement.Y0 - myElement.Y0
+                TopGap = mySectionElement.Y0 - myElement.Y0
             Else
-                tbb = myElement.Y0 - mySectionElement.Y0
+                TopGap = myElement.Y0 - mySectionElement.Y0
             End If
             If (mySectionElement.Y1 >= myElement.Y1) Then
-                lr = mySectionElement.Y1 - myElement.Y1
+                BottomGap = mySectionElement.Y1 - myElement.Y1
             Else
-                lr = myElement.Y1 - mySectionElement.Y1
+                BottomGap = myElement.Y1 - mySectionElement.Y1
             End If
-            If (rtb < rbl) Then
-                v1 = rtb
+            If (LeftGap < RightGap) Then
+                v1 = LeftGap
             Else
-                v1 = rbl
+                v1 = RightGap
             End If
-            If (tbb < lr) Then
-                v2 = tbb
+            If (TopGap < BottomGap) Then
+                v2 = TopGap
             Else
-                v2 = lr
+                v2 = BottomGap
             End If
             If (v1 < v2) Then
                 myMargin = v1

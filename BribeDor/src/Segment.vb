@@ -1591,7 +1591,7 @@ Public NotInheritable Class Segment
     Private Function IsCrossedBar(ByVal LS_S As Vector) As Boolean
 
         Dim bResult As Boolean = True
-        Dim cnt As Integer = 0
+        Dim FilledColumn As Integer = 0
         Dim LS_ma As ArrayList = New ArrayList()
 
         Try
@@ -1608,12 +1608,12 @@ Public NotInheritable Class Segment
             RemoveXMarks()
             ' With no column at least 70 percent filled, there is nothing to cut, and the
             ' sample counts as not crossed.
-            cnt = FindFilledColumn()
-            If cnt < 0 Then
+            FilledColumn = FindFilledColumn()
+            If FilledColumn < 0 Then
                 Return False
             End If
             CollectSpaces(LS_ma)
-            FilterSpaces(LS_ma, cnt)
+            FilterSpaces(LS_ma, FilledColumn)
             bResult = ConnectSpaces(LS_ma)
 
             Return bResult
