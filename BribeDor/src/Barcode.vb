@@ -3198,12 +3198,12 @@ Done1:
                 CIRemoved = CType(.Characters(.Characters.Count - k), RowStatisticBar.Character)
                 CIRemoved.CharacterType = CharacterTypes.CheckSumCharacter
                 ' An unreadable check digit cannot be verified.
-                If CIRemoved.CharacterValue.ToString = mErrorCharacter.ToString Then Return False
+                If CIRemoved.CharacterValue = mErrorCharacter.ToString Then Return False
                 Dim m As Integer = .Characters.Count - 1
                 Do While m >= 0
                     CI = CType(.Characters(m), RowStatisticBar.Character)
                     If CI.CharacterType = CharacterTypes.DataCharacter Then
-                        If CI.CharacterValue.ToString = mErrorCharacter.ToString Then Return False
+                        If CI.CharacterValue = mErrorCharacter.ToString Then Return False
                         If counter Then
                             CI.CheckSum = (Int32.Parse(CI.CharacterValue) * 3)
                             counter = False

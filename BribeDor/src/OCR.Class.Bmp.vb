@@ -282,7 +282,7 @@ Public NotInheritable Class BMP
 
                 ' A page number out of range falls back to a copy of pBitmap, tagged "1".
                 Original = New Bitmap(pBitmap)
-                Original.Tag = Convert.ToString("1")
+                Original.Tag = "1"
                 Original.SetResolution(pBitmap.HorizontalResolution, pBitmap.VerticalResolution)
 
             End If

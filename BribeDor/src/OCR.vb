@@ -3618,7 +3618,7 @@ Exit_Function:
         Set(ByVal Value As Char)
             ' A NUL character is replaced by '?', so the barcode reader always has a visible error
             ' character.
-            If System.Char.Parse(Value.ToString) = ChrW(0) Then
+            If Value = ChrW(0) Then
                 Me.m_errorcharacter = "?"c
             Else
                 Me.m_errorcharacter = Value
