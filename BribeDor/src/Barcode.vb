@@ -90,8 +90,8 @@ Public NotInheritable Class Barcode
 
     ''' <summary>
     ''' These are the start codes for sets A, B and C and the stop code. Analyze_Code128_Model and
-    ''' Process_Code128_Extract compare CharacterSet against the literals 103, 104 and 105, so these
-    ''' constants must keep those exact values.
+    ''' Process_Code128_Extract compare CharacterSet and code values against them, so these
+    ''' constants must keep the values of the start and stop entries in mCode128Items.
     ''' </summary>
     Private Const CodeSetA As Integer = 103
     Private Const CodeSetB As Integer = 104
@@ -4018,73 +4018,73 @@ Done1:
             Select Case ObjCodeItem.CodeValue
                 Case 96 ' FNC3 outside charset C
                     pCI.CharacterType = CharacterTypes.DataCharacter
-                    If pCI.CharacterSet <> 105 Then
+                    If pCI.CharacterSet <> CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
                         pCI.ActionType = 1
                         pCI.ActionValue = 3
                     End If
                 Case 97 ' FNC2 outside charset C
                     pCI.CharacterType = CharacterTypes.DataCharacter
-                    If pCI.CharacterSet <> 105 Then
+                    If pCI.CharacterSet <> CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
                         pCI.ActionType = 1
                         pCI.ActionValue = 2
                     End If
                 Case 98 ' shift
                     pCI.CharacterType = CharacterTypes.DataCharacter
-                    If pCI.CharacterSet = 103 Then
+                    If pCI.CharacterSet = CodeSetA Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
-                        pCI.CharacterSet2 = 104
+                        pCI.CharacterSet2 = CodeSetB
                         pCI.ActionType = 3
                     End If
-                    If pCI.CharacterSet = 104 Then
+                    If pCI.CharacterSet = CodeSetB Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
-                        pCI.CharacterSet2 = 103
+                        pCI.CharacterSet2 = CodeSetA
                         pCI.ActionType = 3
                     End If
                 Case 99 'charset C
                     pCI.CharacterType = CharacterTypes.DataCharacter
-                    If pCI.CharacterSet <> 105 Then
+                    If pCI.CharacterSet <> CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
                         pCI.ActionType = 0
-                        pCI.CharacterSet = 105
+                        pCI.CharacterSet = CodeSetC
                     End If
                 Case 100 'charset B
-                    If pCI.CharacterSet = 104 Then
+                    If pCI.CharacterSet = CodeSetB Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
                         pCI.ActionType = 1
                         pCI.ActionValue = 4
                     End If
-                    If pCI.CharacterSet = 103 OrElse pCI.CharacterSet = 105 Then
+                    If pCI.CharacterSet = CodeSetA OrElse pCI.CharacterSet = CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
                         pCI.ActionType = 0
-                        pCI.CharacterSet = 104
+                        pCI.CharacterSet = CodeSetB
                     End If
                 Case 101 'charset A
-                    If pCI.CharacterSet = 103 Then
+                    If pCI.CharacterSet = CodeSetA Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
                         pCI.ActionType = 1
                         pCI.ActionValue = 4
                     End If
-                    If pCI.CharacterSet = 104 OrElse pCI.CharacterSet = 105 Then
+                    If pCI.CharacterSet = CodeSetB OrElse pCI.CharacterSet = CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
                         pCI.ActionType = 0
-                        pCI.CharacterSet = 103
+                        pCI.CharacterSet = CodeSetA
                     End If
                 Case 102
                     pCI.CharacterType = CharacterTypes.FunctionCharacter
                     pCI.ActionType = 1
                     pCI.ActionValue = 1
-                Case 103
+                Case CodeSetA
                     pCI.CharacterType = CharacterTypes.StartCharacter
-                    pCI.CharacterSet = 103
-                Case 104
+                    pCI.CharacterSet = CodeSetA
+                Case CodeSetB
                     pCI.CharacterType = CharacterTypes.StartCharacter
-                    pCI.CharacterSet = 104
-                Case 105
+                    pCI.CharacterSet = CodeSetB
+                Case CodeSetC
                     pCI.CharacterType = CharacterTypes.StartCharacter
-                    pCI.CharacterSet = 105
-                Case 106
+                    pCI.CharacterSet = CodeSetC
+                Case CodeStop
                     pCI.CharacterType = CharacterTypes.StopCharacter
                 Case Else
                     pCI.StatusCode = StatusCodeTypes.Unable_To_Translate
@@ -4214,24 +4214,24 @@ Done1:
                     End If
 
                     Select Case CharSet
-                        Case 103 'CharacterSetA
+                        Case CodeSetA 'CharacterSetA
                             CI.CharacterUnit = ObjCodeItem.CharA
-                        Case 104 ' CharacterSetB
+                        Case CodeSetB ' CharacterSetB
                             CI.CharacterUnit = ObjCodeItem.CharB
-                        Case 105 ' CharacterSetC
+                        Case CodeSetC ' CharacterSetC
                             CI.CharacterUnit = ChrW(ObjCodeItem.CharC)
                     End Select
 
                     CI.CharacterValue = CI.CharacterUnit.ToString
                     If CI.CharacterType = CharacterTypes.DataCharacter OrElse (CI.CharacterType = CharacterTypes.CheckSumCharacter AndAlso mDisplayChecksum) Then
-                        If CI.CharacterSet = 105 Then
+                        If CI.CharacterSet = CodeSetC Then
                             i.BarcodeValue = i.BarcodeValue & CByte(AscW(CI.CharacterUnit)).ToString("00")
                         Else
                             i.BarcodeValue = i.BarcodeValue & CI.CharacterUnit.ToString
                         End If
                     End If
                     If CI.CharacterType = CharacterTypes.CheckSumCharacter AndAlso (mChecksum = TriState.Ignore OrElse mChecksum = TriState.True) Then
-                        If CI.CharacterSet = 105 Then
+                        If CI.CharacterSet = CodeSetC Then
                             i.CheckSumValue = CByte(AscW(CI.CharacterUnit)).ToString("00")
                         Else
                             i.CheckSumValue = CI.CharacterUnit.ToString

@@ -549,7 +549,7 @@ Public NotInheritable Class BPN
         ' INPUT LAYER
         Dim i As Integer
         For i = 0 To mTotalInputNodes - 1 Step 1
-            mInputNodeList.Add(New ND(CurrentLayer, 1, 0))
+            mInputNodeList.Add(New ND(CurrentLayer, Network.INPUT_NODE_TYPE, 0))
         Next i
 
         mLayerList.Add(New LY(CurrentLayer))
@@ -578,7 +578,7 @@ Public NotInheritable Class BPN
                     LinkCount = mTotalHiddenNodesPerLayer
                 End If
 
-                NodeArray.Add(New ND(CurrentLayer, 2, LinkCount))
+                NodeArray.Add(New ND(CurrentLayer, Network.LAYER_NODE_TYPE, LinkCount))
             Next y
 
             IsFirstLayer = False
@@ -594,7 +594,7 @@ Public NotInheritable Class BPN
         Dim z As Integer
         For z = 0 To mTotalOutputNodes - 1
             ' Output nodes take one link per node of the last hidden layer.
-            mOutputNodeList.Add(New ND(CurrentLayer, 3, mTotalHiddenNodesPerLayer))
+            mOutputNodeList.Add(New ND(CurrentLayer, Network.OUTPUT_NODE_TYPE, mTotalHiddenNodesPerLayer))
         Next
         CType(mLayerList(CurrentLayer), LY).NodeList = mOutputNodeList
 

@@ -271,7 +271,7 @@ Public NotInheritable Class OCR
         Public Function Compare(ByVal lItem As Object, ByVal lItem2 As Object) As Integer Implements System.Collections.IComparer.Compare
             Select Case Me.m_ColumnNumber
                 ' Orders by Winners, largest first.
-                Case 0
+                Case SortColumns.Winners
                     If DirectCast(lItem, AnalyzeItem).Winners = DirectCast(lItem2, AnalyzeItem).Winners Then
                         Return 0
                     End If
@@ -282,12 +282,12 @@ Public NotInheritable Class OCR
                         Return -1
                     End If
                     Return 0
-                Case 1
+                Case SortColumns.Winners2
                     ' Orders by Winners2, smallest first.
                     Return DirectCast(lItem, AnalyzeItem).Winners2.CompareTo(DirectCast(lItem2, AnalyzeItem).Winners2)
                 ' One item is placed before another only when it has both more Winners and fewer
                 ' Losers. Mixed cases compare as equal.
-                Case 2
+                Case SortColumns.WinnersLosers
                     If DirectCast(lItem, AnalyzeItem).Winners = DirectCast(lItem2, AnalyzeItem).Winners AndAlso DirectCast(lItem, AnalyzeItem).Losers = DirectCast(lItem2, AnalyzeItem).Losers Then
                         Return 0
                     End If
@@ -1368,7 +1368,7 @@ Public NotInheritable Class OCR
                 CountI = 0
                 For j = 0 To Array1.Count - 1
                     oRowStatisticBar = CType(Array1.Item(j), RowStatisticBar)
-                    If oRowStatisticBar.StatusCode = 0 Then
+                    If oRowStatisticBar.StatusCode = StatusCodeTypes.No_Error Then
                         CountG += 1
                     End If
                     CountI += oRowStatisticBar.InvalidCount

@@ -1905,7 +1905,7 @@ Public NotInheritable Class Characteristics
             ' so it is an enclosed hole. Holes get labels from 6 up to 15, so at most 10 are
             ' recorded and any further holes stay at 0.
             Dim lStatus As Boolean = True
-            Dim lID As Byte = 6
+            Dim lID As Byte = HOLE_ONE
             Dim lItem As New HoleItem
 
             While lStatus AndAlso lID < 16
