@@ -46,9 +46,6 @@ namespace Gardatra.Conto.ContractRegistry {
                     // right pane in step.
                     contractRelationTableAdapter.Fill(showContractRelationBrowserDataSet.ContractRelation, (int)ContractBrowser.Rows[0].Cells[contractIdColumn.Index].Value);
                 }
-            } else {
-                showContractRelationBrowserDataSet.Contract.Clear();
-                showContractRelationBrowserDataSet.ContractRelation.Clear();
             }
         }
 
