@@ -297,7 +297,7 @@ Public NotInheritable Class Attributes
                     Else
                         Exit Sub
                     End If
-                    If Not (IsDot(DiacriticalMarkCharacter) OrElse IsDot(ExtraDiacriticalMarkCharacter)) Then
+                    If Not (IsDot(DiacriticalMarkCharacter) AndAlso IsDot(ExtraDiacriticalMarkCharacter)) Then
                         Exit Sub
                     End If
                     If pElement.DiacriticalMarkTypeOnTop = True Then
