@@ -527,7 +527,7 @@ Public NotInheritable Class Barcode
         Dim y As Integer = 0
         Dim z As Integer = 0
         Dim w As Integer = 0
-        Dim Processed As Boolean = False
+        Dim Processed As Boolean = True
         Dim iCount As Integer = RS.Items.Count
         Dim pHash As HashValue = New HashValue
         Try
@@ -3425,6 +3425,8 @@ Done1:
                 If Pass = False Then Processed = False
 
                 Process_2of5_ExtractBarcode(RS)
+            Else
+                Processed = False
             End If
 
             Return Processed
@@ -4197,7 +4199,7 @@ Done1:
                 End If
                 i.BarcodeValue = i.BarcodeValue & CI.CharacterValue
 
-            ElseIf CI.CharacterType = CharacterTypes.DataCharacter OrElse CI.CharacterType = CharacterTypes.CheckSumCharacter Then
+            ElseIf CI.CharacterType = CharacterTypes.DataCharacter OrElse CI.CharacterType = CharacterTypes.CheckSumCharacter OrElse CI.CharacterType = CharacterTypes.FunctionCharacter Then
                 ' data and check sum (start and stop chars are not processed)
                 If CI.StatusCode = StatusCodeTypes.Unable_To_Translate Then
                     If mErrorCharacter.ToString.Trim.Length > 0 Then
@@ -4237,7 +4239,7 @@ Done1:
                             i.CheckSumValue = CI.CharacterUnit.ToString
                         End If
                     End If
-                ElseIf CI.ActionValue = 3 Then
+                ElseIf CI.ActionType = 3 Then
                     ' handle set shift
                     p = True
                     tCharSet = CI.CharacterSet2
@@ -4882,8 +4884,8 @@ Done1:
                 Case "$S" : ResultChar = ChrW(19)
                 Case "$T" : ResultChar = ChrW(20)
                 Case "$U" : ResultChar = ChrW(21)
-                Case "$V" : ResultChar = ChrW(6)
-                Case "$W" : ResultChar = ChrW(6)
+                Case "$V" : ResultChar = ChrW(22)
+                Case "$W" : ResultChar = ChrW(23)
                 Case "$X" : ResultChar = ChrW(24)
                 Case "$Y" : ResultChar = ChrW(25)
                 Case "$Z" : ResultChar = ChrW(26)

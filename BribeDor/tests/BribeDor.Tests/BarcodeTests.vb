@@ -28,4 +28,30 @@ Public Class BarcodeTests
         Assert.Same(lBest, lSegment.BarList)
     End Sub
 
+    <Fact>
+    Public Sub InterleavedRowWithABadStartIsNotDecoded()
+        ' Start 6,3,3,3 fails the start test (one item twice another); one pair block, then the stop.
+        Dim lRow As New RowStatisticBar
+        Dim lBlack As Boolean = True
+        For Each lWidth As Integer In {6, 3, 3, 3, 3, 3, 3, 3, 9, 9, 9, 9, 3, 3, 9, 3, 3}
+            Dim lItem As New RowStatisticBar.Item
+            lItem.Width = lWidth
+            lItem.Black = lBlack
+            lRow.Items.Add(lItem)
+            lBlack = Not lBlack
+        Next
+
+        Assert.False(New Barcode(Nothing, Nothing, Z).Process_2of5Int(lRow, BarcodeTypes.Interleaved2of5))
+        Assert.Equal(StatusCodeTypes.Invalid_Start_Character, lRow.StatusCode)
+    End Sub
+
+    <Fact>
+    Public Sub ExtendedPairsGiveTheirControlCodes()
+        Dim lBarcode As New Barcode(Nothing, Nothing, Z)
+        Dim lMethod As Reflection.MethodInfo = GetType(Barcode).GetMethod("Get_Extended_Character", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+        Assert.Equal(ChrW(22), lMethod.Invoke(lBarcode, {"$V"}))
+        Assert.Equal(ChrW(23), lMethod.Invoke(lBarcode, {"$W"}))
+    End Sub
+
 End Class
