@@ -153,9 +153,8 @@ Public NotInheritable Class Character
     ''' <param name="pThinned">This determines if the character will be thinned or not</param>
     ''' <param name="pColorContrast">The color contrast on which black and white is divided</param>
     Public Sub New(ByVal pBitmap As Bitmap, ByVal pTargetOutputASCIICode As Integer, ByVal pFont As Font, ByVal pThinned As Boolean, ByVal pColorContrast As Integer)
-        ' Any exception in this block is swallowed, and the instance keeps only the fields set
-        ' before the failure. For example, a code below 0 or above 65535 makes Convert.ToChar
-        ' throw OverflowException and leaves every matrix Nothing.
+        ' Any exception in this block is passed on to the caller. For example, a code below 0 or
+        ' above 65535 makes Convert.ToChar throw OverflowException.
         Try
             ' ThinCharacters is set before ProcessBoundSample so that the thinning decision uses
             ' pThinned.
@@ -170,6 +169,7 @@ Public NotInheritable Class Character
             mVectorBoundMatrix = BindCharacter(mVectorOriginal)
             Call ProcessBoundSample()
         Catch
+            Throw
         End Try
     End Sub
     ''' <summary>
@@ -1275,7 +1275,7 @@ Public NotInheritable Class Character
         Dim intWidth As Integer = mVectorSampleMatrix.Width
 
         ' Call this function only with the characters below
-        If pASCIIValue.Trim.Length > 0 AndAlso mstrSampleHighErrorOutputs.IndexOf(pASCIIValue.Trim) <= 0 Then
+        If pASCIIValue.Trim.Length > 0 AndAlso mstrSampleHighErrorOutputs.IndexOf(pASCIIValue.Trim) < 0 Then
             Return mVectorSampleMatrix
         End If
 
@@ -1348,7 +1348,7 @@ Public NotInheritable Class Character
     Public Function BlackCountHorizontal(ByVal pVector As Vector) As Integer
         ' Horizontal runs of nRunSize (2) or more black pixels are counted. nRow is not reset at a
         ' row end, so black at the right edge of one row joins black at the left edge of the next.
-        ' A run still open after the last pixel counts only when its length is exactly 2.
+        ' A run still open after the last pixel counts when its length is 2 or more.
         Dim nRow As Integer = 0
         Dim nRunSize As Integer = 2
         Dim nTotalBlack As Integer = 0
@@ -1371,7 +1371,7 @@ Public NotInheritable Class Character
                 End If
             Next
         Next
-        If nRow = nRunSize Then
+        If nRow >= nRunSize Then
             nTotalBlack += 1
         End If
         Return nTotalBlack
