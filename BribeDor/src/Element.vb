@@ -35,6 +35,7 @@ Partial Public Class Page
             RowNumber = pRowNumber
             ColumnNumber = pColumnNumber
             BlackCount = pBlackCount
+            BlackCountSample = pBlackCountSample
         End Sub
 
         Public ID As Integer
