@@ -328,13 +328,14 @@ Public NotInheritable Class ExceptionList
 
         Try
 
-            Dim str As Stream = New FileStream(pFileName, FileMode.Create)
+            Using str As Stream = New FileStream(pFileName, FileMode.Create)
             Dim formatter As IFormatter = New BinaryFormatter
             '*** serialize the stream
             formatter.Serialize(str, EL)
             '*** close the stream -- otherwise data can be locked
             str.Close()
             Return True
+            End Using
 
         Catch
             Return False
@@ -345,13 +346,14 @@ Public NotInheritable Class ExceptionList
 
         Try
 
-            Dim str As Stream = New FileStream(pFileName, FileMode.Open, FileAccess.Read)
+            Using str As Stream = New FileStream(pFileName, FileMode.Open, FileAccess.Read)
             Dim formatter As IFormatter = New BinaryFormatter
             '*** deserialize the stream
             EL = CType(formatter.Deserialize(str), ExceptionListClass)
             '*** close the stream -- otherwise data can be locked
             str.Close()
             Return True
+            End Using
 
         Catch
             Return False
