@@ -12,7 +12,7 @@ Public Class LK
 		cLinkCount += 1
 		' The starting weight comes from Utilities.GetRandomDouble with bounds 0 and 500.
 		LinkWeight = Utilities.GetRandomDouble(0, 500, True)
-		cTotalInputLinkWeight = LinkWeight
+		cTotalInputLinkWeight += LinkWeight
 
 	End Sub
 
