@@ -74,7 +74,7 @@ Imports System.Windows.Forms
 			CodeChart = CType(mMapList(i), MapItem)
 			Item = New ListViewItem(CodeChart.TargetOutput.ToString)
             Item.SubItems.Add(CodeChart.CodeDescription)
-			pList.Items.Add(Item)
+			pList.Items.Add(Item.Text & " " & CodeChart.CodeDescription)
 		Next
 	End Sub
 
@@ -218,8 +218,11 @@ Public NotInheritable Class MappingSerialize
             If pFileName.ToUpper.EndsWith(c.pc) = True Then
                 Dim stream As System.IO.Stream = New System.IO.FileStream(pFileName, IO.FileMode.Create)
                 Dim formatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                formatter.Serialize(stream, pMapping)
-                stream.Close()
+                Try
+                    formatter.Serialize(stream, pMapping)
+                Finally
+                    stream.Close()
+                End Try
             Else
                 Throw New Exception(c.pe)
             End If
@@ -234,8 +237,11 @@ Public NotInheritable Class MappingSerialize
         Try
             Dim stream As System.IO.Stream = New System.IO.FileStream(pFileName, IO.FileMode.Open, IO.FileAccess.Read)
             Dim formatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-            mMapping = DirectCast(formatter.Deserialize(stream), Mapping)
-            stream.Close()
+            Try
+                mMapping = DirectCast(formatter.Deserialize(stream), Mapping)
+            Finally
+                stream.Close()
+            End Try
             If mMapping Is Nothing Then Throw New Exception(c.pi)
             If mMapping.MapList Is Nothing Then Throw New Exception(c.pk)
             Return mMapping
@@ -251,8 +257,12 @@ Public NotInheritable Class MappingSerialize
             If pFileName.EndsWith(c.po) = True Then
                 Dim stream As System.IO.Stream = New System.IO.FileStream(pFileName, IO.FileMode.Open, IO.FileAccess.Read)
                 Dim formatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                Dim lTempMappings As Mapping = DirectCast(formatter.Deserialize(stream), Mapping)
-                stream.Close()
+                Dim lTempMappings As Mapping
+                Try
+                    lTempMappings = DirectCast(formatter.Deserialize(stream), Mapping)
+                Finally
+                    stream.Close()
+                End Try
                 Dim CodeChart As MapItem
                 Dim Items As Integer = lTempMappings.MapList.Count
                 Dim id As Integer = 0
