@@ -76,7 +76,7 @@ Public NotInheritable Class BMP
         Try
 
             Dim lRectangle As New Rectangle(0, 0, pBitmap.Width, pBitmap.Height)
-            Dim lBitmapData As BitmapData = pBitmap.LockBits(lRectangle, ImageLockMode.ReadWrite, pBitmap.PixelFormat)
+            Dim lBitmapData As BitmapData = pBitmap.LockBits(lRectangle, ImageLockMode.ReadWrite, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             Dim lPtr As System.IntPtr = lBitmapData.Scan0
             pStride = lBitmapData.Stride
 
@@ -107,7 +107,7 @@ Public NotInheritable Class BMP
         W = pVector.Width
         H = pVector.Height
 
-        If W < 0 OrElse H < 0 Then
+        If W <= 0 OrElse H <= 0 Then
             Return New Bitmap(1, 1)
         End If
 
@@ -300,7 +300,11 @@ Public NotInheritable Class BMP
                 If Math.Abs(Convert.ToInt32(lDegrees)) >= pDeskewMinimumAngle _
                 AndAlso Math.Abs(Convert.ToInt32(lDegrees)) < pDeskewMaximumAngle Then
 
-                    Original = RotateImage1(Original, CSng(lDegrees))
+                    Dim lRotated As Bitmap = RotateImage1(Original, CSng(lDegrees))
+                    If Original IsNot lImageComponent Then
+                        Original.Dispose()
+                    End If
+                    Original = lRotated
 
                 End If
 
@@ -560,6 +564,7 @@ Public NotInheritable Class BMP
             ' Create a new Bitmap with the correct size
             ' and draw the rotated Bitmap onto it.
             RotatedImage = New Bitmap(MaxX - MinX, MaxY - MinY)
+            RotatedImage.SetResolution(pBitmap.HorizontalResolution, pBitmap.VerticalResolution)
 
             GraphicsResult = Graphics.FromImage(RotatedImage)
             GraphicsResult.TranslateTransform( _
@@ -627,6 +632,7 @@ Public NotInheritable Class BMP
 
         'draw passed in image onto graphics object
         g.DrawImage(b, New Point(0, 0))
+        g.Dispose()
 
         Return bmp
     End Function
@@ -709,11 +715,16 @@ Public NotInheritable Class BMP
             lImage = Graphics.FromImage(lBitmap)
 
             ' draw the background
-            lImage.FillRectangle(New SolidBrush(White), New Rectangle(0, 0, lWidth, lHeight))
+            Using lBackBrush As New SolidBrush(White)
+                lImage.FillRectangle(lBackBrush, New Rectangle(0, 0, lWidth, lHeight))
+            End Using
 
             ' create a brush for the text
-            lImage.DrawString(lText, lFont, _
-                New SolidBrush(Black), 0, 0)
+            Using lTextBrush As New SolidBrush(Black)
+                lImage.DrawString(lText, lFont, _
+                    lTextBrush, 0, 0)
+            End Using
+            lFont.Dispose()
 
             If lBitmap Is Nothing Then
                 Return New Bitmap(1, 1)
