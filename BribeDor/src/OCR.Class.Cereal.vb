@@ -118,8 +118,11 @@ Public Class Cereal
         ' FileMode.Create overwrites an existing file.
         Dim filestream As Stream = New FileStream(pFileName, FileMode.Create)
         Dim serializer As System.Runtime.Serialization.IFormatter = New BinaryFormatter()
-        serializer.Serialize(filestream, SN)
-        filestream.Close()
+        Try
+            serializer.Serialize(filestream, SN)
+        Finally
+            filestream.Close()
+        End Try
     End Sub
 
     Public Sub DeSerializeNodes(ByVal pFileName As String)
@@ -128,8 +131,11 @@ Public Class Cereal
         serializer.Binder = New NodeBinder()
         ' SN is replaced only after Deserialize succeeds, so a failed load leaves the previous
         ' network in place.
-        SN = serializer.Deserialize(filestream)
-        filestream.Close()
+        Try
+            SN = serializer.Deserialize(filestream)
+        Finally
+            filestream.Close()
+        End Try
     End Sub
 
 End Class
