@@ -1689,6 +1689,14 @@ Partial Public NotInheritable Class Page
                                                 myMerge2.Status = Page.Element_Status.Deleted
                                             End If
                                         Next
+                                        ' An empty entry whose element myMerge already lists is
+                                        ' dropped as well.
+                                        For Each myElement As Page.ElementX In myMerge.ElementList
+                                            If ((myElement.ID = myMerge2.ID) AndAlso
+                                                (myMerge2.ElementList.Count = 0)) Then
+                                                myMerge2.Status = Page.Element_Status.Deleted
+                                            End If
+                                        Next
                                     End If
                                 Next
                             End If
@@ -2158,7 +2166,7 @@ Partial Public NotInheritable Class Page
     ''' Printed by an earlier call get ordered again.
     ''' </summary>
     Private Sub CalculatePrintRow()
-        PageRowList.RowList.Clear()
+        Dim myRows As New ArrayList
         Dim i As Integer = 0
 
         For Each mySection As Page.Section In Me.SectionList
@@ -2167,9 +2175,11 @@ Partial Public NotInheritable Class Page
                 myRow.Status = Page.SectionRow.Row_Status.Normal
                 myRow.RowNumber = i
                 i = i + 1
-                PageRowList.RowList.Add(myRow)
+                myRows.Add(myRow)
             Next
         Next
+        PageRowList.RowList.Clear()
+        PageRowList.RowList.AddRange(myRows)
 
         ' The original sections are discarded. The new Section 0 holds the very same ArrayList as
         ' PageRowList.RowList, so sorting one sorts the other.

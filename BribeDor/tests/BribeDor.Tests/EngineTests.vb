@@ -57,6 +57,9 @@ Public Class EngineTests
         lSegment.PG.SetPrint(FormatType.RowFormat)
 
         Assert.Equal("HELLO 123", lSegment.PG.ToString(FormatType.RowFormat))
+        ' Ordered a second time, the rows of the single section are kept.
+        lSegment.PG.SetPrint(FormatType.RowFormat)
+        Assert.Equal("HELLO 123", lSegment.PG.ToString(FormatType.RowFormat))
     End Sub
 
     <Fact>
