@@ -133,20 +133,20 @@ Partial Public Class Page
         End Sub
 
         ''' <summary>
-        ''' Both end pixels count, so X 10..19 gives a width of 10 and equal ends give 1. A negative
-        ''' result is made positive.
+        ''' Both end pixels count, so X 10..19 gives a width of 10 and equal ends give 1. Reversed
+        ''' ends give the same size.
         ''' </summary>
         Public Sub SetSize()
             If (X0 = X1) Then
                 Width = 1
             Else
-                Width = X1 - X0 + 1
+                Width = Math.Abs(X1 - X0) + 1
             End If
 
             If (Y0 = Y1) Then
                 Height = 1
             Else
-                Height = Y1 - Y0 + 1
+                Height = Math.Abs(Y1 - Y0) + 1
             End If
 
             If (Width < 0) Then
