@@ -318,6 +318,7 @@ Public NotInheritable Class Segment
             mCharacterList.Add(New Character(mVector, leftindex, rightindex, topindex, bottomindex, mBrightness))
         End If
 
+        f.Dispose()
         Return rightindex
 
     End Function
@@ -409,8 +410,8 @@ Public NotInheritable Class Segment
         ' Do not parse an empty bitmap, otherwise a stack overflow occurs
         If mVector Is Nothing Then Return False
         If mVector.Size = 0 Then Return False
-        end_x = mVector.Width - 1
-        end_y = mVector.Height - 1
+        end_x = mVector.Width
+        end_y = mVector.Height
         Try
             ' All per-scan state is reset here, so one Segment instance can scan several
             ' bitmaps in turn, but not two at the same time.
@@ -1367,7 +1368,7 @@ Public NotInheritable Class Segment
         Dim candidatecount As Integer = 0
         ' With the defaults the minimum is 20 * 1 = 20 pixels per component.
         Dim minsize As Integer = mMinimumBarHeight * mMinimumBarWidth
-        Dim maxsize As Integer = mMaximumBarHeight * mMaximumBarHeight
+        Dim maxsize As Integer = mMaximumBarHeight * mMaximumBarWidth
         Dim start_x As Integer = 0
         Dim start_y As Integer = 0
         Dim x1 As Integer = 0
@@ -2524,12 +2525,11 @@ Public NotInheritable Class Segment
                 Else
                     BeginEnd = lastY2
                 End If
-                Dim xco1 As Integer = y1 - BeginStart
-                Dim xco2 As Integer = lastY1 - BeginStart
                 j = 0
                 For index_Y = BeginStart To BeginEnd - 1
+                    j = 0
                     For FirstPoint = 0 To CurrentWidth - 1
-                        If matrix.GetIndexPixel(FirstPoint, index_Y + xco1 - y1) Then
+                        If matrix.GetIndexPixel(FirstPoint, index_Y - y1) Then
                             Exit For
                         End If
                         j += 1
@@ -2537,7 +2537,7 @@ Public NotInheritable Class Segment
                     FirstPoint = x1 + j
                     j = 0
                     For LastPoint = LastWidth - 1 To 0 Step -1
-                        If lastMatrix.GetIndexPixel(LastPoint, index_Y + xco2 - lastY1) Then
+                        If lastMatrix.GetIndexPixel(LastPoint, index_Y - lastY1) Then
                             Exit For
                         End If
                         j += 1
@@ -2571,7 +2571,9 @@ Public NotInheritable Class Segment
                 BeginStart = 0
                 BeginEnd = 0
                 LastWidth = lastMatrix.Width()
+                LastHeight = lastMatrix.Height()
                 CurrentWidth = matrix.Width()
+                CurrentHeight = matrix.Height()
                 If x1 > lastX1 Then
                     BeginStart = x1
                 Else
@@ -2583,12 +2585,11 @@ Public NotInheritable Class Segment
                 Else
                     BeginEnd = lastX2
                 End If
-                Dim xco1 As Integer = x1 - BeginStart
-                Dim xco2 As Integer = lastX1 - BeginStart
                 j = 0
                 For index_X = BeginStart To BeginEnd - 1
+                    j = 0
                     For FirstYPoint = 0 To CurrentHeight - 1
-                        If matrix.GetIndexPixel(index_X + xco1 - x1, FirstYPoint) Then
+                        If matrix.GetIndexPixel(index_X - x1, FirstYPoint) Then
                             Exit For
                         End If
                         j += 1
@@ -2596,7 +2597,7 @@ Public NotInheritable Class Segment
                     FirstYPoint = y1 + j
                     j = 0
                     For LastYPoint = LastHeight - 1 To 1 Step -1
-                        If lastMatrix.GetIndexPixel(index_X + xco2 - lastX1, LastYPoint) Then
+                        If lastMatrix.GetIndexPixel(index_X - lastX1, LastYPoint) Then
                             Exit For
                         End If
                         j += 1
@@ -3060,7 +3061,7 @@ Public NotInheritable Class Segment
                 If r1Left > r2Right Then
                     Return False
                 End If
-                If r1Left + 0.49 * r1Left >= r2Left AndAlso r1Right - 0.49 * r1Right <= r2Right AndAlso r2Left + 0.49 * r2Left >= r1Left AndAlso r2Right - 0.49 * r2Right <= r1Right Then
+                If r1Left + 0.49 * r1Height >= r2Left AndAlso r1Right - 0.49 * r1Height <= r2Right AndAlso r2Left + 0.49 * r2Height >= r1Left AndAlso r2Right - 0.49 * r2Height <= r1Right Then
                     Return True
                 End If
             End If
