@@ -420,6 +420,7 @@ Partial Public Class Page
                 If ((eIndex + 1) < eCount) Then
                     eB = CType(ElementList(eIndex + 1), Page.ElementX)
                     If (((eA.X1 + 2) >= eB.X0) AndAlso
+                        (Not eA.Ignore) AndAlso
                         (Not eB.Ignore) AndAlso
                         (Not eA.UpperIgnore) AndAlso
                         (Not eB.UpperIgnore) AndAlso
@@ -427,14 +428,16 @@ Partial Public Class Page
                         (eB.CodeValue = ep6)) Then
 
                         eDot = CharacterNetwork.GetEnabledMapItem(ep7)
-                        ConvertElement(eA, eDot)
-                        If (eB.X0 < eA.X0) Then eA.X0 = eB.X0
-                        If (eB.X1 > eA.X1) Then eA.X1 = eB.X1
-                        If (eB.Y0 < eA.Y0) Then eA.Y0 = eB.Y0
-                        If (eB.Y1 > eA.Y1) Then eA.Y1 = eB.Y1
-                        eA.Width = eA.X1 - eA.X0 + 1
-                        eA.Height = eA.Y1 - eA.Y0 + 1
-                        eB.Ignore = True
+                        If (eDot.CodeValue > 0) Then
+                            ConvertElement(eA, eDot)
+                            If (eB.X0 < eA.X0) Then eA.X0 = eB.X0
+                            If (eB.X1 > eA.X1) Then eA.X1 = eB.X1
+                            If (eB.Y0 < eA.Y0) Then eA.Y0 = eB.Y0
+                            If (eB.Y1 > eA.Y1) Then eA.Y1 = eB.Y1
+                            eA.Width = eA.X1 - eA.X0 + 1
+                            eA.Height = eA.Y1 - eA.Y0 + 1
+                            eB.Ignore = True
+                        End If
                     End If
                 End If
                 eIndex = eIndex + 1
