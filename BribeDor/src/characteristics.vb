@@ -1200,7 +1200,7 @@ Public NotInheritable Class Characteristics
                 End If
 
                 'Scan the row for the first black pixel
-                While Not GetIndexPixelOriented(pOrientation, pMirror, x, y)
+                While x < lWidth AndAlso Not GetIndexPixelOriented(pOrientation, pMirror, x, y)
                     xLast = x
                     lRun += 1
 
@@ -1213,7 +1213,7 @@ Public NotInheritable Class Characteristics
                 yStart = y
 
                 y += 1
-            Loop While y < Height
+            Loop While y < lHeight
 
             'Count the white pixels along the diagonal from the corner
             x = 0
@@ -1645,7 +1645,7 @@ Public NotInheritable Class Characteristics
                         Exit While
                     End If
 
-                    lWhite = GetIndexPixelOriented(pOrientation, pMirror, w, y)
+                    lWhite = GetIndexPixelOriented(pOrientation, pMirror, x, y)
                     If lWhite Then
                         lHasWhite = False
                         Exit While
@@ -1922,8 +1922,8 @@ Public NotInheritable Class Characteristics
 
             FillSortHoles()
 
-            FillHolePosition(Hole1)
-            FillHolePosition(Hole2)
+            If mvarHoles.Count > 0 Then FillHolePosition(Hole1)
+            If mvarHoles.Count > 1 Then FillHolePosition(Hole2)
 
             ' The pixels are restored only after the grid has been labelled. CharacterList
             ' therefore still shows the plugged shape.
@@ -1932,7 +1932,7 @@ Public NotInheritable Class Characteristics
                 RestorePlugHoles(lListOfPixels)
             End If
 
-            Return HoleCount
+            Return mvarHoles.Count
 
         Catch ex As Exception
             Dim lMessage As String = ex.Message
@@ -2394,6 +2394,8 @@ Public NotInheritable Class Characteristics
             MinimumWidth = 0
             MaximumWidth = 0
             MidPoint = 0
+            MeanWidth = 0
+            MeanCount = 0
             StemRows.Clear()
             Item1.Clear()
             Item2.Clear()
