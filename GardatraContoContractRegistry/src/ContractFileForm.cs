@@ -204,12 +204,12 @@ namespace Gardatra.Conto.ContractRegistry
                 contractFileTableAdapter.Transaction = trans;
                 // The change log is built before Update. Update runs on a copy and accepts its
                 // rows, so the rows here keep their states until Commit.
-                String messages = ChangeLog.MakeRecordChangeLog(contractFileFormDataSet.ContractFile);
+                String changeLogText = ChangeLog.MakeRecordChangeLog(contractFileFormDataSet.ContractFile);
                 DataTable work = contractFileFormDataSet.ContractFile.Copy();
                 contractFileTableAdapter.Update(work);
                 // The log is written on the same connection and transaction, so it commits or
                 // rolls back together with the file row.
-                ChangeLog.StoreRecordChangeLog(messages, (int)work.Rows[0]["AvatarId"], ContoUser.Id, conn, trans);
+                ChangeLog.StoreRecordChangeLog(changeLogText, (int)work.Rows[0]["AvatarId"], ContoUser.Id, conn, trans);
 
                 trans.Commit();
                 // Accepting only after Commit keeps the pending changes in the dataset if the save

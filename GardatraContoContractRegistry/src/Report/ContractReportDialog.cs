@@ -189,7 +189,7 @@ namespace Gardatra.Conto.ContractRegistry.Report
         /// read into contractTextDialogParamDataSet. A read or parse error shows as a warning and
         /// leaves the tables empty.
         /// </summary>
-        private void LoadContractType(int selectedIndex)
+        private void LoadContractType(int templateId)
         {
             // The clear order runs from item rows to parameter rows.
             contractTextDialogDataSet.PluginParam.Rows.Clear();
