@@ -329,8 +329,8 @@ namespace Gardatra.Conto.ContractRegistry
           decimal HeightCm = image.Size.Height * 254;
 
           ImageSizeLabel.Text = "Felbontás: " + Convert.ToInt32(image.HorizontalResolution) + " x " + Convert.ToInt32(image.VerticalResolution)
-                                + " dpi;    Méret: " + image.Size.Width + " x " + image.Size.Height + " pixel;    Méret: " + Math.Round(Convert.ToDecimal(WidthCm / Convert.ToDecimal(image.HorizontalResolution * 100f)), 2) + 
-                                " x " + Math.Round(Convert.ToDecimal(HeightCm / Convert.ToDecimal(image.VerticalResolution * 100f)), 2) + " cm;    Méret: " + sRow.WidthLogo + " x " + sRow.HeightLogo + " twip;";
+                                + " dpi;    Méret: " + image.Size.Width + " x " + image.Size.Height + " pixel;    Méret: " + Math.Round(WidthCm / Convert.ToDecimal(image.HorizontalResolution * 100f), 2) + 
+                                " x " + Math.Round(HeightCm / Convert.ToDecimal(image.VerticalResolution * 100f), 2) + " cm;    Méret: " + sRow.WidthLogo + " x " + sRow.HeightLogo + " twip;";
 
         }
 
