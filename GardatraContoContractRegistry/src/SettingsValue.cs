@@ -138,7 +138,7 @@ namespace Gardatra.Conto.ContractRegistry
                 {
                     srow = settingsDataSet.ContractSetting.NewContractSettingRow();
                     srow.IsDraftDeletable = true;
-                    srow.VoucherFormat = 1;
+                    srow.VoucherFormat = (int)VoucherNumber.Formats.SignCounterYear;
                     srow.VoucherDigits = 3;
                     srow.VoucherSepFirst = string.Empty;
                     srow.VoucherSepLast = string.Empty;
