@@ -587,7 +587,7 @@ namespace Gardatra.Conto.ContractRegistry
 #region Módosítottak felvitele
             // The contract row is written before the modified and added child rows so the
             // database-assigned voucher number and keys are read back into the row.
-            contractTableAdapter.Update(contractDialogDataSet.Contract); //a Bizonylatszám beolvasása miatt hozzá adtam       
+            contractTableAdapter.Update(contractDialogDataSet.Contract);
             // Rereads the row from the working copy so later steps use the values the database
             // returned, not the row from the bound dataset.
             contractRow = (ContractDialogDataSet.ContractRow)contractDialogDataSet.Contract.Rows[0];

@@ -166,7 +166,7 @@ namespace Gardatra.Conto.ContractRegistry
                 invoicingEventBrowserTableAdapter.Fill(contractInvoicingFormDataSet.InvoicingEventBrowser, mContractId);
                 contractInvoicingEventTableAdapter.Fill(contractInvoicingFormDataSet.ContractInvoicingEvent, mContractId);
             }
-            // Mono run-time mend: Mono drops this relation DataMember while the BindingSources initialise, so the item
+            // Mono drops this relation DataMember while the BindingSources initialise, so the item
             // grid would show the setup rows; it is set again once the lists are filled (Mono's relation view counts a row
             // too many when items are loaded into it), and the grid binds its columns only when given the items anew. The
             // note box keeps what it showed of the set-up row while there is no item, so it is emptied first. Mono's grid

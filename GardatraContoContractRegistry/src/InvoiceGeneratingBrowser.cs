@@ -145,7 +145,7 @@ namespace Gardatra.Conto.ContractRegistry
             if (isClosedConnection)
                 activeConnection.Close();
 
-            // Mono run-time mend: Mono's grid, told of each removed row, moves its current row onto a row it is about to
+            // Mono's grid, told of each removed row, moves its current row onto a row it is about to
             // remove and raises RowEnter for it, whose cells are then empty; so the list is given to the grid once, after.
             Browser.DataSource = null;
             // kitörölni a hiba nélküli
@@ -417,7 +417,7 @@ namespace Gardatra.Conto.ContractRegistry
             {
                 // Removing a row only takes the contract out of this run; nothing is written to
                 // the database.
-                // Mono run-time mend: Mono's grid keeps a bound row's item and drops its last row, so the item leaves the list.
+                // Mono's grid keeps a bound row's item and drops its last row, so the item leaves the list.
                 this.contractIncoicingBrowserBindingSource.Remove(this.Browser.CurrentRow.DataBoundItem);
             }
         }

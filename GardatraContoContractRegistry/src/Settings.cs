@@ -90,7 +90,7 @@ namespace Gardatra.Conto.ContractRegistry
 
       channelTableAdapter.Fill(settingsDataSet.Channel);
 
-      // Mono run-time mend: Mono drops the channel list's relation DataMember while the BindingSources initialise,
+      // Mono drops the channel list's relation DataMember while the BindingSources initialise,
       // so the channel grid would show the user-right rows; it is set again. Mono's grids bind their columns only when
       // given their lists anew, which they are after the fill (a fill under the designer's binding adds an empty right).
       // Mono's grid fails on rows begun on its new-row line, so rows are added by the toolbars (as on the card).

@@ -9,7 +9,7 @@ namespace Gardatra.Custom
 {
     public class CDataGrid : DataGridView
     {
-        // Mono run-time mend: when a child list follows a new parent row, Mono's grid rebuilds its rows while the list's
+        // when a child list follows a new parent row, Mono's grid rebuilds its rows while the list's
         // position still points past the new list's end, and moving the current cell there fails; the list's own
         // reset right after moves it.
         protected override bool SetCurrentCellAddressCore(int columnIndex, int rowIndex, bool setAnchorCellAddress,
@@ -21,7 +21,7 @@ namespace Gardatra.Custom
             return base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick);
         }
 
-        // Mono run-time mend: when a new row's edit ends, Mono's DataView announces the row again, and Mono's grid adds
+        // when a new row's edit ends, Mono's DataView announces the row again, and Mono's grid adds
         // an unbound row past the list's end (editing it fails); that row is dropped.
         protected override void OnDataSourceChanged(EventArgs e)
         {
@@ -40,7 +40,7 @@ namespace Gardatra.Custom
             }
         }
 
-        // Mono run-time mend: when the parent row changes, Mono's list keeps its position while the grid rebuilds its rows
+        // when the parent row changes, Mono's list keeps its position while the grid rebuilds its rows
         // for the new child list, and moving to a row past that list's end fails; the list goes to its first row before.
         private void FirstChildRow(object sender, EventArgs e)
         {
@@ -57,7 +57,7 @@ namespace Gardatra.Custom
                 Rows.RemoveAt(source.Count);
         }
 
-        // Mono run-time mend: leaving Mono's grid ends its cell's edit but not its row's; the row is ended in its list.
+        // leaving Mono's grid ends its cell's edit but not its row's; the row is ended in its list.
         protected override void OnLeave(EventArgs e)
         {
             base.OnLeave(e);

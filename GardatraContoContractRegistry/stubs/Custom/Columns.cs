@@ -1,6 +1,6 @@
 // Stand-ins for the grid columns of Gardatra.Custom (absent host libraries): IdentityColumn (a record key, right
 // aligned), DateColumn (shown as yyyy.MM.dd.) and DecimalColumn (two decimals, right aligned). ListComboBoxCell is a
-// Mono run-time mend that the grid stand-ins give their combo columns.
+// combo cell that the grid stand-ins give their combo columns under Mono.
 using System.ComponentModel;
 using System.Windows.Forms;
 
@@ -31,7 +31,7 @@ namespace Gardatra.Custom
         }
     }
 
-    // Mono run-time mend: Mono's combo cell shows its value (an id) as it is and parses the picked name as the value;
+    // Mono's combo cell shows its value (an id) as it is and parses the picked name as the value;
     // this cell shows and parses them through its list's DisplayMember and ValueMember, and its editor opens on the name.
     public class ListComboBoxCell : DataGridViewComboBoxCell
     {

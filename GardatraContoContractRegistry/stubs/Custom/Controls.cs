@@ -8,7 +8,7 @@ namespace Gardatra.Custom
 {
     public class CComboBox : ComboBox
     {
-        // Mono run-time mend: a list-bound combo set to no item (SelectedIndex -1, or an empty bound value) goes back
+        // a list-bound combo set to no item (SelectedIndex -1, or an empty bound value) goes back
         // to the list's first item or keeps its text, and an emptied box keeps its item. Here no item shows empty
         // and an emptied box chooses none, so what the combo shows is its value.
         public override int SelectedIndex
