@@ -11,9 +11,9 @@ Partial Public Class Page
     Public Class Word
         Implements IComparable
 
-        Private Const wConstanti As Integer = Asc("I")
-        Private Const wConstantl As Integer = Asc("l")
-        Private Const wConstant1 As Integer = Asc("1")
+        Private Const UpperICode As Integer = Asc("I")
+        Private Const LowerLCode As Integer = Asc("l")
+        Private Const OneCode As Integer = Asc("1")
 
         Public Sub New(ByVal pWordNumber As Integer)
             WordNumber = pWordNumber
@@ -60,22 +60,22 @@ Partial Public Class Page
         Public Italics As Boolean
         Public CharacterNetwork As Engine
 
-        Private ep0 As Integer = Asc("/")
-        Private ep1 As Double = -5
+        Private SlashCode As Integer = Asc("/")
+        Private RuledOutScore As Double = -5
         ''' <summary>
-        ''' Adjusted scores of 0 or less lose in WinnerCount and ProcessWinners, so writing ep1a or
-        ''' ep1b into a network's score takes that network out of the running.
+        ''' Adjusted scores of 0 or less lose in WinnerCount and ProcessWinners, so writing HalfHeightRuledOutScore or
+        ''' ZonesRuledOutScore into a network's score takes that network out of the running.
         ''' </summary>
-        Private ep1a As Double = -5.1
-        Private ep1b As Double = -5.2
-        Private ep2 As Integer = 39
-        Private ep3 As Integer = 44
-        Private ep4 As Integer = 45
-        Private ep5 As Integer = 46
-        Private ep6 As Integer = Asc("V")
-        Private ep7 As Integer = Asc("W")
-        Private ep8 As Integer = Asc("i")
-        Private ep9 As Integer = Asc("j")
+        Private HalfHeightRuledOutScore As Double = -5.1
+        Private ZonesRuledOutScore As Double = -5.2
+        Private ApostropheCode As Integer = 39
+        Private CommaCode As Integer = 44
+        Private DashCode As Integer = 45
+        Private DotCode As Integer = 46
+        Private VCode As Integer = Asc("V")
+        Private WCode As Integer = Asc("W")
+        Private LowerICode As Integer = Asc("i")
+        Private LowerJCode As Integer = Asc("j")
 
         Public Sub ProcessItalics()
             If (Not Italics) Then Exit Sub
@@ -85,7 +85,7 @@ Partial Public Class Page
             For Each e As Page.ElementX In ElementList
                 If (e.WinnerCount > 1) Then
                     myCurrent = e.CodeValue
-                    If (myCurrent = ep0) Then
+                    If (myCurrent = SlashCode) Then
                     End If
                 End If
             Next
@@ -109,8 +109,8 @@ Partial Public Class Page
                     ePrior = CType(ElementList(i - 1), Page.ElementX)
                     eCurrent = CType(ElementList(i), Page.ElementX)
 
-                    If (((eCurrent.CodeValue = wConstant1) AndAlso
-                        (eCurrent.LowerCodeValue = wConstantl) AndAlso
+                    If (((eCurrent.CodeValue = OneCode) AndAlso
+                        (eCurrent.LowerCodeValue = LowerLCode) AndAlso
                         (Not eCurrent.NumericIgnore) AndAlso
                         (Not eCurrent.LowerIgnore) AndAlso
                         (eCurrent.NumericCodeResult2 > 0) AndAlso
@@ -119,7 +119,7 @@ Partial Public Class Page
                         ' Only CodeValue and NetworkType change; CodeItem and the scores stay as
                         ' they were.
                         eCurrent.NetworkType = CaseType.LowerCase
-                        eCurrent.CodeValue = wConstantl
+                        eCurrent.CodeValue = LowerLCode
                     End If
                 Next
 
@@ -127,15 +127,15 @@ Partial Public Class Page
                     eNext = CType(ElementList(i + 1), Page.ElementX)
                     eCurrent = CType(ElementList(i), Page.ElementX)
 
-                    If (((eCurrent.CodeValue = wConstant1) AndAlso
-                        (eCurrent.LowerCodeValue = wConstantl) AndAlso
+                    If (((eCurrent.CodeValue = OneCode) AndAlso
+                        (eCurrent.LowerCodeValue = LowerLCode) AndAlso
                         (Not eCurrent.NumericIgnore) AndAlso
                         (Not eCurrent.LowerIgnore) AndAlso
                         (eCurrent.NumericCodeResult2 > 0) AndAlso
                         (eCurrent.LowerCodeResult2 > 0) AndAlso
                         (eNext.NetworkType = CaseType.LowerCase))) Then
                         eCurrent.NetworkType = CaseType.LowerCase
-                        eCurrent.CodeValue = wConstantl
+                        eCurrent.CodeValue = LowerLCode
                     End If
                 Next
             Catch ex As Exception
@@ -277,7 +277,7 @@ Partial Public Class Page
         ''' <summary>
         ''' Applies to elements with more than one live network where the special network scored
         ''' above 0 but did not win and its candidate is a half-height item. The upper, lower and
-        ''' numeric scores are set to ep1a and the element is decided again, so the special
+        ''' numeric scores are set to HalfHeightRuledOutScore and the element is decided again, so the special
         ''' candidate wins, in two cases. Either the element's halves contradict the winning item's
         ''' zones, or the element sits in one half only while the winning item has a zone B part.
         ''' </summary>
@@ -293,15 +293,15 @@ Partial Public Class Page
                                 If ((myelement.SpecialItem.TopHalf) OrElse (myelement.SpecialItem.BottomHalf)) Then
                                     If (((Not myelement.TopHalf) AndAlso (myelement.CodeItem.ZoneA)) OrElse
                                         ((Not myelement.BottomHalf) AndAlso (myelement.CodeItem.ZoneB OrElse myelement.CodeItem.ZoneC))) Then
-                                        myelement.UpperCodeResult2 = ep1a
-                                        myelement.LowerCodeResult2 = ep1a
-                                        myelement.NumericCodeResult2 = ep1a
+                                        myelement.UpperCodeResult2 = HalfHeightRuledOutScore
+                                        myelement.LowerCodeResult2 = HalfHeightRuledOutScore
+                                        myelement.NumericCodeResult2 = HalfHeightRuledOutScore
                                         myelement.Process()
                                     ElseIf (((myelement.TopHalf) AndAlso (Not myelement.BottomHalf) AndAlso (myelement.CodeItem.ZoneB)) OrElse
                                             ((Not myelement.TopHalf) AndAlso (myelement.BottomHalf) AndAlso (myelement.CodeItem.ZoneB))) Then
-                                        myelement.UpperCodeResult2 = ep1a
-                                        myelement.LowerCodeResult2 = ep1a
-                                        myelement.NumericCodeResult2 = ep1a
+                                        myelement.UpperCodeResult2 = HalfHeightRuledOutScore
+                                        myelement.LowerCodeResult2 = HalfHeightRuledOutScore
+                                        myelement.NumericCodeResult2 = HalfHeightRuledOutScore
                                         myelement.Process()
                                     End If
                                 End If
@@ -342,7 +342,7 @@ Partial Public Class Page
 
         ''' <summary>
         ''' For contested elements decided as special characters whose halves differ from their
-        ''' item's, sets the special score to ep1a and decides again, so another network wins.
+        ''' item's, sets the special score to HalfHeightRuledOutScore and decides again, so another network wins.
         ''' </summary>
         Public Sub Process_HalfHeight_Special2()
 
@@ -355,7 +355,7 @@ Partial Public Class Page
                             If (myelement.NetworkType = CaseType.SpecialCharacters) Then
                                 If ((myelement.SpecialItem.TopHalf) OrElse (myelement.SpecialItem.BottomHalf)) Then
                                     If ((myelement.TopHalf <> myelement.SpecialItem.TopHalf) OrElse (myelement.BottomHalf <> myelement.SpecialItem.BottomHalf)) Then
-                                        myelement.SpecialCodeResult2 = ep1a
+                                        myelement.SpecialCodeResult2 = HalfHeightRuledOutScore
                                         myelement.Process()
                                     End If
                                 End If
@@ -367,10 +367,10 @@ Partial Public Class Page
         End Sub
 
         ''' <summary>
-        ''' An element only in the bottom half becomes ep5's item when it is small (both sides at
+        ''' An element only in the bottom half becomes DotCode's item when it is small (both sides at
         ''' most 4) or a solid square (BlackCount = Width × Height). Any element at least 4 wide and
-        ''' at most 2 tall becomes ep4's item. Both tests can hit the same element, and the second
-        ''' then wins: a 4 × 2 element in the bottom half ends as ep4's item. The special score is
+        ''' at most 2 tall becomes DashCode's item. Both tests can hit the same element, and the second
+        ''' then wins: a 4 × 2 element in the bottom half ends as DashCode's item. The special score is
         ''' set to 1 only when the item is enabled.
         ''' </summary>
         Public Sub Process_HalfHeight_Special3()
@@ -382,7 +382,7 @@ Partial Public Class Page
                     If (Not myelement.SpecialIgnore) Then
                         If ((myelement.Width <= 4) AndAlso (myelement.Height <= 4)) OrElse
                             ((myelement.Width = myelement.Height) AndAlso (myelement.BlackCount = (myelement.Width * myelement.Height))) Then
-                            eDot = CharacterNetwork.GetEnabledMapItem(ep5)
+                            eDot = CharacterNetwork.GetEnabledMapItem(DotCode)
                             If (eDot.CodeValue > 0) Then
                                 ConvertElement(myelement, eDot)
                                 myelement.SpecialCodeResult2 = 1
@@ -392,7 +392,7 @@ Partial Public Class Page
                 End If
                 If ((myelement.Width >= 4) AndAlso (myelement.Height <= 2)) Then
                     If (Not myelement.SpecialIgnore) Then
-                        eDash = CharacterNetwork.GetEnabledMapItem(ep4)
+                        eDash = CharacterNetwork.GetEnabledMapItem(DashCode)
                         If (eDash.CodeValue > 0) Then
                             ConvertElement(myelement, eDash)
                             myelement.SpecialCodeResult2 = 1
@@ -403,8 +403,8 @@ Partial Public Class Page
         End Sub
 
         ''' <summary>
-        ''' Two neighbouring elements both read as "V" (ep6), where the second starts at most 2 px
-        ''' after the first ends, become one "W" (ep7). The first takes the W item and the joint
+        ''' Two neighbouring elements both read as "V" (VCode), where the second starts at most 2 px
+        ''' after the first ends, become one "W" (WCode). The first takes the W item and the joint
         ''' box; the second is marked Ignore and stays in the list. Example: first ends at X 50,
         ''' second starts at X 52: 50 + 2 &gt;= 52, so they join.
         ''' </summary>
@@ -424,10 +424,10 @@ Partial Public Class Page
                         (Not eB.Ignore) AndAlso
                         (Not eA.UpperIgnore) AndAlso
                         (Not eB.UpperIgnore) AndAlso
-                        (eA.CodeValue = ep6) AndAlso
-                        (eB.CodeValue = ep6)) Then
+                        (eA.CodeValue = VCode) AndAlso
+                        (eB.CodeValue = VCode)) Then
 
-                        eDot = CharacterNetwork.GetEnabledMapItem(ep7)
+                        eDot = CharacterNetwork.GetEnabledMapItem(WCode)
                         If (eDot.CodeValue > 0) Then
                             ConvertElement(eA, eDot)
                             If (eB.X0 < eA.X0) Then eA.X0 = eB.X0
@@ -448,7 +448,7 @@ Partial Public Class Page
         ''' Covers elements whose item carries the EnforceZones rule: through the first rule field
         ''' only with more than one live network, through the second always. An item with a zone C
         ''' part is rejected when no element of the word stops short of the bottom band. The current
-        ''' network's score is then set to ep1b and the element decided again. Needs the SetZones_
+        ''' network's score is then set to ZonesRuledOutScore and the element decided again. Needs the SetZones_
         ''' flags.
         ''' </summary>
         Public Sub Process_EnforcedZones()
@@ -464,13 +464,13 @@ Partial Public Class Page
 
 
                         If (myelement.NetworkType = CaseType.UpperCase) Then
-                            myelement.UpperCodeResult2 = ep1b
+                            myelement.UpperCodeResult2 = ZonesRuledOutScore
                         ElseIf (myelement.NetworkType = CaseType.LowerCase) Then
-                            myelement.LowerCodeResult2 = ep1b
+                            myelement.LowerCodeResult2 = ZonesRuledOutScore
                         ElseIf (myelement.NetworkType = CaseType.Numeric) Then
-                            myelement.NumericCodeResult2 = ep1b
+                            myelement.NumericCodeResult2 = ZonesRuledOutScore
                         ElseIf (myelement.NetworkType = CaseType.SpecialCharacters) Then
-                            myelement.SpecialCodeResult2 = ep1b
+                            myelement.SpecialCodeResult2 = ZonesRuledOutScore
                         End If
                         myelement.Process()
                     End If
@@ -685,14 +685,14 @@ Partial Public Class Page
         End Sub
 
         ''' <summary>
-        ''' A "j" (ep9) with a live lower-case score and BottomVertical set becomes "i" (ep8).
+        ''' A "j" (LowerJCode) with a live lower-case score and BottomVertical set becomes "i" (LowerICode).
         ''' </summary>
         Public Sub Process_Lower_ij()
             Dim eD As MapItem
             For Each e As Page.ElementX In Me.ElementList
                 Try
-                    If Not e.Ignore AndAlso Not e.LowerIgnore AndAlso e.LowerCodeResult2 > 0 AndAlso e.CodeValue = ep9 AndAlso e.BottomVertical Then
-                        eD = Me.CharacterNetwork.GetEnabledMapItem(ep8)
+                    If Not e.Ignore AndAlso Not e.LowerIgnore AndAlso e.LowerCodeResult2 > 0 AndAlso e.CodeValue = LowerJCode AndAlso e.BottomVertical Then
+                        eD = Me.CharacterNetwork.GetEnabledMapItem(LowerICode)
                         Me.ConvertElement(e, eD)
                     End If
                 Catch ex As Exception
@@ -712,8 +712,8 @@ Partial Public Class Page
 
             For Each e As Page.ElementX In Me.ElementList
                 Try
-                    If ((i > 0) AndAlso (e.CodeValue = wConstanti) AndAlso
-                        (e.LowerCodeValue = wConstantl) AndAlso
+                    If ((i > 0) AndAlso (e.CodeValue = UpperICode) AndAlso
+                        (e.LowerCodeValue = LowerLCode) AndAlso
                         (Not e.UpperIgnore) AndAlso
                         (Not e.LowerIgnore) AndAlso
                         (e.UpperCodeResult2 > 0) AndAlso
