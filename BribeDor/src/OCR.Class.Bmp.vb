@@ -311,10 +311,8 @@ Public NotInheritable Class BMP
             End If
 
 
-            ' lHeight holds the width and lWidth the height; the source rectangle takes them
-            ' in that order, so it spans the whole image.
-            lHeight = Original.Width
-            lWidth = Original.Height
+            lWidth = Original.Width
+            lHeight = Original.Height
             New_HResolution = Original.HorizontalResolution
             New_VResolution = Original.VerticalResolution
             lVerticalFactor = CSng(Original.Height) / CSng(Original.Width)
@@ -343,7 +341,7 @@ Public NotInheritable Class BMP
             ' draw is done; the Finally closes it only after Original is disposed.
             lGraphics.DrawImage(Original, _
                 New Rectangle(0, 0, lNewWidth, lNewHeight), _
-                New Rectangle(0, 0, lHeight, lWidth), _
+                New Rectangle(0, 0, lWidth, lHeight), _
                  GraphicsUnit.Pixel)
 
             ' The output is marked 96 DPI whatever the source resolution.
