@@ -33,8 +33,8 @@ Public NotInheritable Class Barcode
 
 #Region " Code39, Code128 "
     ''' <summary>
-    ''' Analyze_Code128_Model writes these as plain integers into ActionType: 0 for a set change, 1
-    ''' for a function key and 3 for a shift. Renumbering the members would break that link.
+    ''' Analyze_Code128_Model writes Code (a set change), FunctionKey and Shift into the Integer
+    ''' field ActionType.
     ''' </summary>
     Private Enum Code128Actions
         Code = 0
@@ -1219,7 +1219,7 @@ Public NotInheritable Class Barcode
             ' first bar.
             i31 = CType(i1.Items(i1.Items.Count - 1), RowStatisticBar.Item)
             width1 = Get_Minimum_Width(i1)
-            If i1.Orientation = 0 AndAlso i1.Deleted = False Then
+            If i1.Orientation = Segment.Orientation.Zero AndAlso i1.Deleted = False Then
                 j = 0
                 Do While j < SG.BarList.Count
                     i2 = CType(SG.BarList(j), RowStatisticBar)
@@ -1228,7 +1228,7 @@ Public NotInheritable Class Barcode
                     ' A row that does not start with a space followed by a bar cannot be appended.
                     ' In this pass such a row is deleted outright.
                     If i32.Black OrElse i33.Black = False Then
-                        If i2.Orientation = 0 Then
+                        If i2.Orientation = Segment.Orientation.Zero Then
                             i2.Count = 0
                             i2.BarCount = 0
                             i2.Deleted = True
@@ -1236,7 +1236,7 @@ Public NotInheritable Class Barcode
                         End If
                     End If
 
-                    If i31.Black AndAlso i2.Orientation = 0 AndAlso i2.Deleted = False Then
+                    If i31.Black AndAlso i2.Orientation = Segment.Orientation.Zero AndAlso i2.Deleted = False Then
                         width2 = Get_Minimum_Width(i2)
                         ' uw is the narrower of the two rows' narrowest bars. Get_Minimum_Width
                         ' returns -1 for a row with no bars.
@@ -1333,14 +1333,14 @@ Done:
             i1 = CType(SG.BarList(i), RowStatisticBar)
             i31 = CType(i1.Items(i1.Items.Count - 1), RowStatisticBar.Item)
             width1 = Get_Minimum_Width(i1)
-            If i1.Orientation = 1 AndAlso i1.Deleted = False Then
+            If i1.Orientation = Segment.Orientation.Ninety AndAlso i1.Deleted = False Then
                 j = 0
                 Do While j < SG.BarList.Count
                     i2 = CType(SG.BarList(j), RowStatisticBar)
                     i32 = CType(i2.Items(0), RowStatisticBar.Item)
                     i33 = CType(i2.Items(1), RowStatisticBar.Item)
                     If i32.Black OrElse i33.Black = False Then
-                        If i2.Orientation = 1 Then
+                        If i2.Orientation = Segment.Orientation.Ninety Then
                             i2.Count = 0
                             i2.BarCount = 0
                             i2.Deleted = True
@@ -1348,7 +1348,7 @@ Done:
                         End If
                     End If
 
-                    If i31.Black AndAlso i2.Orientation = 1 AndAlso i2.Deleted = False Then
+                    If i31.Black AndAlso i2.Orientation = Segment.Orientation.Ninety AndAlso i2.Deleted = False Then
                         width2 = Get_Minimum_Width(i2)
                         If width1 < width2 Then
                             uw = width1
@@ -4022,14 +4022,14 @@ Done1:
                     pCI.CharacterType = CharacterTypes.DataCharacter
                     If pCI.CharacterSet <> CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
-                        pCI.ActionType = 1
+                        pCI.ActionType = Code128Actions.FunctionKey
                         pCI.ActionValue = 3
                     End If
                 Case 97 ' FNC2 outside charset C
                     pCI.CharacterType = CharacterTypes.DataCharacter
                     If pCI.CharacterSet <> CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
-                        pCI.ActionType = 1
+                        pCI.ActionType = Code128Actions.FunctionKey
                         pCI.ActionValue = 2
                     End If
                 Case 98 ' shift
@@ -4037,45 +4037,45 @@ Done1:
                     If pCI.CharacterSet = CodeSetA Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
                         pCI.CharacterSet2 = CodeSetB
-                        pCI.ActionType = 3
+                        pCI.ActionType = Code128Actions.Shift
                     End If
                     If pCI.CharacterSet = CodeSetB Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
                         pCI.CharacterSet2 = CodeSetA
-                        pCI.ActionType = 3
+                        pCI.ActionType = Code128Actions.Shift
                     End If
                 Case 99 'charset C
                     pCI.CharacterType = CharacterTypes.DataCharacter
                     If pCI.CharacterSet <> CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
-                        pCI.ActionType = 0
+                        pCI.ActionType = Code128Actions.Code
                         pCI.CharacterSet = CodeSetC
                     End If
                 Case 100 'charset B
                     If pCI.CharacterSet = CodeSetB Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
-                        pCI.ActionType = 1
+                        pCI.ActionType = Code128Actions.FunctionKey
                         pCI.ActionValue = 4
                     End If
                     If pCI.CharacterSet = CodeSetA OrElse pCI.CharacterSet = CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
-                        pCI.ActionType = 0
+                        pCI.ActionType = Code128Actions.Code
                         pCI.CharacterSet = CodeSetB
                     End If
                 Case 101 'charset A
                     If pCI.CharacterSet = CodeSetA Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
-                        pCI.ActionType = 1
+                        pCI.ActionType = Code128Actions.FunctionKey
                         pCI.ActionValue = 4
                     End If
                     If pCI.CharacterSet = CodeSetB OrElse pCI.CharacterSet = CodeSetC Then
                         pCI.CharacterType = CharacterTypes.FunctionCharacter
-                        pCI.ActionType = 0
+                        pCI.ActionType = Code128Actions.Code
                         pCI.CharacterSet = CodeSetA
                     End If
                 Case 102
                     pCI.CharacterType = CharacterTypes.FunctionCharacter
-                    pCI.ActionType = 1
+                    pCI.ActionType = Code128Actions.FunctionKey
                     pCI.ActionValue = 1
                 Case CodeSetA
                     pCI.CharacterType = CharacterTypes.StartCharacter
@@ -4191,9 +4191,8 @@ Done1:
         Do While Station < ItemCount
             CI = CType(i.Characters(Station), RowStatisticBar.Character)
             ObjCodeItem = CType(mCode128Items(CI.CodeIndex), Code128Item)
-            ' Characters whose type has the value 0 are written as the error character when one is
-            ' set.
-            If CI.CharacterType = 0 Then
+            ' Invalid characters are written as the error character when one is set.
+            If CI.CharacterType = CharacterTypes.InvalidCharacter Then
                 If mErrorCharacter.ToString.Trim.Length > 0 Then
                     CI.CharacterValue = mErrorCharacter.ToString.Trim
                 End If
@@ -4239,7 +4238,7 @@ Done1:
                             i.CheckSumValue = CI.CharacterUnit.ToString
                         End If
                     End If
-                ElseIf CI.ActionType = 3 Then
+                ElseIf CI.ActionType = Code128Actions.Shift Then
                     ' handle set shift
                     p = True
                     tCharSet = CI.CharacterSet2

@@ -536,7 +536,7 @@ Public NotInheritable Class DBG
                 itmX.SubItems.Add(_BC_TYPE.X1.ToString)
                 ' For orientation 0 the Y position and height come from the mask bounds
                 ' Y1_Mask and Y2_Mask. Otherwise they come from Y1 and Y2.
-                If (_BC_TYPE.Orientation = 0) Then
+                If (_BC_TYPE.Orientation = Segment.Orientation.Zero) Then
                     itmX.SubItems.Add(_BC_TYPE.Y1_Mask.ToString) 'Y
                     ' Inclusive as well: X1 = 5 and X2 = 54 give 50.
                     itmX.SubItems.Add((_BC_TYPE.X2 - _BC_TYPE.X1 + 1).ToString)

@@ -137,7 +137,7 @@ Public NotInheritable Class Engine
             Dim Count As Integer
             Dim x As Integer
             ' Type 4 uses the caller's mapping as given, with no filtering or renumbering.
-            If mNetworkType = 4 _
+            If mNetworkType = CaseType.AllCharacters _
                 Then
                 mMP = pMapping
                 mTotalOutputNodes = mMP.MapList.Count

@@ -268,7 +268,7 @@ Public NotInheritable Class MappingSerialize
                 Dim id As Integer = 0
                 For i As Integer = 0 To Items - 1
                     CodeChart = DirectCast(lTempMappings.MapList(i), MapItem)
-                    If Convert.ToInt32(CodeChart.NetworkType) = pCaseType OrElse pCaseType = 4 Then
+                    If Convert.ToInt32(CodeChart.NetworkType) = pCaseType OrElse pCaseType = CaseType.AllCharacters Then
                         CodeChart.ID = id
                         mMapping.MapList.Add(CodeChart)
                         id += 1

@@ -2644,14 +2644,14 @@ Public NotInheritable Class Segment
         Dim OrtsSpace As Integer = 0
         pHeight = 0
         pWidth = 0
-        pOrientation = 0
+        pOrientation = Orientation.Zero
         pWidth = LS_Ss.Width()
         pHeight = LS_Ss.Height()
         If pWidth > pHeight Then
             Dim temp As Integer = pWidth
             pWidth = pHeight
             pHeight = temp
-            pOrientation = 1
+            pOrientation = Orientation.Ninety
         End If
         ' The long side must be at least twice the short side. For example, 8 by 15 is
         ' rejected and 8 by 16 passes.
