@@ -549,7 +549,7 @@ Public NotInheritable Class DBG
                 End If
 
                 itmX.SubItems.Add(_BC_TYPE.StatusCode.ToString)
-                itmX.SubItems.Add(_BC_TYPE.StatusMessage.ToString)
+                itmX.SubItems.Add(_BC_TYPE.StatusMessage)
                 pList.Items.Add(itmX)
 
             End If

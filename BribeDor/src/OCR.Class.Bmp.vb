@@ -329,7 +329,7 @@ Public NotInheritable Class BMP
                 lVFactor = 1
             End If
 
-            lNewHeight = CInt(lNewHeight * lVFactor)
+            lNewHeight = lNewHeight * lVFactor
 
             Enhanced = New Bitmap(lNewWidth, lNewHeight)
 

@@ -124,10 +124,10 @@ Public NotInheritable Class OCR
     Private m_analyzeResultsVerbose As Boolean
 
     Private m_analyzeBrightness As Boolean = True
-    Private m_analyzeDefaultBrightness As Double = CDbl(7)
-    Private m_analyzeStartingBrightness As Double = CDbl(5)
-    Private m_analyzeEndingBrightness As Double = CDbl(9)
-    Private m_analyzeIncrementsBrightness As Double = CDbl(0.5)
+    Private m_analyzeDefaultBrightness As Double = 7
+    Private m_analyzeStartingBrightness As Double = 5
+    Private m_analyzeEndingBrightness As Double = 9
+    Private m_analyzeIncrementsBrightness As Double = 0.5
 
     Private m_analyzeResizeBitmap As Boolean = True
     Private m_analyzeDefaultResizeBitmap As Decimal = 1.0D
@@ -152,11 +152,11 @@ Public NotInheritable Class OCR
     Private m_DeskewMinimumAngle As Integer = 2
     Private m_DeskewMaximumAngle As Integer = 20
 
-    Private m_BrightnessDefault As Double = CDbl(7)
-    Private m_BrightnessIterateStart As Double = CDbl(6)
-    Private m_BrightnessIterateMargin As Double = CDbl(2)
-    Private m_BrightnessIterateIncrements As Double = CDbl(0.5)
-    Private m_StaticBrightness As Double = CDbl(7)
+    Private m_BrightnessDefault As Double = 7
+    Private m_BrightnessIterateStart As Double = 6
+    Private m_BrightnessIterateMargin As Double = 2
+    Private m_BrightnessIterateIncrements As Double = 0.5
+    Private m_StaticBrightness As Double = 7
     ''' <summary>
     ''' Equals a tenth of the default Brightness of 7, the value the Brightness setter would store.
     ''' </summary>
@@ -374,17 +374,17 @@ Public NotInheritable Class OCR
         Try
             Me.Abort = False
             Me.AnalyzeBrightnessIncrements = 0.5
-            Me.AnalyzeDefaultBrightness = CDbl(7)
+            Me.AnalyzeDefaultBrightness = 7
             Me.AnalyzeDefaultResizeBitmap = 1.0D
-            Me.AnalyzeEndingBrightness = CDbl(9)
+            Me.AnalyzeEndingBrightness = 9
             Me.AnalyzeEndingResizeBitmap = 3D
             Me.AnalyzeResizeBitmapIncrements = 0.5D
-            Me.AnalyzeStartingBrightness = CDbl(5)
-            Me.AnalyzeStartingFontColorContrast = CInt(50)
+            Me.AnalyzeStartingBrightness = 5
+            Me.AnalyzeStartingFontColorContrast = 50
             Me.AnalyzeStartingResizeBitmap = 1.0D
             Me.BitmapImage = New System.Drawing.Bitmap(1, 1)
             Me.BitmapImageFile = ""
-            Me.Brightness = CDbl(7)
+            Me.Brightness = 7
             Me.BrightnessMargin = 0.0
             Me.BrightnessMarginIncrements = 0.0
             Me.CalculateChecksum = TriState.Ignore
@@ -2116,9 +2116,9 @@ Public NotInheritable Class OCR
         Dim MaximumHeight As Integer = Me.MaximumHeight
         Dim MaximumWidth As Integer = Me.MaximumWidth
         Dim MaximumSize As Integer = Me.MaximumSize
-        Dim DefaultBrightness As Double = CDbl(7)
-        Dim StartingBrightness As Double = CDbl(5)
-        Dim EndingBrightness As Double = CDbl(9)
+        Dim DefaultBrightness As Double = 7
+        Dim StartingBrightness As Double = 5
+        Dim EndingBrightness As Double = 9
         Dim BrightnessIncrements As Double = 0.5
         Dim AnalyzeResizeBitmap As Boolean = True
         Dim DefaultResizeBitmap As Decimal = 1.0D
@@ -2563,7 +2563,7 @@ Public NotInheritable Class OCR
             totalsum += Analyze.CharacterCount
         Next
         ' Integer average of CharacterCount over the remaining runs.
-        If totalcount > 0 Then sumaverage = System.Convert.ToInt32(totalsum \ totalcount)
+        If totalcount > 0 Then sumaverage = totalsum \ totalcount
 
         If totalcount > 0 Then
 
@@ -3354,7 +3354,7 @@ Exit_Function:
     Private Sub SetProgressCount(ByVal i As Integer, ByVal imax As Integer)
         If (Me.m_RunningAnalyze) Then Return
         If imax > 0 Then
-            Me.m_ProgressPosition = 25 + System.Convert.ToInt32(i * c_BarcodeProgress \ imax)
+            Me.m_ProgressPosition = 25 + i * c_BarcodeProgress \ imax
         End If
         If Me.m_ProgressPosition > 100 Then
             Me.m_ProgressPosition = 100
@@ -3902,17 +3902,17 @@ Exit_Function:
                 Me.AnalyzeLowerCaseCharacters = False
                 Me.AnalyzeSpecialCharacters = False
 
-                Me.Brightness = CDbl(6)
+                Me.Brightness = 6
                 Me.ThinCharacters = True
                 Me.EnforceSpaceRules = True
-                Me.RemoveHorizontal = CInt(8)
-                Me.RemoveVertical = CInt(8)
-                Me.MaximumHeight = CInt(150)
-                Me.MaximumWidth = CInt(150)
-                Me.MinimumHeight = CInt(40)
-                Me.MinimumSpace = CInt(20)
-                Me.MinimumWidth = CInt(30)
-                Me.MinimumSize = CInt(20)
+                Me.RemoveHorizontal = 8
+                Me.RemoveVertical = 8
+                Me.MaximumHeight = 150
+                Me.MaximumWidth = 150
+                Me.MinimumHeight = 40
+                Me.MinimumSpace = 20
+                Me.MinimumWidth = 30
+                Me.MinimumSize = 20
 
             End If
         End Set

@@ -512,7 +512,7 @@ Partial Public NotInheritable Class Page
             meanHeightTotal = meanHeightTotal + e.Height
             meanHeightCount = meanHeightCount + 1
         Next
-        meanHeight = Convert.ToInt32(meanHeightTotal \ meanHeightCount)
+        meanHeight = meanHeightTotal \ meanHeightCount
         meanHeightTotal = 0
         meanHeightCount = 0
 
@@ -520,7 +520,7 @@ Partial Public NotInheritable Class Page
             meanHeightTotal = meanHeightTotal + e.Height
             meanHeightCount = meanHeightCount + 1
         Next
-        meanHeightB = Convert.ToInt32(meanHeightTotal \ meanHeightCount)
+        meanHeightB = meanHeightTotal \ meanHeightCount
 
         If (meanHeight >= meanHeightB) Then
             maxHeight = meanHeight
@@ -1284,7 +1284,7 @@ Partial Public NotInheritable Class Page
             meanSpaceTotal = meanSpaceTotal + e.Width
             meanSpaceCount = meanSpaceCount + 1
         Next
-        meanSpace = Convert.ToInt32(meanSpaceTotal \ meanSpaceCount)
+        meanSpace = meanSpaceTotal \ meanSpaceCount
         meanSpaceTotal = 0
         meanSpaceCount = 0
 
@@ -1292,7 +1292,7 @@ Partial Public NotInheritable Class Page
             meanSpaceTotal = meanSpaceTotal + e.Width
             meanSpaceCount = meanSpaceCount + 1
         Next
-        meanSpaceB = Convert.ToInt32(meanSpaceTotal \ meanSpaceCount)
+        meanSpaceB = meanSpaceTotal \ meanSpaceCount
 
         If (meanSpace >= meanSpaceB) Then
             maxSpace = meanSpace
