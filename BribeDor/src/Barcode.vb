@@ -936,23 +936,23 @@ Public NotInheritable Class Barcode
             If Me.BarcodeType = BarcodeTypes.Any Then
 
                 ' Scratch holders. Only Valid and the fields copied in by CopyResult are used.
-                Dim r1 As RowStatisticBar = New RowStatisticBar
-                Dim r6 As RowStatisticBar = New RowStatisticBar
-                Dim r7 As RowStatisticBar = New RowStatisticBar
-                Dim r8 As RowStatisticBar = New RowStatisticBar
-                Dim r9 As RowStatisticBar = New RowStatisticBar
-                Dim r10 As RowStatisticBar = New RowStatisticBar
-                Dim r11 As RowStatisticBar = New RowStatisticBar
+                Dim Code128Result As RowStatisticBar = New RowStatisticBar
+                Dim Code39Result As RowStatisticBar = New RowStatisticBar
+                Dim Standard2of5Result As RowStatisticBar = New RowStatisticBar
+                Dim Interleaved2of5Result As RowStatisticBar = New RowStatisticBar
+                Dim Code93Result As RowStatisticBar = New RowStatisticBar
+                Dim CodabarResult As RowStatisticBar = New RowStatisticBar
+                Dim EAN13Result As RowStatisticBar = New RowStatisticBar
 
-                r6.Valid = Is_Code39(pRS)            ' code39
-                r1.Valid = Is_Code128(pRS)           ' code128
-                r7.Valid = Is_Standard2of5(pRS)      ' standard 2of5
-                r8.Valid = Is_Interleaved2of5(pRS)   ' interleaved 2of5
-                r9.Valid = Is_Code93(pRS)            ' code93
-                r10.Valid = Is_Codabar(pRS)          ' codabar
-                r11.Valid = Is_EAN13(pRS)            ' ean13
+                Code39Result.Valid = Is_Code39(pRS)            ' code39
+                Code128Result.Valid = Is_Code128(pRS)           ' code128
+                Standard2of5Result.Valid = Is_Standard2of5(pRS)      ' standard 2of5
+                Interleaved2of5Result.Valid = Is_Interleaved2of5(pRS)   ' interleaved 2of5
+                Code93Result.Valid = Is_Code93(pRS)            ' code93
+                CodabarResult.Valid = Is_Codabar(pRS)          ' codabar
+                EAN13Result.Valid = Is_EAN13(pRS)            ' ean13
 
-                If r1.Valid = False AndAlso r6.Valid = False AndAlso r7.Valid = False AndAlso r8.Valid = False AndAlso r9.Valid = False AndAlso r10.Valid = False AndAlso r11.Valid = False Then
+                If Code128Result.Valid = False AndAlso Code39Result.Valid = False AndAlso Standard2of5Result.Valid = False AndAlso Interleaved2of5Result.Valid = False AndAlso Code93Result.Valid = False AndAlso CodabarResult.Valid = False AndAlso EAN13Result.Valid = False Then
                     pRS.StatusCode = StatusCodeTypes.Undefined_Barcode
                     pRS.StatusMessage = c.all
                     pRS.Deleted = True
@@ -963,7 +963,7 @@ Public NotInheritable Class Barcode
                 ' below can start again from RestoreItems.
                 pRS.BackupItems()
 
-                If r6.Valid Then
+                If Code39Result.Valid Then
                     pRS.RestoreItems()
                     Pass = PreProcess(pRS, BarcodeTypes.Code39)
                     If Pass Then
@@ -972,61 +972,61 @@ Public NotInheritable Class Barcode
                         Pass = Process_Model(pRS, BarcodeTypes.Code39Extended)
                         ' Copied even when decoding failed, so that the holder's StatusCode tells
                         ' FinalizeSection whether this family read cleanly.
-                        CopyResult(r6, pRS)
+                        CopyResult(Code39Result, pRS)
                     End If
                 End If
-                If r1.Valid Then
+                If Code128Result.Valid Then
                     pRS.RestoreItems()
                     Pass = PreProcess(pRS, BarcodeTypes.Code128)
                     If Pass Then
                         Pass = Process_Model(pRS, BarcodeTypes.Code128)
-                        CopyResult(r1, pRS)
+                        CopyResult(Code128Result, pRS)
                     End If
                 End If
-                If r7.Valid Then
+                If Standard2of5Result.Valid Then
                     pRS.RestoreItems()
                     Pass = PreProcess(pRS, BarcodeTypes.Standard2of5)
                     If Pass Then
                         Pass = Process_Model(pRS, BarcodeTypes.Standard2of5)
-                        CopyResult(r7, pRS)
+                        CopyResult(Standard2of5Result, pRS)
                     End If
                 End If
-                If r8.Valid Then
+                If Interleaved2of5Result.Valid Then
                     pRS.RestoreItems()
                     Pass = PreProcess(pRS, BarcodeTypes.Interleaved2of5)
                     If Pass Then
                         Pass = Process_Model(pRS, BarcodeTypes.Interleaved2of5)
-                        CopyResult(r8, pRS)
+                        CopyResult(Interleaved2of5Result, pRS)
                     End If
                 End If
-                If r9.Valid Then
+                If Code93Result.Valid Then
                     pRS.RestoreItems()
                     Pass = PreProcess(pRS, BarcodeTypes.Code93)
                     If Pass Then
                         Pass = Process_Model(pRS, BarcodeTypes.Code93Extended)
-                        CopyResult(r9, pRS)
+                        CopyResult(Code93Result, pRS)
                     End If
                 End If
-                If r10.Valid Then
+                If CodabarResult.Valid Then
                     pRS.RestoreItems()
                     Pass = PreProcess(pRS, BarcodeTypes.Codabar)
                     If Pass Then
                         Pass = Process_Model(pRS, BarcodeTypes.Codabar)
-                        CopyResult(r10, pRS)
+                        CopyResult(CodabarResult, pRS)
                     End If
                 End If
-                If r11.Valid Then
+                If EAN13Result.Valid Then
                     pRS.RestoreItems()
                     Pass = PreProcess(pRS, BarcodeTypes.EAN_13)
                     If Pass Then
                         Pass = Process_Model(pRS, BarcodeTypes.EAN_13)
-                        CopyResult(r11, pRS)
+                        CopyResult(EAN13Result, pRS)
                     End If
                 End If
 
                 ' True when at least one family decoded with No_Error, whichever family's values
                 ' are left on pRS.
-                Valid = FinalizeSection(pRS, r6, r1, r7, r8, r9, r10, r11)
+                Valid = FinalizeSection(pRS, Code39Result, Code128Result, Standard2of5Result, Interleaved2of5Result, Code93Result, CodabarResult, EAN13Result)
 
             Else
 
@@ -1197,13 +1197,13 @@ Public NotInheritable Class Barcode
         Dim j As Int32 = 0
         Dim i1 As RowStatisticBar
         Dim i2 As RowStatisticBar
-        Dim i31 As RowStatisticBar.Item
-        Dim i32 As RowStatisticBar.Item
-        Dim i33 As RowStatisticBar.Item
+        Dim LastItem As RowStatisticBar.Item
+        Dim FirstItem As RowStatisticBar.Item
+        Dim SecondItem As RowStatisticBar.Item
         Dim ItemMoved As RowStatisticBar.Item
         Dim width1 As Int32 = 0
         Dim width2 As Int32 = 0
-        Dim uw As Int32 = 0
+        Dim NarrowestWidth As Int32 = 0
         Dim xgap As Int32 = 0
         Dim ygap As Int32 = 0
         Dim vgap1 As Int32 = 0
@@ -1217,17 +1217,17 @@ Public NotInheritable Class Barcode
             i1 = CType(SG.BarList(i), RowStatisticBar)
             ' i1 must end on a bar, so that the joining space sits between i1's last bar and i2's
             ' first bar.
-            i31 = CType(i1.Items(i1.Items.Count - 1), RowStatisticBar.Item)
+            LastItem = CType(i1.Items(i1.Items.Count - 1), RowStatisticBar.Item)
             width1 = Get_Minimum_Width(i1)
             If i1.Orientation = Segment.Orientation.Zero AndAlso i1.Deleted = False Then
                 j = 0
                 Do While j < SG.BarList.Count
                     i2 = CType(SG.BarList(j), RowStatisticBar)
-                    i32 = CType(i2.Items(0), RowStatisticBar.Item)
-                    i33 = CType(i2.Items(1), RowStatisticBar.Item)
+                    FirstItem = CType(i2.Items(0), RowStatisticBar.Item)
+                    SecondItem = CType(i2.Items(1), RowStatisticBar.Item)
                     ' A row that does not start with a space followed by a bar cannot be appended.
                     ' In this pass such a row is deleted outright.
-                    If i32.Black OrElse i33.Black = False Then
+                    If FirstItem.Black OrElse SecondItem.Black = False Then
                         If i2.Orientation = Segment.Orientation.Zero Then
                             i2.Count = 0
                             i2.BarCount = 0
@@ -1236,25 +1236,25 @@ Public NotInheritable Class Barcode
                         End If
                     End If
 
-                    If i31.Black AndAlso i2.Orientation = Segment.Orientation.Zero AndAlso i2.Deleted = False Then
+                    If LastItem.Black AndAlso i2.Orientation = Segment.Orientation.Zero AndAlso i2.Deleted = False Then
                         width2 = Get_Minimum_Width(i2)
-                        ' uw is the narrower of the two rows' narrowest bars. Get_Minimum_Width
+                        ' NarrowestWidth is the narrower of the two rows' narrowest bars. Get_Minimum_Width
                         ' returns -1 for a row with no bars.
                         If width1 < width2 Then
-                            uw = width1
+                            NarrowestWidth = width1
                         Else
-                            uw = width2
+                            NarrowestWidth = width2
                         End If
                         ' xgap is the distance from i1's right edge to i2's left edge plus one, or
                         ' the overlap plus one when i2 starts left of that edge. A merge needs
-                        ' xgap < 5 × uw; with uw 2, gaps up to 9 pixels qualify.
+                        ' xgap < 5 × NarrowestWidth; with NarrowestWidth 2, gaps up to 9 pixels qualify.
                         If i2.X1 > i1.X2 Then
                             xgap = ((i2.X1 - i1.X2) + 1)
                         Else
                             xgap = ((i1.X2 - i2.X1) + 1)
                         End If
                         ' The rows must overlap vertically and must not be the same row.
-                        If i1.Sequence <> i2.Sequence AndAlso i2.Deleted = False AndAlso i1.Y2 > i2.Y1 AndAlso i1.Y1 < i2.Y2 AndAlso xgap < (uw * 5) Then
+                        If i1.Sequence <> i2.Sequence AndAlso i2.Deleted = False AndAlso i1.Y2 > i2.Y1 AndAlso i1.Y1 < i2.Y2 AndAlso xgap < (NarrowestWidth * 5) Then
 
                             vgap1 = (i1.Y2 - i1.Y1) + 1
                             vgap2 = (i2.Y2 - i2.Y1) + 1
@@ -1283,14 +1283,14 @@ Public NotInheritable Class Barcode
                                 ' they do not collide with i1's own numbering.
                                 UpdateSequence = i1.Items.Count + 100000
 
-                                i32.Sequence = UpdateSequence
+                                FirstItem.Sequence = UpdateSequence
                                 UpdateSequence += 1
                                 ' i2's leading space is reused as the joining space. Its width
-                                ' becomes the pixel gap between i31's right edge and i33's left
+                                ' becomes the pixel gap between LastItem's right edge and SecondItem's left
                                 ' edge, plus one.
-                                i32.Width = (i33.TrueLeft - i31.TrueRight) + 1
-                                i32.TrueWidth = i31.Width
-                                i1.Items.Add(i32)
+                                FirstItem.Width = (SecondItem.TrueLeft - LastItem.TrueRight) + 1
+                                FirstItem.TrueWidth = LastItem.Width
+                                i1.Items.Add(FirstItem)
                                 i1.Count += 1
 
                                 Dim SourceSequence As Int32 = 1
@@ -1331,15 +1331,15 @@ Done:
         i = 0
         Do While i < SG.BarList.Count
             i1 = CType(SG.BarList(i), RowStatisticBar)
-            i31 = CType(i1.Items(i1.Items.Count - 1), RowStatisticBar.Item)
+            LastItem = CType(i1.Items(i1.Items.Count - 1), RowStatisticBar.Item)
             width1 = Get_Minimum_Width(i1)
             If i1.Orientation = Segment.Orientation.Ninety AndAlso i1.Deleted = False Then
                 j = 0
                 Do While j < SG.BarList.Count
                     i2 = CType(SG.BarList(j), RowStatisticBar)
-                    i32 = CType(i2.Items(0), RowStatisticBar.Item)
-                    i33 = CType(i2.Items(1), RowStatisticBar.Item)
-                    If i32.Black OrElse i33.Black = False Then
+                    FirstItem = CType(i2.Items(0), RowStatisticBar.Item)
+                    SecondItem = CType(i2.Items(1), RowStatisticBar.Item)
+                    If FirstItem.Black OrElse SecondItem.Black = False Then
                         If i2.Orientation = Segment.Orientation.Ninety Then
                             i2.Count = 0
                             i2.BarCount = 0
@@ -1348,12 +1348,12 @@ Done:
                         End If
                     End If
 
-                    If i31.Black AndAlso i2.Orientation = Segment.Orientation.Ninety AndAlso i2.Deleted = False Then
+                    If LastItem.Black AndAlso i2.Orientation = Segment.Orientation.Ninety AndAlso i2.Deleted = False Then
                         width2 = Get_Minimum_Width(i2)
                         If width1 < width2 Then
-                            uw = width1
+                            NarrowestWidth = width1
                         Else
-                            uw = width2
+                            NarrowestWidth = width2
                         End If
                         If i2.Y1 > i1.Y2 Then
                             ygap = ((i2.Y1 - i1.Y2) + 1)
@@ -1362,7 +1362,7 @@ Done:
                         End If
                         ' The same test with x and y swapped, but without the middle-span check
                         ' used in the first pass.
-                        If i1.Sequence <> i2.Sequence AndAlso i2.Deleted = False AndAlso i1.X2 > i2.X1 AndAlso i1.X1 < i2.X2 AndAlso ygap < (uw * 5) Then
+                        If i1.Sequence <> i2.Sequence AndAlso i2.Deleted = False AndAlso i1.X2 > i2.X1 AndAlso i1.X1 < i2.X2 AndAlso ygap < (NarrowestWidth * 5) Then
 
                             If (i2.Y1 < i1.Y1) Then
                                 i1.Y1 = (i2.Y1)
@@ -1382,11 +1382,11 @@ Done:
                             ' 10000.
                             UpdateSequence = (i1.Items.Count + 10000)
 
-                            i32.Sequence = UpdateSequence
+                            FirstItem.Sequence = UpdateSequence
                             UpdateSequence += 1
-                            i32.Width = (i33.TrueLeft - i31.TrueRight) + 1
-                            i32.TrueWidth = i32.Width
-                            i1.Items.Add(i32)
+                            FirstItem.Width = (SecondItem.TrueLeft - LastItem.TrueRight) + 1
+                            FirstItem.TrueWidth = FirstItem.Width
+                            i1.Items.Add(FirstItem)
                             i1.Count += 1
 
                             Dim SourceSequence As Int32 = 1
@@ -1427,30 +1427,30 @@ Done1:
             v1 -= 1
         Loop
 
-        Dim bd As Boolean = True
-        Dim cd As Integer = 0
-        Dim ed As Integer = 0
+        Dim RemovedOne As Boolean = True
+        Dim ScanCount As Integer = 0
+        Dim Index As Integer = 0
 
         ' Removes one deleted row per scan and then restarts from the beginning, because RemoveAt
-        ' shifts the later indexes. The loop ends when a scan removes nothing; cd counts the
+        ' shifts the later indexes. The loop ends when a scan removes nothing; ScanCount counts the
         ' scans.
-        Do While bd = True
-            If cd > SG.BarList.Count Then
-                bd = False
+        Do While RemovedOne = True
+            If ScanCount > SG.BarList.Count Then
+                RemovedOne = False
             End If
-            cd += 1
-            ed = 0
-            Do While ed < SG.BarList.Count
-                bd = False
-                If ed < SG.BarList.Count Then
-                    i1 = CType(SG.BarList(ed), RowStatisticBar)
+            ScanCount += 1
+            Index = 0
+            Do While Index < SG.BarList.Count
+                RemovedOne = False
+                If Index < SG.BarList.Count Then
+                    i1 = CType(SG.BarList(Index), RowStatisticBar)
                     If i1.Deleted Then
-                        SG.BarList.RemoveAt(ed)
-                        bd = True
+                        SG.BarList.RemoveAt(Index)
+                        RemovedOne = True
                         Exit Do
                     End If
                 End If
-                ed += 1
+                Index += 1
             Loop
         Loop
     End Sub
@@ -2283,9 +2283,9 @@ Done1:
         Dim Processed As Boolean = True
         Dim NarrowWidth As Integer = -1
         Dim v As Integer = 0
-        Dim t As Integer = 0
-        Dim u1 As Integer = 7
-        Dim s1 As Integer = 14
+        Dim LeftGuardIndex As Integer = 0
+        Dim CenterGuardIndex As Integer = 7
+        Dim RightGuardIndex As Integer = 14
 
         Try
             Dim CI As New RowStatisticBar.Character
@@ -2347,9 +2347,8 @@ Done1:
                         g += 1
                     Loop
                     ' Guards have 3 modules, the centre guard 5 and each digit 7. The wide offset
-                    ' stops at the first v that gives the expected length. Here t is 0, u1 is 7
-                    ' and s1 is 14.
-                    If (u = t AndAlso CI.BinaryValues.Trim.Length = 3) OrElse (u = s1 AndAlso CI.BinaryValues.Trim.Length = 3) OrElse (u = u1 AndAlso CI.BinaryValues.Trim.Length = 5) OrElse CI.BinaryValues.Trim.Length = 7 Then
+                    ' stops at the first v that gives the expected length.
+                    If (u = LeftGuardIndex AndAlso CI.BinaryValues.Trim.Length = 3) OrElse (u = RightGuardIndex AndAlso CI.BinaryValues.Trim.Length = 3) OrElse (u = CenterGuardIndex AndAlso CI.BinaryValues.Trim.Length = 5) OrElse CI.BinaryValues.Trim.Length = 7 Then
                         Exit Do
                     End If
 
@@ -3986,23 +3985,23 @@ Done1:
     Private Function Analyze_Code128_Model(ByRef pCI As RowStatisticBar.Character) As Boolean
         Dim BV As String = pCI.BinaryValues.Trim
         Dim ElementCount As Integer = mCode128Items.Count
-        Dim ic As Integer = 96
-        Dim ist As Integer = 0
-        Dim ichs As Integer = 95
-        Dim qs As Boolean = False
+        Dim FirstFunctionCode As Integer = 96
+        Dim FirstDataCode As Integer = 0
+        Dim LastDataCode As Integer = 95
+        Dim Found As Boolean = False
         Dim i As Integer = 0
         Dim ObjCodeItem As New Code128Item(-1, "", " "c, " "c, 32)
 
         i = 0
         Do While i < ElementCount
             ObjCodeItem = CType(mCode128Items(i), Code128Item)
-            If ObjCodeItem.Encoding = BV Then qs = True : Exit Do
+            If ObjCodeItem.Encoding = BV Then Found = True : Exit Do
             i += 1
         Loop
 
         ' On failure CodeIndex is set to 0, so the checksum and extraction steps, which index the
         ' table by CodeIndex, still find an entry.
-        If ObjCodeItem.CodeValue < 0 OrElse qs = False Then
+        If ObjCodeItem.CodeValue < 0 OrElse Found = False Then
             pCI.StatusCode = StatusCodeTypes.Unable_To_Translate
             pCI.StatusMessage = c.bnl
             pCI.CodeIndex = 0
@@ -4011,12 +4010,12 @@ Done1:
 
         pCI.CodeIndex = ObjCodeItem.CodeValue
 
-        If ObjCodeItem.CodeValue >= ist AndAlso ObjCodeItem.CodeValue <= ichs Then
+        If ObjCodeItem.CodeValue >= FirstDataCode AndAlso ObjCodeItem.CodeValue <= LastDataCode Then
             pCI.CharacterType = CharacterTypes.DataCharacter
             Return True
         End If
 
-        If ObjCodeItem.CodeValue >= ic Then
+        If ObjCodeItem.CodeValue >= FirstFunctionCode Then
             Select Case ObjCodeItem.CodeValue
                 Case 96 ' FNC3 outside charset C
                     pCI.CharacterType = CharacterTypes.DataCharacter
@@ -4091,10 +4090,10 @@ Done1:
                 Case Else
                     pCI.StatusCode = StatusCodeTypes.Unable_To_Translate
                     pCI.StatusMessage = c.bnn
-                    qs = False
+                    Found = False
             End Select
         End If
-        Return qs
+        Return Found
     End Function
 
     ''' <summary>

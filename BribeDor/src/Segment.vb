@@ -1857,28 +1857,28 @@ Public NotInheritable Class Segment
     ''' from 2 to 250.
     ''' </summary>
     Private Function ConnectSpaces(ByVal spcArray As ArrayList) As Boolean
-        Dim xco1 As Integer = 0
-        Dim xco2 As Integer = 0
+        Dim SpanLeft As Integer = 0
+        Dim SpanRight As Integer = 0
 
         Dim scpTop As Space
         Dim scpBottom As Space
         Dim i As Integer
-        Dim xco5 As Integer = 0
-        Dim xco6 As Integer = 0
+        Dim ClearedTotal As Integer = 0
+        Dim ClearedCount As Integer = 0
 
         For i = 0 To spcArray.Count - 1
 
             scpTop = CType(spcArray(i), Space)
             If i = 0 Then
                 If scpTop.Y > 0 Then
-                    xco6 = ClearArea(scpTop.TopX, scpTop.TopX2, 0, scpTop.Y)
-                    xco5 += xco6
+                    ClearedCount = ClearArea(scpTop.TopX, scpTop.TopX2, 0, scpTop.Y)
+                    ClearedTotal += ClearedCount
                 End If
             End If
             If i = spcArray.Count - 1 Then
                 If scpTop.Y2 < mCharacteristics.Height - 1 Then
-                    xco6 = ClearArea(scpTop.BottomX, scpTop.BottomX2, scpTop.Y2, mCharacteristics.Height - 1)
-                    xco5 += xco6
+                    ClearedCount = ClearArea(scpTop.BottomX, scpTop.BottomX2, scpTop.Y2, mCharacteristics.Height - 1)
+                    ClearedTotal += ClearedCount
                 End If
             Else
                 scpBottom = CType(spcArray(i + 1), Space)
@@ -1886,31 +1886,31 @@ Public NotInheritable Class Segment
                 ' one, the gap is cleared along the upper span. Otherwise it is cleared across
                 ' the union of both spans.
                 If scpTop.BottomX2 >= scpBottom.TopX AndAlso scpTop.BottomX <= scpBottom.TopX2 Then
-                    xco6 = ClearArea(scpTop.BottomX, scpTop.BottomX2, scpTop.Y2, scpBottom.Y)
-                    xco5 += xco6
-                    xco6 = ClearArea(scpBottom.TopX, scpBottom.TopX2, scpBottom.Y, scpBottom.Y)
-                    xco5 += xco6
+                    ClearedCount = ClearArea(scpTop.BottomX, scpTop.BottomX2, scpTop.Y2, scpBottom.Y)
+                    ClearedTotal += ClearedCount
+                    ClearedCount = ClearArea(scpBottom.TopX, scpBottom.TopX2, scpBottom.Y, scpBottom.Y)
+                    ClearedTotal += ClearedCount
 
                 Else
 
                     If scpTop.BottomX < scpBottom.TopX Then
-                        xco1 = scpTop.BottomX
+                        SpanLeft = scpTop.BottomX
                     Else
-                        xco1 = scpBottom.TopX
+                        SpanLeft = scpBottom.TopX
                     End If
 
                     If scpTop.BottomX2 > scpBottom.TopX2 Then
-                        xco2 = scpTop.BottomX2
+                        SpanRight = scpTop.BottomX2
                     Else
-                        xco2 = scpBottom.TopX2
+                        SpanRight = scpBottom.TopX2
                     End If
-                    xco6 = ClearArea(xco1, xco2, scpTop.Y2, scpBottom.Y)
-                    xco5 += xco6
+                    ClearedCount = ClearArea(SpanLeft, SpanRight, scpTop.Y2, scpBottom.Y)
+                    ClearedTotal += ClearedCount
 
                 End If
             End If
         Next i
-        If xco5 > 0 Then
+        If ClearedTotal > 0 Then
             Return True
         Else
             Return False
