@@ -1548,7 +1548,7 @@ Done1:
             Return
         End If
 
-        ' added this because of performance
+        ' An undefined barcode returns here, which saves time.
         If RS.StatusCode = StatusCodeTypes.Undefined_Barcode Then
             Return
         End If
