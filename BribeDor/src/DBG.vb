@@ -538,13 +538,13 @@ Public NotInheritable Class DBG
                 ' Y1_Mask and Y2_Mask. Otherwise they come from Y1 and Y2.
                 If (_BC_TYPE.Orientation = Segment.Orientation.Zero) Then
                     itmX.SubItems.Add(_BC_TYPE.Y1_Mask.ToString) 'Y
-                    ' Inclusive as well: X1 = 5 and X2 = 54 give 50.
-                    itmX.SubItems.Add((_BC_TYPE.X2 - _BC_TYPE.X1 + 1).ToString)
+                    ' Bounds are inclusive: X1 = 5 and X2 = 54 give a width of 50.
+                    itmX.SubItems.Add((_BC_TYPE.X2 - _BC_TYPE.X1 + 1).ToString) 'WIDTH
                     ' Bounds are inclusive, so Y1_Mask = 10 and Y2_Mask = 19 give 10.
                     itmX.SubItems.Add((_BC_TYPE.Y2_Mask - _BC_TYPE.Y1_Mask + 1).ToString) 'HEIGHT
                 Else
                     itmX.SubItems.Add(_BC_TYPE.Y1.ToString) 'Y
-                    itmX.SubItems.Add((_BC_TYPE.X2 - _BC_TYPE.X1 + 1).ToString)
+                    itmX.SubItems.Add((_BC_TYPE.X2 - _BC_TYPE.X1 + 1).ToString) 'WIDTH
                     itmX.SubItems.Add((_BC_TYPE.Y2 - _BC_TYPE.Y1 + 1).ToString) 'HEIGHT
                 End If
 
