@@ -67,14 +67,11 @@ Imports System.Windows.Forms
 	End Function
 	Public Sub SetComboBox(pList As ComboBox)
 		Dim CodeChart As MapItem
-		Dim Item As ListViewItem
         mOutputNodes = mMapList.Count
 		pList.Items.Clear()
 		For i As Integer = 0 To mOutputNodes - 1
 			CodeChart = CType(mMapList(i), MapItem)
-			Item = New ListViewItem(CodeChart.TargetOutput.ToString)
-            Item.SubItems.Add(CodeChart.CodeDescription)
-			pList.Items.Add(Item.Text & " " & CodeChart.CodeDescription)
+			pList.Items.Add(CodeChart.TargetOutput.ToString & " " & CodeChart.CodeDescription)
 		Next
 	End Sub
 

@@ -2525,7 +2525,6 @@ Public NotInheritable Class Segment
                 Else
                     BeginEnd = lastY2
                 End If
-                j = 0
                 For index_Y = BeginStart To BeginEnd - 1
                     j = 0
                     For FirstPoint = 0 To CurrentWidth - 1
@@ -2585,7 +2584,6 @@ Public NotInheritable Class Segment
                 Else
                     BeginEnd = lastX2
                 End If
-                j = 0
                 For index_X = BeginStart To BeginEnd - 1
                     j = 0
                     For FirstYPoint = 0 To CurrentHeight - 1
