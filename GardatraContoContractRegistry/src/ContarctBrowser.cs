@@ -386,6 +386,7 @@ namespace Gardatra.Conto.ContractRegistry {
         }
 
         private void formManager_FormChangeLog(object sender, EventArgs e) {
+            if (Browser.CurrentRow == null) return;
             ChangeLog.ShowRecordChangeLog((int)Browser.CurrentRow.Cells[avatarIdColumn.Index].Value, this);
         }
 

@@ -165,6 +165,9 @@ namespace Gardatra.Conto.ContractRegistry
       // All three adapters share one connection and transaction, so the user rights, channels and
       // setting row are stored together or not at all.
       SqlTransaction tr = cn.BeginTransaction();
+      // The adapters accept each row they write, so they write a copy: a failed save leaves this
+      // dataset's rows pending.
+      SettingsDataSet work = (SettingsDataSet)settingsDataSet.Copy();
       try
       {
         this.contractSettingTableAdapter.Connection = cn;
@@ -180,14 +183,14 @@ namespace Gardatra.Conto.ContractRegistry
         // channels are modified or added. Rights are always added before channels so a new channel
         // row can point to a right that is already saved. Changing this order can break foreign
         // keys between the tables.
-        this.contractUserRightTableAdapter.Update(settingsDataSet.ContractUserRight.Select(null, null, DataViewRowState.Deleted));
-        this.contractUserChannelTableAdapter.Update(settingsDataSet.ContractUserChannel.Select(null, null, DataViewRowState.Deleted));
-        this.contractSettingTableAdapter.Update(this.settingsDataSet.ContractSetting);
-        this.contractUserRightTableAdapter.Update(settingsDataSet.ContractUserRight.Select(null, null, DataViewRowState.ModifiedCurrent));
-        this.contractUserRightTableAdapter.Update(settingsDataSet.ContractUserRight.Select(null, null, DataViewRowState.Added));
-        this.contractUserChannelTableAdapter.Update(settingsDataSet.ContractUserChannel.Select(null, null, DataViewRowState.ModifiedCurrent));
+        this.contractUserRightTableAdapter.Update(work.ContractUserRight.Select(null, null, DataViewRowState.Deleted));
+        this.contractUserChannelTableAdapter.Update(work.ContractUserChannel.Select(null, null, DataViewRowState.Deleted));
+        this.contractSettingTableAdapter.Update(work.ContractSetting);
+        this.contractUserRightTableAdapter.Update(work.ContractUserRight.Select(null, null, DataViewRowState.ModifiedCurrent));
+        this.contractUserRightTableAdapter.Update(work.ContractUserRight.Select(null, null, DataViewRowState.Added));
+        this.contractUserChannelTableAdapter.Update(work.ContractUserChannel.Select(null, null, DataViewRowState.ModifiedCurrent));
 
-        this.contractUserChannelTableAdapter.Update(settingsDataSet.ContractUserChannel.Select(null, null, DataViewRowState.Added));
+        this.contractUserChannelTableAdapter.Update(work.ContractUserChannel.Select(null, null, DataViewRowState.Added));
 
         // The dataset is accepted only after Commit. On failure the rows keep their pending state,
         // so a later save can send them again.

@@ -48,7 +48,11 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                     Assert.Equal("1", grid.Rows[0].Cells["unLicencedColumn"].Value.ToString());
                     Assert.Equal(contractId, list.ContractId);
                     using (ContarctBrowser live = OpenList(2, name))
+                    {
                         Assert.Equal(0, Field<CBrowserGrid>(live, "Browser").RowCount);
+                        // Ctrl+F12 (change log) on the empty list shows nothing.
+                        Assert.True(Field<Gardatra.Base.FormManager>(live, "formManager").ProcessKey(live, Keys.Control | Keys.F12));
+                    }
 
                     WhenShown<ContractDialog>(delegate (ContractDialog card)
                     {

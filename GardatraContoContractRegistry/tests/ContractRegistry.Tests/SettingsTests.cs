@@ -113,7 +113,6 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 int row = rights.Rows.Count - 1;
                 EnterCell(rights, row, "userIdColumn", "Nagy Béla");
                 EnterCell(rights, row, "rightTypeIdColumn", "Olvasás");
-                DataRow right = ((DataRowView)rights.Rows[row].DataBoundItem).Row;
                 NewGridRow(form, "dataGridToolStrip1");
                 EnterCell(channels, 0, "channelIdDataGridViewTextBoxColumn", "SMS");
                 EnterCell(channels, 0, "valueDataGridViewTextBoxColumn", "+36 30 123 4567");
@@ -127,7 +126,7 @@ namespace Gardatra.Conto.ContractRegistry.Tests
                 EnterCell(channels, 1, "channelIdDataGridViewTextBoxColumn", "SMS");
                 EnterCell(channels, 1, "valueDataGridViewTextBoxColumn", "+36 30 111 2222");
                 PressOk(form);
-                rightId = (int)right["Id"];
+                rightId = Convert.ToInt32(Scalar("SELECT MAX(Id) FROM ContractUserRight"));
             }
             Assert.Equal("2 1", Scalar("SELECT CONCAT_WS(' ', UserId, RightTypeId) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
             Assert.Equal("+36 30 123 4567", Scalar("SELECT Value FROM ContractUserChannel WHERE ContractUserRightId = @Id AND ChannelId = 1", "@Id", rightId));
@@ -149,6 +148,32 @@ namespace Gardatra.Conto.ContractRegistry.Tests
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM ContractUserRight WHERE Id = @Id", "@Id", rightId));
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM ContractUserChannel WHERE ContractUserRightId = @Id", "@Id", rightId));
             Assert.Empty(mMessages);
+        }
+
+        [Fact]
+        public void AFailedSaveIsSentWholeWhenRetried()
+        {
+            int year = Convert.ToInt32(mSavedSetting.Rows[0]["YearNum"]) + 1;
+            using (Settings form = Open())
+            {
+                // A new year, and a channel row for the first right whose channel is not yet picked: the save fails.
+                Edit(Get<IntegerEdit>(form, "YearNumIntegerEdit"), c => c.Value = year);
+                CDataGrid channels = Get<CDataGrid>(form, "cDataGrid1");
+                Select(Get<CDataGrid>(form, "Grid"), "Id", 1);
+                NewGridRow(form, "dataGridToolStrip1");
+                int row = channels.Rows.Count - 1;
+                EnterCell(channels, row, "valueDataGridViewTextBoxColumn", "+36 30 999 8888");
+                Button ok = Get<Button>(form, "OkBtn");
+                ok.Focus();
+                ok.PerformClick();
+                Assert.Equal(DialogResult.None, form.DialogResult);
+                Assert.NotEmpty(mMessages);
+                // The channel is picked and OK pressed again.
+                EnterCell(channels, row, "channelIdDataGridViewTextBoxColumn", "SMS");
+                PressOk(form);
+            }
+            Assert.Equal(year, Scalar("SELECT YearNum FROM ContractSetting ORDER BY Id LIMIT 1"));
+            Assert.Equal(1L, Scalar("SELECT COUNT(*) FROM ContractUserChannel WHERE ContractUserRightId = 1 AND Value = '+36 30 999 8888'"));
         }
 
         private static Settings Open()
