@@ -313,7 +313,12 @@ Public NotInheritable Class Attributes
     End Sub
 
     Private Function IsDot(ByVal pElement As Page.ElementX) As Boolean
-        If ch.HoleCount = 0 Then
+        ' The part is measured on its own matrix; a hole below SG.MinimumSpace is noise, as in
+        ' Calculate_Holes.
+        Dim lPart As New Characteristics
+        lPart.Matrix = SG.HashedOriginalMatrix(pElement.HashTableIndex)
+        lPart.CalculateHoles(False)
+        If lPart.Hole1.Count < SG.MinimumSpace AndAlso lPart.Hole2.Count < SG.MinimumSpace Then
             Return True
         Else
             Return False

@@ -691,7 +691,7 @@ Public NotInheritable Class BPN
             ' added below is 0.5 * 0.04 = 0.02.
             ReceiverNode.OutputError = ReceiverNodeError * ReceiverNode.NodeValue * (1 - ReceiverNode.NodeValue)
             mNetworkError += 0.5 * UT.Square(ReceiverNodeError)
-            mTotalNetworkError += mNetworkError
+            mTotalNetworkError += 0.5 * UT.Square(ReceiverNodeError)
 
         Next x
 

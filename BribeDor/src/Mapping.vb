@@ -202,6 +202,20 @@ Public NotInheritable Class MappingSerialize
 
     Private mMapping As New Mapping()
 
+    Private NotInheritable Class MappingBinder
+        Inherits System.Runtime.Serialization.SerializationBinder
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            ' Only the types of a map can be loaded, matched on full name alone.
+            Dim lAllowed As Type() = {GetType(Mapping), GetType(MapItem), GetType(ArrayList), _
+                GetType(LanguageType), GetType(CaseType), GetType(Object())}
+            For Each lType As Type In lAllowed
+                If lType.FullName = typeName Then Return lType
+            Next
+            Throw New System.Runtime.Serialization.SerializationException("Unexpected type in map file: " & typeName)
+        End Function
+    End Class
+
     ' Saves the Mapping to a file
     Public Sub SaveToFile(pMapping As Mapping, pFileName As String)
         Try
@@ -234,6 +248,7 @@ Public NotInheritable Class MappingSerialize
         Try
             Dim stream As System.IO.Stream = New System.IO.FileStream(pFileName, IO.FileMode.Open, IO.FileAccess.Read)
             Dim formatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            formatter.Binder = New MappingBinder()
             Try
                 mMapping = DirectCast(formatter.Deserialize(stream), Mapping)
             Finally
@@ -254,6 +269,7 @@ Public NotInheritable Class MappingSerialize
             If pFileName.EndsWith(c.po) = True Then
                 Dim stream As System.IO.Stream = New System.IO.FileStream(pFileName, IO.FileMode.Open, IO.FileAccess.Read)
                 Dim formatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                formatter.Binder = New MappingBinder()
                 Dim lTempMappings As Mapping
                 Try
                     lTempMappings = DirectCast(formatter.Deserialize(stream), Mapping)

@@ -1497,12 +1497,10 @@ Public NotInheritable Class OCR
             Dim ImagePageCount As Integer = 1
             ' Only text processing deskews; it always uses page 1 here, while barcodes use
             ' PageNumber.
-            m_bitmap2 = m_bmp.PreProcess(m_bitmap, 1, ImagePageCount, Me.m_resize, Me.m_Deskew, Me.m_DeskewMinimumAngle, Me.m_DeskewMaximumAngle)
+            ' Each pass preprocesses a new copy of m_bitmap, as PreProcess disposes its input, so
+            ' BitmapImage stays the loaded image and every Analyze pass starts from it.
+            m_bitmap2 = m_bmp.PreProcess(New System.Drawing.Bitmap(m_bitmap), 1, ImagePageCount, Me.m_resize, Me.m_Deskew, Me.m_DeskewMinimumAngle, Me.m_DeskewMaximumAngle)
             Me.m_segment.SegmentBitmap = m_bitmap2
-            ' From here on BitmapImage returns the preprocessed bitmap, not the one that was
-            ' loaded. A second Process or Analyze pass therefore preprocesses an already processed
-            ' image unless the caller loads the source again.
-            Me.BitmapImage = Me.m_segment.SegmentBitmap
             Me.m_segment.Brightness = Me.m_BrightnessInc
             Me.m_segment.ToVector()
             ' Lines at or below RemoveHorizontal and RemoveVertical are taken out before

@@ -101,7 +101,7 @@ Public NotInheritable Class Segment
                 Throw New Errors.OCR_RegistrationException(c.pu)
             End If
             mLocked = False
-            ' Only this constructor creates the two bar tables. Bar scanning needs them.
+            ' Both constructors create the two bar tables. Bar scanning needs them.
             CreateDataTableBar()
         Catch ex As Errors.OCR_RegistrationException
             Throw New Errors.OCR_RegistrationException(c.pw)
@@ -118,6 +118,7 @@ Public NotInheritable Class Segment
                 Throw New Errors.OCR_RegistrationException(c.py)
             End If
             mLocked = False
+            CreateDataTableBar()
             mBitmap = pBitmap
             Me.ToVector()
         Catch ex As Errors.OCR_RegistrationException
@@ -1379,8 +1380,7 @@ Public NotInheritable Class Segment
         Dim first_y As Integer = 0
         Dim end_x As Integer = mVector.Width
         Dim end_y As Integer = mVector.Height
-        ' CreateDataTableBar must have run before this, and only the constructor without a
-        ' bitmap does that.
+        ' CreateDataTableBar must have run before this, as both constructors do.
         mDataSet.Tables(0).Clear()
         mDataSet.Tables(1).Clear()
         mHashList.Clear()

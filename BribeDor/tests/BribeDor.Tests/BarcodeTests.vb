@@ -29,6 +29,24 @@ Public Class BarcodeTests
     End Sub
 
     <Fact>
+    Public Sub SegmentMadeFromABitmapScansItsBars()
+        Dim lImage As New Bitmap(200, 100)
+        Using lGraphics As Graphics = Graphics.FromImage(lImage)
+            lGraphics.Clear(Color.White)
+            For x As Integer = 20 To 160 Step 10
+                lGraphics.FillRectangle(Brushes.Black, x, 20, 4, 60)
+            Next
+        End Using
+        Dim lSegment As New Segment(Z, lImage)
+
+        lSegment.GetAllBars_Dynamic_ScanHorizontal()
+
+        ' The first bar is cut out whole, 4 x 60 pixels.
+        Dim lBar As Vector = lSegment.HashedOriginalMatrix(0)
+        Assert.Equal(New Size(4, 60), New Size(lBar.Width, lBar.Height))
+    End Sub
+
+    <Fact>
     Public Sub InterleavedRowWithABadStartIsNotDecoded()
         ' Start 6,3,3,3 fails the start test (one item twice another); one pair block, then the stop.
         Dim lRow As New RowStatisticBar

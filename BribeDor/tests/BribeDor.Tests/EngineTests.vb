@@ -63,6 +63,19 @@ Public Class EngineTests
     End Sub
 
     <Fact>
+    Public Sub EachOutputsErrorIsAddedOnceToTheTotal()
+        Dim lNet As New BPN(Z, 4, 1, 3, 3, 1, 4)
+        lNet.InputOneBitPatternToNetwork("1010")
+        lNet.ForwardPropagateInputPattern()
+        lNet.SetNetworkOutputTargetValue(1, 1)
+        lNet.TotalNetworkError = 0
+
+        lNet.BackPropagate()
+
+        Assert.Equal(lNet.NetworkError, lNet.TotalNetworkError, 12)
+    End Sub
+
+    <Fact>
     Public Sub SavedNetworkReloadsWithItsWeights()
         Dim lSegment As Segment = SegmentPage(RenderText("HELLO 123"))
         Dim lFile As String = TrainedNetworkFile(lSegment, "HELLO 123")
