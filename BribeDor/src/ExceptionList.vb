@@ -112,20 +112,6 @@ Public NotInheritable Class ExceptionList
 
     End Class 'ExceptionListClass
 
-    Private NotInheritable Class ExceptionBinder
-        Inherits SerializationBinder
-
-        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
-            ' Only the types of an exception list can be loaded, matched on full name alone.
-            Dim lAllowed As Type() = {GetType(ExceptionListClass), GetType(ExceptionMatrixClass), GetType(ExceptionCharacterClass), _
-                GetType(ISA_StatusType), GetType(LanguageType), GetType(ArrayList), GetType(Date), GetType(Byte()), GetType(Object())}
-            For Each lType As Type In lAllowed
-                If lType.FullName = typeName Then Return lType
-            Next
-            Throw New SerializationException("Unexpected type in exception list file: " & typeName)
-        End Function
-    End Class
-
     Public Sub New()
 
         EL.Exceptions.Clear()
@@ -362,7 +348,9 @@ Public NotInheritable Class ExceptionList
 
             Using str As Stream = New FileStream(pFileName, FileMode.Open, FileAccess.Read)
             Dim formatter As IFormatter = New BinaryFormatter
-            formatter.Binder = New ExceptionBinder
+            formatter.Binder = New AllowedTypesBinder("exception list", GetType(ExceptionListClass), GetType(ExceptionMatrixClass), _
+                GetType(ExceptionCharacterClass), GetType(ISA_StatusType), GetType(LanguageType), GetType(ArrayList), GetType(Date), _
+                GetType(Byte()), GetType(Object()))
             '*** deserialize the stream
             EL = CType(formatter.Deserialize(str), ExceptionListClass)
             '*** close the stream -- otherwise data can be locked

@@ -202,19 +202,9 @@ Public NotInheritable Class MappingSerialize
 
     Private mMapping As New Mapping()
 
-    Private NotInheritable Class MappingBinder
-        Inherits System.Runtime.Serialization.SerializationBinder
-
-        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
-            ' Only the types of a map can be loaded, matched on full name alone.
-            Dim lAllowed As Type() = {GetType(Mapping), GetType(MapItem), GetType(ArrayList), _
-                GetType(LanguageType), GetType(CaseType), GetType(Object())}
-            For Each lType As Type In lAllowed
-                If lType.FullName = typeName Then Return lType
-            Next
-            Throw New System.Runtime.Serialization.SerializationException("Unexpected type in map file: " & typeName)
-        End Function
-    End Class
+    ' Only these types can be loaded from a map file.
+    Private Shared ReadOnly mMapTypes As Type() = {GetType(Mapping), GetType(MapItem), GetType(ArrayList), _
+        GetType(LanguageType), GetType(CaseType), GetType(Object())}
 
     ' Saves the Mapping to a file
     Public Sub SaveToFile(pMapping As Mapping, pFileName As String)
@@ -248,7 +238,7 @@ Public NotInheritable Class MappingSerialize
         Try
             Dim stream As System.IO.Stream = New System.IO.FileStream(pFileName, IO.FileMode.Open, IO.FileAccess.Read)
             Dim formatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-            formatter.Binder = New MappingBinder()
+            formatter.Binder = New AllowedTypesBinder("map", mMapTypes)
             Try
                 mMapping = DirectCast(formatter.Deserialize(stream), Mapping)
             Finally
@@ -269,7 +259,7 @@ Public NotInheritable Class MappingSerialize
             If pFileName.EndsWith(c.po) = True Then
                 Dim stream As System.IO.Stream = New System.IO.FileStream(pFileName, IO.FileMode.Open, IO.FileAccess.Read)
                 Dim formatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                formatter.Binder = New MappingBinder()
+                formatter.Binder = New AllowedTypesBinder("map", mMapTypes)
                 Dim lTempMappings As Mapping
                 Try
                     lTempMappings = DirectCast(formatter.Deserialize(stream), Mapping)
